@@ -64,3 +64,12 @@ Public Class JBGroupBox
     End Sub
 
 End Class
+
+Namespace Global.JBToolstrip
+    ''' <summary>
+    ''' The toolstrip library's group box is this project's JBGroupBox, so FormatControls can cast it.
+    ''' </summary>
+    Public Class JBGroupBox
+        Inherits Global.QuataBex.JBGroupBox
+    End Class
+End Namespace

@@ -107,7 +107,7 @@ Partial Public Class frmMain
 
             ' The tag holds the album ID. Blank slots have no tag, so clicks on them are ignored.
             If Len(sender.tag) > 0 Then
-                If e.Button = Windows.Forms.MouseButtons.Left Then
+                If e.Button = System.Windows.Forms.MouseButtons.Left Then
                     intSelPictureNo = 0
                     intSelPictureNo = ((IntPictureCurrentPageNumber - 1) * IntNumberPicturesPerPage) + intSelPictureNumber - 1
 

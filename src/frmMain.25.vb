@@ -96,7 +96,7 @@ Partial Public Class frmMain
             ' database, and any other sender opens one.
             Select Case sender.name
                 Case "mnuFileNewCatalogue"
-                    blnFileOpen = CreateDatabase(True)
+                    blnFileOpen = modDataAccess.CreateDatabase(True)
                 Case Else
                     blnFileOpen = LoadDatabase(True)
             End Select

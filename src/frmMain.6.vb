@@ -142,7 +142,7 @@ Partial Public Class frmMain
             ' Load Picture
             If blnLoadPicture Then
                 Me.blnAlbumPictureLoaded = True
-                LoadPicture(strAlbumDiscArtLocation, strAlbumDiscArtName, Me.pctAlbum, "Album", True, True, True, False)
+                modPicture.LoadPicture(strAlbumDiscArtLocation, strAlbumDiscArtName, Me.pctAlbum, "Album", True, True, True, False)
             End If
 
         Catch ex As Exception

@@ -126,7 +126,7 @@ Partial Public Class frmMain
                 End Try
 
                 'load artist picture path - no details
-                LoadPicture(CStr(rsArtist.Fields("PictureDirectory").Value), CStr(rsArtist.Fields("PictureFileName").Value), pctArtist, "Artist", True, True, True, True)
+                modPicture.LoadPicture(CStr(rsArtist.Fields("PictureDirectory").Value), CStr(rsArtist.Fields("PictureFileName").Value), pctArtist, "Artist", True, True, True, True)
 
                 'set boolean variable to determine if a picture needs to be reloaded when switching between discography and non discography artist views
                 If Len(rsArtist.Fields("PictureDirectory").Value) > 0 Then

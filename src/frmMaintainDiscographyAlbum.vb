@@ -387,13 +387,13 @@ Public Class frmMaintainDiscographyAlbum
             FormatContextMenuStrip(cmsRichTextBox)
 
             'Format the artists datagrid
-            GenericFormatDatagrid(dgvArtists, dgvArtists.Name, vbNullString, False, False, False, False, False, False, True)
+            GenericFormatDatagrid(dgvArtists, dgvArtists.Name, Nothing, False, False, False, False, False, False, True)
             ' Column headers come from the separate dgvArtistsHeading grid, which stays in place
             ' while pnlArtists scrolls the data grid.
             dgvArtists.ColumnHeadersVisible = False
 
             'Format the artists datagrid heading
-            GenericFormatDatagrid(dgvArtistsHeading, dgvArtistsHeading.Name, vbNullString, False, False, False, False, False, False, True)
+            GenericFormatDatagrid(dgvArtistsHeading, dgvArtistsHeading.Name, Nothing, False, False, False, False, False, False, True)
 
         Catch ex As Exception
             ErrorProcess(ex)

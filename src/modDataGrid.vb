@@ -13,14 +13,14 @@ Module modDataGrid
 #Region "Format DataGrid Code"
     Public Sub GenericFormatDatagrid(ByVal DataGrid As DataGridView, _
         ByVal DataGridName As String, _
-        ByVal ContextMenu As ContextMenuStrip, _
-        ByVal AllowEdits As Boolean, _
-        ByVal AllowColumnWidthChange As Boolean, _
-        ByVal AllowColumnReorder As Boolean, _
-        ByVal AllowColumnSorting As Boolean, _
-        ByVal HorizontalScrollbarDisplay As Boolean, _
-        ByVal VerticalScrollbarDisplay As Boolean, _
-        ByVal FullRowSelect As Boolean)
+        Optional ByVal ContextMenu As ContextMenuStrip = Nothing, _
+        Optional ByVal AllowEdits As Boolean = False, _
+        Optional ByVal AllowColumnWidthChange As Boolean = False, _
+        Optional ByVal AllowColumnReorder As Boolean = False, _
+        Optional ByVal AllowColumnSorting As Boolean = False, _
+        Optional ByVal HorizontalScrollbarDisplay As Boolean = False, _
+        Optional ByVal VerticalScrollbarDisplay As Boolean = False, _
+        Optional ByVal FullRowSelect As Boolean = False)
 
         'This sub generically formats a datagrid, using information stored in the data grid 
         'properties table in the Access database.
