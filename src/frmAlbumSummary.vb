@@ -202,8 +202,8 @@ Public Class frmAlbumSummary
             dgvAlbumData.ColumnHeadersVisible = False
             dgvAlbumData.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             dgvAlbumData.ColumnHeadersDefaultCellStyle.Font = fntNormalSize
-            dgvAlbumData.DefaultCellStyle = Nothing
-            dgvAlbumData.RowsDefaultCellStyle = Nothing
+            dgvAlbumData.DefaultCellStyle = New DataGridViewCellStyle
+            dgvAlbumData.RowsDefaultCellStyle = New DataGridViewCellStyle
             dgvAlbumData.RowTemplate.Height = 17
             dgvAlbumData.AllowUserToResizeColumns = False
             dgvAlbumData.AllowUserToOrderColumns = False

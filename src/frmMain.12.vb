@@ -139,8 +139,8 @@ Partial Public Class frmMain
                 .ColumnHeadersVisible = False
                 .SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
                 .ColumnHeadersDefaultCellStyle.Font = fntNormalSize
-                .DefaultCellStyle = Nothing
-                .RowsDefaultCellStyle = Nothing
+                .DefaultCellStyle = New DataGridViewCellStyle
+                .RowsDefaultCellStyle = New DataGridViewCellStyle
                 .RowTemplate.Height = 17
                 .AllowUserToResizeColumns = False
                 .AllowUserToOrderColumns = False

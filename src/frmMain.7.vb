@@ -45,8 +45,8 @@ Partial Public Class frmMain
             dgvAlbumData.ColumnHeadersDefaultCellStyle.Font = fntNormalSize
             ' Setting the styles to Nothing discards styling from an earlier format. The lines
             ' further down then work on fresh default styles.
-            dgvAlbumData.DefaultCellStyle = Nothing
-            dgvAlbumData.RowsDefaultCellStyle = Nothing
+            dgvAlbumData.DefaultCellStyle = New DataGridViewCellStyle
+            dgvAlbumData.RowsDefaultCellStyle = New DataGridViewCellStyle
 
 
             dgvAlbumData.RowTemplate.Height = 17
@@ -171,8 +171,8 @@ Partial Public Class frmMain
             dgvAlbumCheckboxData.ColumnHeadersVisible = False
             dgvAlbumCheckboxData.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             dgvAlbumCheckboxData.ColumnHeadersDefaultCellStyle.Font = fntNormalSize
-            dgvAlbumCheckboxData.DefaultCellStyle = Nothing
-            dgvAlbumCheckboxData.RowsDefaultCellStyle = Nothing
+            dgvAlbumCheckboxData.DefaultCellStyle = New DataGridViewCellStyle
+            dgvAlbumCheckboxData.RowsDefaultCellStyle = New DataGridViewCellStyle
 
             dgvAlbumCheckboxData.RowTemplate.Height = 17
             dgvAlbumCheckboxData.AllowUserToResizeColumns = False

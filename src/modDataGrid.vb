@@ -60,8 +60,8 @@ Module modDataGrid
             DataGrid.ShowCellToolTips = False
 
             ' Resets the grid-wide styles so colours from an earlier call do not carry over.
-            DataGrid.DefaultCellStyle = Nothing
-            DataGrid.RowsDefaultCellStyle = Nothing
+            DataGrid.DefaultCellStyle = New DataGridViewCellStyle
+            DataGrid.RowsDefaultCellStyle = New DataGridViewCellStyle
 
             'Check to see if datagrid editable, if it is then allow data input.
             If AllowEdits = True Then
@@ -271,7 +271,7 @@ Module modDataGrid
 
                     DataGrid.Columns(intNumberOfColumnsPopulated).HeaderText = rsDataGridProperties.Fields("HeaderText").Value
 
-                    DataGrid.Columns(intNumberOfColumnsPopulated).Width = rsDataGridProperties.Fields("ColumnWidth").Value
+                    DataGrid.Columns(intNumberOfColumnsPopulated).Width = Math.Max(CInt(rsDataGridProperties.Fields("ColumnWidth").Value), DataGrid.Columns(intNumberOfColumnsPopulated).MinimumWidth)
 
                     DataGrid.Columns(intNumberOfColumnsPopulated).Visible = rsDataGridProperties.Fields("Visible").Value
 

@@ -169,7 +169,9 @@ Namespace ADODB
 
         Public Sub Append(Name As String, Type As DataTypeEnum, Optional DefinedSize As Integer = 0, Optional Attrib As FieldAttributeEnum = FieldAttributeEnum.adFldUnspecified)
             If Rs.T Is Nothing Then Rs.T = New DataTable
-            List.Add(New Field(Rs, Rs.T.Columns.Add(Name, Jet.NetType(Type)), Type, DefinedSize))
+            Dim col = Rs.T.Columns.Add(Name, Jet.NetType(Type))
+            If Type = DataTypeEnum.adBoolean Then col.DefaultValue = False
+            List.Add(New Field(Rs, col, Type, DefinedSize))
         End Sub
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -258,7 +260,7 @@ Namespace ADODB
         Public Sub Close()
             If Not IsOpen Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
             IsOpen = False
-            Vis.Clear()
+            Vis.Clear() : T = Nothing : Fs.List.Clear()
         End Sub
 
         Public Property Filter As Object
@@ -651,8 +653,8 @@ Namespace ADODB
             Loop
         End Function
 
-        ' Replaces the binary operator op (tokens at depth of any) by fn(left, right), the operands reaching over
-        ' the operators of higher or equal precedence given in leftOps / rightOps.
+        ' Replaces each binary operator op by fn(left, right); the operands reach over the operators of higher or
+        ' equal precedence given in leftOps / rightOps (Jet's & binds less than +, SQLite's || more).
         Private Shared Sub Infix(k As List(Of String), op As String, fn As String, leftOps As String(), rightOps As String())
             Dim i = 1
             While i < k.Count - 1
