@@ -12,7 +12,7 @@ Module modCatalogueUtilities
             CloseDatabase()
 
             'Back Up current database
-            frmProgress.moveToNextWorkListItem(0)
+            frmProgressActual.moveToNextWorkListItem(0)
             BackupDatabase(strDataBaseDirectory, strDatabaseName, "")
             frmProgressActual.moveToNextWorkListItem(0)
 

@@ -1074,7 +1074,7 @@ Module modMusic
             ' The progress maximum is every subfolder plus the root, one step per folder read.
             frmProgressActual.setProgressBarMax(diParent.GetDirectories("*", SearchOption.AllDirectories).Length + 1)
             RecurseThroughSubDirectories(clsReferenceData.MP3MusicFolder, frmProgressActual)
-            SaveMP3TagsToDatabase()
+            SaveMP3TagsToDatabase(frmProgressActual)
 
             frmProgressActual.moveToNextWorkListItem(0)
             CloseRecordSet(rsMP3Tags)
@@ -1209,7 +1209,7 @@ Module modMusic
     Private Sub ReadMP3AndWMATags(ByVal FileName As String)
         Dim arrDirectory() As String = Split(FileName, "\")
         Dim strExtension As String = ""
-        arrDirectory = Split(FileName, "\")
+        arrDirectory = Split(FileName, IO.Path.DirectorySeparatorChar)
         strExtension = FileName.Substring(FileName.LastIndexOf("."c) + 1)
 
 
@@ -1675,10 +1675,10 @@ Module modMusic
         rsMP3Tags.Update()
     End Sub
 
-    Private Sub SaveMP3TagsToDatabase()
+    Private Sub SaveMP3TagsToDatabase(ByVal frmProgressActual As frmProgress)
 
         Dim intLastTrackID As Integer = 0
-        frmProgress.moveToNextWorkListItem(rsMP3Tags.RecordCount)
+        frmProgressActual.moveToNextWorkListItem(rsMP3Tags.RecordCount)
 
         ' Rows are sorted so each folder's album tracks are consecutive and in track order before
         ' being inserted. Album grouping below depends on that insertion order. SortTrackNo is an
@@ -1693,7 +1693,7 @@ Module modMusic
         End If
 
         While rsMP3Tags.EOF = False
-            frmProgress.updateProgress("Creating Track ... " & rsMP3Tags.Fields("Name").Value)
+            frmProgressActual.updateProgress("Creating Track ... " & rsMP3Tags.Fields("Name").Value)
             rsMP3Track.AddNew()
             rsMP3Track.Fields("TrackNo").Value = rsMP3Tags.Fields("TrackNo").Value
             rsMP3Track.Fields("Name").Value = rsMP3Tags.Fields("Name").Value
@@ -1712,7 +1712,7 @@ Module modMusic
             rsMP3Tags.MoveNext()
         End While
 
-        frmProgress.moveToNextWorkListItem(rsMP3Tags.RecordCount)
+        frmProgressActual.moveToNextWorkListItem(rsMP3Tags.RecordCount)
 
         'Create the albums
         rsMP3Track.Filter = "TrackID > " & intLastTrackID
@@ -1747,7 +1747,7 @@ Module modMusic
             intTracksProcessed = 1
 
             While rsMP3Track.EOF = False
-                frmProgress.updateProgress("Creating Album ... " & strAlbum)
+                frmProgressActual.updateProgress("Creating Album ... " & strAlbum)
 
 
                 ' A new album starts on a change of album name or folder, or when the track count
@@ -1802,8 +1802,7 @@ Module modMusic
 
 
         End If
-        frmProgress.moveToNextWorkListItem(0)
-        frmProgress.Close()
+        frmProgressActual.moveToNextWorkListItem(0)
 
     End Sub
 

@@ -129,5 +129,14 @@ Partial Class MyApplication
 
     End Sub
 
+    ''' <summary>
+    ''' The import, export and MP3 jobs call DoEvents on frmProgress's worker thread, where .NET pumps
+    ''' that thread's empty queue. Mono's DoEvents waits there for the UI thread's queue and hangs, so
+    ''' only a thread with a forms context pumps.
+    ''' </summary>
+    Public Shadows Sub DoEvents()
+        If TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then MyBase.DoEvents()
+    End Sub
+
 End Class
 End Namespace

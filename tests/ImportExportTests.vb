@@ -1,0 +1,103 @@
+''' <summary>
+''' Issue 9: iTunes library and MP3 folder loading, tag reading, on a catalogue made in a temp folder.
+''' </summary>
+Public Class ImportExportTests
+
+    Private ReadOnly strDir As String = Path.Combine(Path.GetTempPath(), "ie-tests-" & Guid.NewGuid().ToString("N")) & "/"
+
+    Public Sub New()
+        Directory.CreateDirectory(strDir)
+        strDataBaseDirectory = strDir
+        strDatabaseName = "Test.mdb"
+        Assert.True(modMain.Main(True, True))
+    End Sub
+
+    ''' <summary>An MP3 file of silence with an ID3v2.3 tag (padded) and/or an ID3v1.1 tag.</summary>
+    Private Function WriteMP3(ByVal strFile As String, ByVal arrFrames As String(,), ByVal strV1 As String) As String
+        Dim ms As New MemoryStream
+        If arrFrames IsNot Nothing Then
+            Dim body As New MemoryStream
+            For i As Integer = 0 To arrFrames.GetUpperBound(0)
+                Dim data() As Byte = Text.Encoding.ASCII.GetBytes(ChrW(0) & arrFrames(i, 1))
+                body.Write(Text.Encoding.ASCII.GetBytes(arrFrames(i, 0)), 0, 4)
+                body.Write({0, 0, 0, CByte(data.Length), 0, 0}, 0, 6)
+                body.Write(data, 0, data.Length)
+            Next
+            body.Write(New Byte(99) {}, 0, 100)
+            ms.Write({73, 68, 51, 3, 0, 0, 0, 0, 0, CByte(body.Length)}, 0, 10)
+            body.WriteTo(ms)
+        End If
+        ms.Write(New Byte(999) {}, 0, 1000)
+        If strV1 IsNot Nothing Then ms.Write(Text.Encoding.ASCII.GetBytes(strV1), 0, 128)
+        Dim strPath As String = strDir & strFile
+        Directory.CreateDirectory(Path.GetDirectoryName(strPath))
+        File.WriteAllBytes(strPath, ms.ToArray())
+        Return strPath
+    End Function
+
+    Private Shared Function V1(ByVal strTitle As String, ByVal strArtist As String, ByVal strAlbum As String, ByVal strYear As String, ByVal bytTrack As Byte, ByVal bytGenre As Byte) As String
+        Return "TAG" & strTitle.PadRight(30, ChrW(0)) & strArtist.PadRight(30, ChrW(0)) & strAlbum.PadRight(30, ChrW(0)) & strYear & New String(ChrW(0), 29) & ChrW(bytTrack) & ChrW(bytGenre)
+    End Function
+
+    <Fact>
+    Public Sub MP3FolderIsReadIntoMP3TrackAndMP3AlbumAndAppendReadsOnlyNewFiles()
+        WriteMP3("Alpha/First/01.mp3", {{"TIT2", "Morning"}, {"TPE1", "Alpha"}, {"TALB", "First"}, {"TRCK", "1/2"}, {"TLEN", "3000"}}, Nothing)
+        WriteMP3("Alpha/First/02.mp3", {{"TIT2", "Noon"}, {"TPE1", "Alpha"}, {"TALB", "First"}, {"TRCK", "2/2"}}, Nothing)
+        WriteMP3("Beta/Old/01.mp3", Nothing, V1("Old One", "Beta", "Old", "1999", 1, 13))
+        clsReferenceData.MP3MusicFolder = strDir & "\"
+        clsReferenceData.MP3MusicFolderAppendOnly = True
+        ' The scan time is read back to the second, so the files must be at least a second older.
+        Threading.Thread.Sleep(1100)
+        modMusic.LoadMP3Folder(New frmProgress)
+        ' The select form shows rsMP3Album, whose last album is still being added.
+        Assert.Equal(2, rsMP3Album.RecordCount)
+        rsMP3Album.MoveFirst()
+        Assert.Equal("First", rsMP3Album.Fields("Name").Value)
+        rsMP3Album.MoveNext()
+        Assert.Equal("Pop", rsMP3Album.Fields("Genre").Value)
+        Dim rs = SelectGenericSQL("SELECT * FROM MP3Track WHERE Name = 'Morning'")
+        Assert.Equal(strDir & "Alpha/First/", rs.Fields("MediaDirectory").Value)
+        Assert.Equal("01.mp3", rs.Fields("MediaFileName").Value)
+        Assert.Equal("2", rs.Fields("NoTracks").Value)
+
+        WriteMP3("Gamma/New/01.mp3", {{"TIT2", "Fresh"}, {"TPE1", "Gamma"}, {"TALB", "New"}}, Nothing)
+        modMusic.LoadMP3Folder(New frmProgress)
+        Assert.Equal(3, rsMP3Album.RecordCount)
+        rsMP3Album.MoveLast()
+        Assert.Equal("New", rsMP3Album.Fields("Name").Value)
+    End Sub
+
+    <Fact>
+    Public Sub ITunesLibraryXmlIsReadIntoItunesTrackAndGroupedIntoAlbums()
+        Dim sb As New Text.StringBuilder("<?xml version=""1.0""?><!DOCTYPE plist PUBLIC ""-//Apple Computer//DTD PLIST 1.0//EN"" ""http://www.apple.com/DTDs/PropertyList-1.0.dtd""><plist><dict><key>Tracks</key><dict>")
+        Dim arrTracks = {({"11", "Road", "Lake", "Songs", "2"}), ({"12", "Hill", "Lake", "Songs", "2"}), ({"13", "Train", "Wheels", "Rails", "1"})}
+        For Each t In arrTracks
+            sb.Append($"<key>{t(0)}</key><dict><key>Track ID</key><integer>{t(0)}</integer><key>Name</key><string>{t(1)}</string><key>Artist</key><string>{t(2)}</string><key>Album</key><string>{t(3)}</string><key>Total Time</key><integer>61000</integer><key>Track Count</key><integer>{t(4)}</integer><key>Year</key><integer>2005</integer><key>Location</key><string>file://localhost/C:/My%20Music/{t(1)}.mp3</string></dict>")
+        Next
+        File.WriteAllText(strDir & "iTunes Music Library.xml", sb.Append("</dict></dict></plist>").ToString())
+        clsReferenceData.ItunesMusicLibraryXMlLocation = strDir & "iTunes Music Library.xml"
+        clsReferenceData.ItunesMusicLibraryXMlAppendOnly = False
+        modMusic.LoadItunesLibrary(New frmProgress)
+        Assert.Equal(2, rsItunesAlbum.RecordCount)
+        rsItunesAlbum.MoveFirst()
+        Assert.Equal("Songs", rsItunesAlbum.Fields("Name").Value)
+        Assert.Equal(12, CInt(rsItunesAlbum.Fields("EndTrackNo").Value))
+        Dim rs = SelectGenericSQL("SELECT * FROM ItunesTrack WHERE TrackID = 12")
+        Assert.Equal("C:/My Music/", rs.Fields("MediaDirectory").Value)
+        Assert.Equal("Hill.mp3", rs.Fields("MediaFileName").Value)
+        Assert.Equal(13, clsReferenceData.ItunesMusicLibraryXMlLastTrackIDLoaded)
+    End Sub
+
+    <Fact>
+    Public Sub ATruncatedID3v2TagIsRefusedAndAnID3v1TagWithoutTrackByteTakesTheFileCounter()
+        Dim strFile As String = WriteMP3("x/bad.mp3", Nothing, V1("T", "A", "B", "2000", 5, 0).Remove(125, 1).Insert(125, "x"))
+        Dim arrBytes() As Byte = File.ReadAllBytes(strFile)
+        Dim arrTagged(arrBytes.Length + 9) As Byte
+        Array.Copy(New Byte() {73, 68, 51, 3, 0, 0, 0, 0, 9, 0}, arrTagged, 10)
+        arrBytes.CopyTo(arrTagged, 10)
+        File.WriteAllBytes(strFile, arrTagged)
+        Assert.False(modMusic.ReadMP3ID3V2(strFile))
+        Assert.True(modMusic.ReadMP3ID3V1(strFile))
+    End Sub
+
+End Class
