@@ -45,8 +45,8 @@ Partial Public Class frmMain
             ' e.g. a 1040 wide form with a 1024 client area gives 8.
             BorderSize = (Me.Width - ClientSize.Width) / 2
 
-            'hide form and show wait cursor
-            Me.Visible = False
+            'show wait cursor (the form is not shown before Load ends; hiding it here, then maximising,
+            ' hangs Mono's Visible = True below)
             Me.Cursor = Cursors.WaitCursor
 
             'set the form caption
