@@ -475,7 +475,7 @@ Module modDataAccess
             strNewDatabase = ""
             dlg.Filter = "Catalogue|*.mdb"
             If Len(strDataSource) > 0 Then
-                Dim myarray() As String = Split(strDataSource, "\")
+                Dim myarray() As String = Split(Replace(strDataSource, "/", "\"), "\")
                 strNewDatabase = myarray(UBound(myarray))
                 ' For example, "C:\Data\Cat.mdb" minus "Cat.mdb" leaves "C:\Data\" as the starting
                 ' folder.
@@ -513,7 +513,7 @@ Module modDataAccess
                 End If
                 strDataSource = dlg.FileName
 
-                Dim myarray() As String = Split(strDataSource, "\")
+                Dim myarray() As String = Split(Replace(strDataSource, "/", "\"), "\")
                 strDatabaseName = myarray(UBound(myarray))
                 strDataBaseDirectory = Mid(strDataSource, 1, Len(strDataSource) - Len(strDatabaseName))
                 My.Settings.DatabaseDirectory = strDataBaseDirectory
@@ -556,7 +556,7 @@ Module modDataAccess
 
             ' strDataSource must hold a full path. For example, "C:\Data\Cat.mdb" gives the file
             ' name "Cat.mdb" and the directory "C:\Data\", which keeps the trailing backslash.
-            Dim myarray() As String = Split(strDataSource, "\")
+            Dim myarray() As String = Split(Replace(strDataSource, "/", "\"), "\")
             strNewDatabase = myarray(UBound(myarray))
             dlg.InitialDirectory = Mid(strDataSource, 1, Len(strDataSource) - Len(strNewDatabase))
             dlg.FileName = strNewDatabase
@@ -567,7 +567,7 @@ Module modDataAccess
             strOldFileName = ""
             strOldFileDirectory = ""
             strOldFilePath = strDataSource
-            myarray = Split(strDataSource, "\")
+            myarray = Split(Replace(strDataSource, "/", "\"), "\")
             strOldFileName = myarray(UBound(myarray))
             ' The directory is cut using the length of strDatabaseName, so strDatabaseName must
             ' match the current file name at this point.
@@ -586,7 +586,7 @@ Module modDataAccess
                     CloseAllRecordSet()
                     CloseDatabase()
                     strDataSource = dlg.FileName
-                    myarray = Split(strDataSource, "\")
+                    myarray = Split(Replace(strDataSource, "/", "\"), "\")
                     strDatabaseName = myarray(UBound(myarray))
                     strDataBaseDirectory = Mid(strDataSource, 1, Len(strDataSource) - Len(strDatabaseName))
                     ' The Raise jumps to the Catch, which also ends the dialog loop.

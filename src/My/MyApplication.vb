@@ -53,7 +53,7 @@ Partial Class MyApplication
                 If System.IO.File.Exists(My.Application.CommandLineArgs(0)) = True Then
 
                     'Set commandline db directory
-                    strNewFilePathArray = Split(My.Application.CommandLineArgs(0), "\")
+                    strNewFilePathArray = Split(Replace(My.Application.CommandLineArgs(0), "/", "\"), "\")
                     strNewFileName = strNewFilePathArray(UBound(strNewFilePathArray))
                     ' The file name is cut off the end of the path, so the directory keeps its
                     ' trailing backslash: "C:\Music\cds.mdb" (16 chars) minus "cds.mdb" (7) gives
