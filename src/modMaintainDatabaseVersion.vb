@@ -207,8 +207,9 @@ Partial Module modMaintainDatabaseVersion
                 InternalTableChanges = True
 
             End If
-            ' Only existing catalogues get these; a newly created catalogue skips them.
-            If blnQueryChanges And blnDatabaseCreate = False Then
+            ' Queries are rebuilt for a new catalogue too, as the upgrade steps above drop some report
+            ' queries; only existing catalogues get the internal tables again.
+            If blnQueryChanges Then
 
                 AddQueries(cat)
 
