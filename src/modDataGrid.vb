@@ -60,7 +60,8 @@ Module modDataGrid
             DataGrid.ShowCellToolTips = False
 
             ' Resets the grid-wide styles so colours from an earlier call do not carry over.
-            DataGrid.DefaultCellStyle = New DataGridViewCellStyle
+            DataGrid.DefaultCellStyle = New DataGridViewCellStyle With {.Font = DataGrid.Font, .ForeColor = DataGrid.ForeColor,
+                .BackColor = SystemColors.Window, .SelectionBackColor = SystemColors.Highlight, .SelectionForeColor = SystemColors.HighlightText}
             DataGrid.RowsDefaultCellStyle = New DataGridViewCellStyle
 
             'Check to see if datagrid editable, if it is then allow data input.
