@@ -2018,6 +2018,8 @@ Module modMain
         Dim strResult As String = ""
 
         Try
+            ' Under Mono a window made off the UI thread (a report's worker) waits forever for the X11 lock: the box is shown on the UI thread.
+            If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).InvokeRequired Then Return Application.OpenForms(0).Invoke(New Func(Of String)(Function() DisplayMessagebox(strCaption, strMessage, MessageBoxType)))
 
             strResult = MsgBox(strMessage, MessageBoxType, strCaption)
 
