@@ -93,7 +93,7 @@ Partial Module modReports
                     imgRateTemp = imgRatings.Item("Report" & row.Item("Rating"))
                     ' The image goes through a BMP file so the report column receives BMP bytes
                     ' rather than an Image object.
-                    imgRateTemp.Save(strFilename, System.Drawing.Imaging.ImageFormat.Bmp)
+                    imgRateTemp.Save(strFilename.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
 
                     If File.Exists(strFilename) Then
                         rstrFis = New FileStream(strFilename, FileMode.Open, FileAccess.Read, FileShare.Read)

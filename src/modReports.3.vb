@@ -102,7 +102,7 @@ Partial Module modReports
 
                     End If
 
-                    imgReportWhiteLarge.Save(strPicture, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    imgReportWhiteLarge.Save(strPicture.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
                     For Each rowReportData In dtReportData.Rows
 
@@ -298,7 +298,7 @@ Partial Module modReports
                             ' RatingImage empty.
                             imgRatingImage = imgRatings.Item("Report" & rowReportData.Item("Rating"))
 
-                            imgRatingImage.Save(strPicture, System.Drawing.Imaging.ImageFormat.Bmp)
+                            imgRatingImage.Save(strPicture.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
 
                             strImageSource = strPicture
 

@@ -122,8 +122,8 @@ Partial Module modReports
 
 			' This white image is the fallback that LoadCoverPicture reads when an album has no
 			' usable picture file.
-			imgReportWhiteLarge.Save(strPathTemp, Imaging.ImageFormat.Jpeg)
-			imgReportWhiteLarge.Save(strPathTempLarge, Imaging.ImageFormat.Jpeg)
+			imgReportWhiteLarge.Save(strPathTemp.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
+			imgReportWhiteLarge.Save(strPathTempLarge.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
 
 			Dim lngAlbumID As Integer = 0
 			Dim lngAlbumCount As Integer = 0

@@ -64,7 +64,7 @@ Partial Module modReports
                         newBitmap.SetPixel(x, y, Drawing.Color.FromArgb(40, CurPixelGrey, CurPixelGrey, CurPixelGrey))
                     Next
                 Next
-                newBitmap.Save(My.Computer.FileSystem.SpecialDirectories.Temp & "\JBTemp3.jpg", System.Drawing.Imaging.ImageFormat.Bmp)
+                newBitmap.Save((My.Computer.FileSystem.SpecialDirectories.Temp & "\JBTemp3.jpg").Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
                 ' From here on the stream reads the saved grey copy, so LargeImage gets the faded
                 ' bytes, not the original file's.
                 fsLargePhoto = New FileStream(My.Computer.FileSystem.SpecialDirectories.Temp & "\JBTemp3.jpg", FileMode.Open, FileAccess.Read, FileShare.Read)
@@ -191,7 +191,7 @@ Partial Module modReports
                 End If
 
                 'Save the image to a .tmp file
-                imgReportWhiteLarge.Save(strTempLargeImageFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                imgReportWhiteLarge.Save(strTempLargeImageFile.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
                 'Set the binary reader
                 fsSmallPhoto = Nothing

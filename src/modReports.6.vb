@@ -72,7 +72,7 @@ Partial Module modReports
                 IO.File.Delete(strDefaultImageSpecRes)
             End If
             'save this image in Temp directory
-            imgReportWhiteLarge.Save(strDefaultImageSpecRes, Imaging.ImageFormat.Jpeg)
+            imgReportWhiteLarge.Save(strDefaultImageSpecRes.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
 
             Dim fsThumbnail As System.IO.FileStream = Nothing
             Dim brThumbnail As System.IO.BinaryReader = Nothing

@@ -240,7 +240,7 @@ Partial Module modReports
                     File.Delete(strDefaultAlbumArt)
                 End If
 
-                imgReportWhiteLarge.Save(strDefaultAlbumArt, System.Drawing.Imaging.ImageFormat.Jpeg)
+                imgReportWhiteLarge.Save(strDefaultAlbumArt.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
                 crCurrentReport = New crPurchasesByMerchantWithAlbumArt
                 fsAlbumArt = Nothing

@@ -96,7 +96,7 @@ Partial Module modReports
                 If System.IO.File.Exists(strTempFullFileName) = True Then
                     System.IO.File.Delete(strTempFullFileName)
                 End If
-                imgReportWhiteLarge.Save(strTempFullFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                imgReportWhiteLarge.Save(strTempFullFileName.Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
 
                 ' The album art variant is a separate report class. crPurchaseByYear is Object so
                 ' either class can be assigned and its members reached late-bound.

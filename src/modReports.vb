@@ -134,7 +134,7 @@ Partial Module modReports
 
                 ' Saving the placeholder to disk lets rows without a usable cover be read through
                 ' the same FileStream path as real covers.
-                imgReportWhiteLarge.Save(strTempCoverPath, ImageFormat.Jpeg)
+                imgReportWhiteLarge.Save(strTempCoverPath.Replace("\", IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
 
                 rptAlbumByArtist = New crAlbumByArtistWithAlbumArt
 
