@@ -318,6 +318,11 @@ Partial Public Class frmMain
         End Try
     End Sub
 
+    Private Sub tbrMusicPlayer_Layout(ByVal sender As Object, ByVal e As System.Windows.Forms.LayoutEventArgs) Handles tbrMusicPlayer.Layout
+        ' Mono leaves an AutoSize ToolStrip in a ToolStripPanel at its designed width, so the track labels went to the overflow.
+        tbrMusicPlayer.Size = tbrMusicPlayer.GetPreferredSize(Size.Empty)
+    End Sub
+
     Private Sub tbrMusicPlayerbtnVolume_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tbrMusicPlayerbtnVolume.DropDownItemClicked
         Try
             ChangeVolume(sender, e)

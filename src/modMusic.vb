@@ -89,7 +89,7 @@ Module modMusic
             ElseIf intTotalTracksMatched > 1 Then
                 SelectCDDrive(arrCdDrives)
                 If intSelectedCDDrive > -1 Then
-                    UpdateTrackTimesToThoseOnCd(rsTracksToGetTimeFor, strActiveCDDrive)
+                    UpdateTrackTimesToThoseOnCd(rsTracksToGetTimeFor, arrCdDrives(intSelectedCDDrive))
                     ImportTrackTimes = True
                 End If
             Else
