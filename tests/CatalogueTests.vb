@@ -46,8 +46,8 @@ Public Class CatalogueTests
     Public Sub EverySavedQueryOfANewCatalogueRuns()
         Assert.True(Open(Folder))
         Dim views = Rows("SELECT name FROM sqlite_master WHERE type = 'view'")
-        ' 77 are made; upgrade steps 1.3.0.0 and 1.4.4.0 delete three report queries, as written.
-        Assert.Equal(74, views.Rows.Count)
+        ' Upgrade steps 1.3.0.0 and 1.4.4.0 delete three report queries; the query rebuild adds them back.
+        Assert.Equal(77, views.Rows.Count)
         For Each r As DataRow In views.Rows
             Assert.Equal(1, SelectGenericSQL("SELECT * FROM [" & r(0) & "]").State)
         Next
