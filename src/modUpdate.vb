@@ -179,7 +179,7 @@ Module modUpdate
             If lblnDownloadSuccesful = True Then
                 frmProgressActual.moveToNextWorkListItem(0)
                 CreateDir(strUpdateDirectory & "\" & "ExtractedFiles")
-                Dim Type1 As Type = Type.GetTypeFromProgID("Shell.Application")
+                Dim Type1 As Type = GetType(Shell32.Shell)
                 Dim FilesDirectory As Object = Activator.CreateInstance(Type1)
                 Dim ShellZipFile As Shell32.Folder = FilesDirectory.NameSpace(strUpdateDirectory & "\QuataBexUpdate.zip")
                 Dim ShellTargetDirectory As Shell32.Folder = FilesDirectory.NameSpace(strUpdateDirectory & "\ExtractedFiles")
@@ -215,7 +215,7 @@ Module modUpdate
 
                 For Each Value As String In arrUpdateFiles
                     lstrResult = Value
-                    Dim FileNameSplit() As String = FilePath.Split("\")
+                    Dim FileNameSplit() As String = FilePath.Split("\"c, "/"c)
 
                     If FileNameSplit(UBound(FileNameSplit)).ToUpper = lstrResult.ToUpper Then
                         lblnFound = True
@@ -254,8 +254,8 @@ Module modUpdate
 
         Try
             Dim lproStartApplication As New ProcessStartInfo
-            lproStartApplication.FileName = "QuataBexUpdater.exe"
-            lproStartApplication.Arguments = SourceDirectory.Replace(" ", "%20") & " " & TargetDirectory.Replace(" ", "%20")
+            lproStartApplication.FileName = Path.Combine(strDefaultDir, "QuataBexUpdater.exe")
+            lproStartApplication.Arguments = SourceDirectory.Replace(" ", "%20").Replace("\", "/") & " " & TargetDirectory.Replace(" ", "%20").Replace("\", "/")
             Process.Start(lproStartApplication)
 
             Try
@@ -365,7 +365,7 @@ Module modUpdate
         Try
             CreateDir(strUpdateDirectory & "\" & "ExtractedFiles")
 
-            Dim Type1 As Type = Type.GetTypeFromProgID("Shell.Application")
+            Dim Type1 As Type = GetType(Shell32.Shell)
             Dim FilesDirectory As Object = Activator.CreateInstance(Type1)
             Dim ShellZipFile As Shell32.Folder = FilesDirectory.NameSpace(strUpdateFileFromDirectoy.ToString)
             Dim ShellTargetDirectory As Shell32.Folder = FilesDirectory.NameSpace(strUpdateDirectory & "\" & "ExtractedFiles")
