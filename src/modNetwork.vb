@@ -32,7 +32,7 @@ Module modNetwork
     ''' </summary>
     Public Function IsConnectedToInternet(ByVal DisplayErrorMessageBox As Boolean) As Boolean
         Dim lngFlags As Integer = 0
-        Dim connected As Boolean = InternetGetConnectedState(lngFlags, 0)
+        Dim connected As Boolean = NetworkInformation.NetworkInterface.GetIsNetworkAvailable()
         If connected Then
             Return True
         End If
