@@ -1873,7 +1873,7 @@ Public Class frmImportStatus
     ''' </summary>
     Private Sub rtbLyrics_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtbImported.LinkClicked, rtbNotImported.LinkClicked
         Try
-            System.Diagnostics.Process.Start(e.LinkText)
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
         Catch Exep As Exception
             ErrorProcess(Exep)
         End Try

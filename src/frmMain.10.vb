@@ -165,7 +165,7 @@ Partial Public Class frmMain
     Private Sub rtbArtist_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtbArtistNotes.LinkClicked, rtbArtistWebsite.LinkClicked
         Try
             ' Opens the link text with the shell's default handler for that link.
-            System.Diagnostics.Process.Start(e.LinkText)
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
         Catch ex As Exception
             ErrorProcess(ex)
         End Try

@@ -302,7 +302,7 @@ Partial Public Class frmMain
         Try
             ' The link text is passed to the shell, which opens it with the default handler.
             ' Failures go to ErrorProcess.
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
         Catch GeneralException As Exception
             ErrorProcess(GeneralException)
         End Try
@@ -310,7 +310,7 @@ Partial Public Class frmMain
 
     Private Sub rtbSongLyrics_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtbSongLyrics.LinkClicked
         Try
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
         Catch GeneralException As Exception
             ErrorProcess(GeneralException)
         End Try

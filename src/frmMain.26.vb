@@ -345,7 +345,7 @@ Partial Public Class frmMain
 
     Private Sub mnuHelpWebsite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpWEbsite.Click
         Try
-            System.Diagnostics.Process.Start("http://www.product.example/default.htm")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.product.example/default.htm")
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
@@ -353,7 +353,7 @@ Partial Public Class frmMain
 
     Private Sub mnuHelpPleaseDonate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpPleaseDonate.Click
         Try
-            System.Diagnostics.Process.Start("http://www.product.example/donate/default.htm")
+            System.Diagnostics.Process.Start("xdg-open", "http://www.product.example/donate/default.htm")
         Catch ex As Exception
             ErrorProcess(ex)
         End Try

@@ -279,7 +279,7 @@ Partial Public Class frmMain
 
     Private Sub rtbAlbumNotes_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtbAlbumNotes.LinkClicked
         Try
-            Diagnostics.Process.Start(e.LinkText)
+            Diagnostics.Process.Start("xdg-open", e.LinkText)
         Catch ex As Exception
             ErrorProcess(ex)
         End Try

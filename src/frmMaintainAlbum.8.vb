@@ -180,7 +180,7 @@ Partial Public Class frmMaintainAlbum
 
             ' The link text is handed to the shell, which opens it with the default handler. A
             ' failure is passed to ErrorProcess.
-            System.Diagnostics.Process.Start(e.LinkText)
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
 
         Catch exError As Exception
 

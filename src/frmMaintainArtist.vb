@@ -1259,7 +1259,7 @@ Done:
         Try
 
             ' Opens the link with the shell's default handler. A failure goes to ErrorProcess.
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
 
         Catch ex As Exception
 

@@ -1215,7 +1215,7 @@ Public Class frmMaintainDiscographyAlbum
     Private Sub rtbNotes_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtbNotes.LinkClicked
         Try
             ' Opens the link text with the shell's default handler for it.
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
         Catch ex As Exception
             ErrorProcess(ex)
         End Try

@@ -195,7 +195,7 @@ Public Class frmMaintainPictureDetails
     Private Sub rtbNotes_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtbNotes.LinkClicked
 
         Try
-            System.Diagnostics.Process.Start(e.LinkText)
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
         Catch ex As Exception
             ErrorProcess(ex)
         End Try

@@ -1942,7 +1942,7 @@ Public Class frmMaintainSong
         Try
 
             ' The link text is opened by the shell with its default handler.
-            System.Diagnostics.Process.Start(e.LinkText)
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
 
         Catch ex As Exception
 

@@ -668,7 +668,7 @@ Public Class frmMaintainSongLyrics
 
             ' The link text comes from the lyrics content and is opened with the shell's default
             ' handler.
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
 
         Catch ex As Exception
 
@@ -682,7 +682,7 @@ Public Class frmMaintainSongLyrics
 
         Try
 
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
 
         Catch ex As Exception
 

@@ -282,7 +282,7 @@ Partial Public Class frmMaintainTrack
         Try
             ' Process.Start hands the link text to the shell, which opens it with the default
             ' handler.
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
         Catch ex As Exception
             ErrorProcess(ex)
         End Try

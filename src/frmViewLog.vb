@@ -175,7 +175,7 @@ Public Class frmViewLog
 		'Launch a website
 
 		Try
-            System.Diagnostics.Process.Start(e.LinkText)
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
 
         Catch ex As Exception
             ErrorProcess(ex)

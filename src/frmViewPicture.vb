@@ -314,7 +314,7 @@ Public Class frmViewPicture
 
         Try
             ' The link text is passed to the shell, which opens it with its default handler.
-            Process.Start(e.LinkText)
+            Process.Start("xdg-open", e.LinkText)
 
         Catch exError As Exception
             ErrorProcess(exError)

@@ -48,7 +48,7 @@ Module modDonate
 
         Try
 
-            Dim donateSite As Process = Start("http://www.donate-site.example/donate/default.htm")
+            Dim donateSite As Process = Start("xdg-open", "http://www.donate-site.example/donate/default.htm")
 
         Catch ex As Exception
 
