@@ -202,7 +202,7 @@ Public Class frmAlbumSummary
             dgvAlbumData.ColumnHeadersVisible = False
             dgvAlbumData.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             dgvAlbumData.ColumnHeadersDefaultCellStyle.Font = fntNormalSize
-            dgvAlbumData.DefaultCellStyle = New DataGridViewCellStyle
+            dgvAlbumData.DefaultCellStyle = NewDefaultCellStyle(dgvAlbumData)
             dgvAlbumData.RowsDefaultCellStyle = New DataGridViewCellStyle
             dgvAlbumData.RowTemplate.Height = 17
             dgvAlbumData.AllowUserToResizeColumns = False

@@ -139,7 +139,7 @@ Partial Public Class frmMain
                 .ColumnHeadersVisible = False
                 .SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
                 .ColumnHeadersDefaultCellStyle.Font = fntNormalSize
-                .DefaultCellStyle = New DataGridViewCellStyle
+                .DefaultCellStyle = NewDefaultCellStyle(dgvTrackData)
                 .RowsDefaultCellStyle = New DataGridViewCellStyle
                 .RowTemplate.Height = 17
                 .AllowUserToResizeColumns = False

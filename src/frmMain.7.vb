@@ -45,7 +45,7 @@ Partial Public Class frmMain
             dgvAlbumData.ColumnHeadersDefaultCellStyle.Font = fntNormalSize
             ' Setting the styles to Nothing discards styling from an earlier format. The lines
             ' further down then work on fresh default styles.
-            dgvAlbumData.DefaultCellStyle = New DataGridViewCellStyle
+            dgvAlbumData.DefaultCellStyle = NewDefaultCellStyle(dgvAlbumData)
             dgvAlbumData.RowsDefaultCellStyle = New DataGridViewCellStyle
 
 
@@ -171,7 +171,7 @@ Partial Public Class frmMain
             dgvAlbumCheckboxData.ColumnHeadersVisible = False
             dgvAlbumCheckboxData.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             dgvAlbumCheckboxData.ColumnHeadersDefaultCellStyle.Font = fntNormalSize
-            dgvAlbumCheckboxData.DefaultCellStyle = New DataGridViewCellStyle
+            dgvAlbumCheckboxData.DefaultCellStyle = NewDefaultCellStyle(dgvAlbumCheckboxData)
             dgvAlbumCheckboxData.RowsDefaultCellStyle = New DataGridViewCellStyle
 
             dgvAlbumCheckboxData.RowTemplate.Height = 17

@@ -60,7 +60,7 @@ Module modDataGrid
             DataGrid.ShowCellToolTips = False
 
             ' Resets the grid-wide styles so colours from an earlier call do not carry over.
-            DataGrid.DefaultCellStyle = New DataGridViewCellStyle
+            DataGrid.DefaultCellStyle = NewDefaultCellStyle(DataGrid)
             DataGrid.RowsDefaultCellStyle = New DataGridViewCellStyle
 
             'Check to see if datagrid editable, if it is then allow data input.
@@ -1415,6 +1415,15 @@ Module modDataGrid
         End Try
 
         Return intTotalWidth
+    End Function
+
+    ''' <summary>
+    ''' The style .NET puts in DefaultCellStyle when it is set to Nothing (Mono keeps Nothing or an
+    ''' empty style, and cells then paint with no font): window colours and the grid's own font.
+    ''' </summary>
+    Friend Function NewDefaultCellStyle(ByVal DataGrid As DataGridView) As DataGridViewCellStyle
+        Return New DataGridViewCellStyle With {.BackColor = SystemColors.Window, .ForeColor = DataGrid.ForeColor, .SelectionBackColor = SystemColors.Highlight,
+            .SelectionForeColor = SystemColors.HighlightText, .Font = DataGrid.Font, .Alignment = DataGridViewContentAlignment.MiddleLeft, .WrapMode = DataGridViewTriState.False}
     End Function
 
 End Module
