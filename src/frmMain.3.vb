@@ -46,7 +46,9 @@ Partial Public Class frmMain
             BorderSize = (Me.Width - ClientSize.Width) / 2
 
             'hide form and show wait cursor
-            Me.Visible = False
+            ' Under Mono Load runs while the form is being mapped, and Me.Visible = True below would then
+            ' wait for a map that never comes; the form is not mapped yet, so it is not hidden here.
+            'Me.Visible = False
             Me.Cursor = Cursors.WaitCursor
 
             'set the form caption
