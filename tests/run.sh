@@ -5,7 +5,7 @@ cd "$(dirname "$0")"
 dotnet build QuataBex.Tests.vbproj -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 rm -f bin/result.xml
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" bin/Debug/net48/QuataBex.Tests.dll -noshadow -parallel none -xml bin/result.xml || true
+MONO_IOMAP=all timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" bin/Debug/net48/QuataBex.Tests.dll -noshadow -parallel none -xml bin/result.xml || true
 python3 - <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:
