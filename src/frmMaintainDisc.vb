@@ -277,7 +277,6 @@ Public Class frmMaintainDisc
             blnDataGridUpdate = True
             rsTemp.Filter = "FK_DiscID = " & DiscId
             rsTemp.Sort = "Sequence, MultiTrackSequence"
-            Console.Write(rsTemp.Fields("ArtistName").Value)
             GenericPopulateDatagrid(Datagrid, "dgvTracks", rsTemp, RowIndex, True, strArtists)
             ' The filter is cleared so later reads of rsTemp see the whole album again.
             rsTemp.Filter = FilterGroupEnum.adFilterNone

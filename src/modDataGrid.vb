@@ -60,7 +60,7 @@ Module modDataGrid
             DataGrid.ShowCellToolTips = False
 
             ' Resets the grid-wide styles so colours from an earlier call do not carry over.
-            DataGrid.DefaultCellStyle = New DataGridViewCellStyle
+            DataGrid.DefaultCellStyle = New DataGridViewCellStyle With {.Font = DataGrid.Font, .BackColor = SystemColors.Window, .ForeColor = SystemColors.ControlText, .SelectionBackColor = SystemColors.Highlight, .SelectionForeColor = SystemColors.HighlightText}
             DataGrid.RowsDefaultCellStyle = New DataGridViewCellStyle
 
             'Check to see if datagrid editable, if it is then allow data input.

@@ -586,7 +586,9 @@ Namespace ADODB
 
         ' VB's loose conversions, as ADO coerces values put into typed fields.
         Friend Shared Function Conv(v As Object, t As Type) As Object
-            If v Is Nothing OrElse IsDBNull(v) Then Return DBNull.Value
+            If IsDBNull(v) Then Return DBNull.Value
+            ' Nothing arrives as an Empty variant, which ADO turns into the type's empty value ("", 0, False).
+            If v Is Nothing Then Return If(t Is GetType(String), "", Activator.CreateInstance(t))
             If t Is GetType(Integer) Then Return CInt(v)
             If t Is GetType(Short) Then Return CShort(v)
             If t Is GetType(Double) Then Return CDbl(v)
