@@ -29,7 +29,8 @@ Module modLaunchForms
             ' the caller carries on.
             If frm.Created = False Then
 
-                frm.ShowDialog()
+                ' A form that closes itself in Load is disposed by Mono before its loop starts; .NET just returns.
+                Try : frm.ShowDialog() : Catch ex As ObjectDisposedException When frm.IsDisposed : End Try
                 frm.Dispose()
 
             End If
