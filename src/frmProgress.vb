@@ -532,6 +532,15 @@ Public Class frmProgress
 
 #Region "Form Delegate Helper Functions"
 
+    ' Mono records the window's thread only once Load has returned, and the jobs start in Load: a quick job (Discography)
+    ' found InvokeRequired False, drew from its own thread and hung. As in .NET, the answer is the thread that made the form.
+    Private ReadOnly uiThread As Threading.Thread = Threading.Thread.CurrentThread
+    Public Shadows ReadOnly Property InvokeRequired As Boolean
+        Get
+            Return Threading.Thread.CurrentThread IsNot uiThread
+        End Get
+    End Property
+
     Public Delegate Sub MoveToNextWorkListItemHandler(ByVal MaxProgressBarValue As Integer)
     Public Shadows Sub moveToNextWorkListItem(ByVal MaxProgressBarValue As Integer)
         ' Me.BeginInvoke queues the call on the UI thread without waiting, so a background job

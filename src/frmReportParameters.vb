@@ -381,6 +381,9 @@ Public Class frmReportParameters
                     ' their recordset by it, so it must match one of their Case labels.
                     dgv.AccessibleName = ControlContents
                     dgv.Height = 133
+                    ' .NET's cells follow the font the grid later inherits from the form (FormatForm); under Mono they keep the
+                    ' one GenericFormatDatagrid copies now, the default font, too tall for a 17px row, so Mono drew no text.
+                    dgv.Font = fntNormalSize
                     ' The form-level dgvImage ends up holding the last grid created.
                     dgvImage = dgv
                     ' The grid is populated before VirtualMode and the handlers below are set, so
