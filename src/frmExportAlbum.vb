@@ -702,7 +702,7 @@ Public Class frmExportAlbum
             dlgSaveFile.FileName = ""
 
             'parse the folder location from the filename
-            arrTemp = Split(clsReferenceData.ExportFileLocation, "\")
+            arrTemp = clsReferenceData.ExportFileLocation.Split("\"c, IO.Path.DirectorySeparatorChar)
             strFileName = arrTemp(UBound(arrTemp))
             strFilePath = Mid(clsReferenceData.ExportFileLocation, 1, Len(clsReferenceData.ExportFileLocation) - Len(strFileName))
 

@@ -405,6 +405,9 @@ Module modImportExportCatalogue
                                 blnNewRow = False
                                 liSequence += 1
                             End While
+                            ' A song with no composers is written self-closed and has no end tag.
+                            rdImport.MoveToElement()
+                            If fieldName = IMPORT_EXPORT_SONG And rdImport.IsEmptyElement Then SaveImportedSongAndSongComposer(frmProgressActual)
                         End If
                     ' These node kinds carry no catalogue data and are passed over.
                     Case Xml.XmlNodeType.Text

@@ -965,7 +965,7 @@ Module modLaunchForms
                 ' trailing backslash. Example: "C:\Music\Export\albums.xml" gives
                 ' "C:\Music\Export\" and "albums.xml". The folder is saved so the next dialog
                 ' starts there.
-                arrFilelocation = Split(objFileDialogue.FileName, "\")
+                arrFilelocation = objFileDialogue.FileName.Split("\"c, IO.Path.DirectorySeparatorChar)
                 strFilename = arrFilelocation(UBound(arrFilelocation))
                 clsReferenceData.CatalogueExportedAlbumsDirectory = Mid(objFileDialogue.FileName, 1, Len(objFileDialogue.FileName) - Len(strFilename))
                 MaintainReferenceData("Catalogue", "ExportedAlbums", "Directory", clsReferenceData.CatalogueExportedAlbumsDirectory)

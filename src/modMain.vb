@@ -2018,6 +2018,9 @@ Module modMain
         Dim strResult As String = ""
 
         Try
+            ' Mono opens no window from a worker thread (frmProgress's jobs), so the message is shown on the UI thread.
+            Dim frmUI As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.InvokeRequired)
+            If frmUI IsNot Nothing Then Return frmUI.Invoke(New Func(Of String, String, MsgBoxStyle, String)(AddressOf DisplayMessagebox), strCaption, strMessage, MessageBoxType)
 
             strResult = MsgBox(strMessage, MessageBoxType, strCaption)
 
