@@ -568,7 +568,7 @@ Public Class frmImportStatus
                 ' gives the pattern "*.mp3". The nth file goes to the nth track in disc and
                 ' sequence order.
                 If dirInfoImport.GetFiles("*" & strMusicFormat).Length = .RecordCount Then
-                    arrfileinfoMusicFiles = dirInfoImport.GetFiles("*" & strMusicFormat)
+                    arrfileinfoMusicFiles = dirInfoImport.GetFiles("*" & strMusicFormat).OrderBy(Function(f) f.Name, StringComparer.OrdinalIgnoreCase).ToArray()
 
                     While Not (.EOF Or blnCancelled)
 
@@ -624,7 +624,7 @@ Public Class frmImportStatus
                                     ' is then empty and UBound - 1 is the source folder's own
                                     ' name. "D:\Rips\Album1\" gives "Album1", and the copy goes to
                                     ' MusicDirectory & "Album1\".
-                                    arrstrDirectoryToImport = Split(strDirectoryToImport, "\")
+                                    arrstrDirectoryToImport = strDirectoryToImport.Split("\"c, IO.Path.DirectorySeparatorChar)
                                     strNewDirectoryToImport = clsReferenceData.MusicDirectory & arrstrDirectoryToImport(UBound(arrstrDirectoryToImport) - 1) & "\"
 
                                     If CreateDir(strNewDirectoryToImport) Then
@@ -751,7 +751,7 @@ Public Class frmImportStatus
                 Me.pbrImportProgress.Maximum = rsTrack.RecordCount
 
                 If dirInfoImport.GetFiles("*" & strMusicFormat).Length = .RecordCount Then
-                    arrfileinfoMusicFiles = dirInfoImport.GetFiles("*" & strMusicFormat)
+                    arrfileinfoMusicFiles = dirInfoImport.GetFiles("*" & strMusicFormat).OrderBy(Function(f) f.Name, StringComparer.OrdinalIgnoreCase).ToArray()
 
                     While Not (.EOF Or blnCancelled)
 
@@ -798,7 +798,7 @@ Public Class frmImportStatus
                                 End If
 
                                 If blnCreatedMusicDir Then
-                                    arrstrDirectoryToImport = Split(strDirectoryToImport, "\")
+                                    arrstrDirectoryToImport = strDirectoryToImport.Split("\"c, IO.Path.DirectorySeparatorChar)
                                     strNewDirectoryToImport = clsReferenceData.MusicDirectory & arrstrDirectoryToImport(UBound(arrstrDirectoryToImport) - 1) & "\"
 
                                     If CreateDir(strNewDirectoryToImport) Then
@@ -993,7 +993,7 @@ Public Class frmImportStatus
 
                             'only add the music for non multi-disc, non multi-track songs
                             If dirinfoArtistFolder.GetFiles("*" & strMusicFormat).Length = rsTrack.RecordCount Then
-                                arrfileinfoMusicFiles = dirinfoArtistFolder.GetFiles("*" & strMusicFormat)
+                                arrfileinfoMusicFiles = dirinfoArtistFolder.GetFiles("*" & strMusicFormat).OrderBy(Function(f) f.Name, StringComparer.OrdinalIgnoreCase).ToArray()
                                 ' intFileCounter indexes the file array for this folder. It must
                                 ' restart at 0 here because the display loops below reuse it.
                                 intFileCounter = 0
@@ -1257,7 +1257,7 @@ Public Class frmImportStatus
 
                             'only add the music for non multi-disc, non multi-track songs
                             If dirinfoArtistFolder.GetFiles("*" & strMusicFormat).Length = rsTrack.RecordCount Then
-                                arrfileinfoMusicFiles = dirinfoArtistFolder.GetFiles("*" & strMusicFormat)
+                                arrfileinfoMusicFiles = dirinfoArtistFolder.GetFiles("*" & strMusicFormat).OrderBy(Function(f) f.Name, StringComparer.OrdinalIgnoreCase).ToArray()
                                 intFileCounter = 0
 
                                 'add the music file to a dir
@@ -1472,7 +1472,7 @@ Public Class frmImportStatus
                     blnArtistAlreadyChosen = False
 
                     Dim f As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(strImageFile)
-                    Dim arrFilePath() As String = Split(strImageFile, "\")
+                    Dim arrFilePath() As String = strImageFile.Split("\"c, IO.Path.DirectorySeparatorChar)
                     ' This is the file name without its folder.
                     Dim fileImportName As Object = arrFilePath(UBound(arrFilePath))
                     ' This is the extension length without the dot, so ".jpg" gives 3. The width
