@@ -2018,8 +2018,9 @@ Module modMain
         Dim strResult As String = ""
 
         Try
-            ' Under Mono a window made off the UI thread (a report's worker) waits forever for the X11 lock: the box is shown on the UI thread.
-            If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).InvokeRequired Then Return Application.OpenForms(0).Invoke(New Func(Of String)(Function() DisplayMessagebox(strCaption, strMessage, MessageBoxType)))
+            ' Mono opens no window from a worker thread (frmProgress's jobs), so the message is shown on the UI thread.
+            Dim frmUI As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.InvokeRequired)
+            If frmUI IsNot Nothing Then Return frmUI.Invoke(New Func(Of String, String, MsgBoxStyle, String)(AddressOf DisplayMessagebox), strCaption, strMessage, MessageBoxType)
 
             strResult = MsgBox(strMessage, MessageBoxType, strCaption)
 
