@@ -1371,7 +1371,7 @@ Partial Class frmMain
         'sptMain
         '
         Me.sptMain.BackColor = System.Drawing.SystemColors.Control
-        Me.sptMain.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.sptMain.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.sptMain.Dock = System.Windows.Forms.DockStyle.Fill
         Me.sptMain.Location = New System.Drawing.Point(0, 0)
         Me.sptMain.Name = "sptMain"
@@ -1821,7 +1821,7 @@ Partial Class frmMain
         'sptArtist
         '
         Me.sptArtist.BackColor = System.Drawing.SystemColors.ButtonFace
-        Me.sptArtist.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.sptArtist.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.sptArtist.Dock = System.Windows.Forms.DockStyle.Fill
         Me.sptArtist.Location = New System.Drawing.Point(0, 0)
         Me.sptArtist.Name = "sptArtist"
@@ -2020,7 +2020,7 @@ Partial Class frmMain
         '
         'pnlPictures
         '
-        Me.pnlPictures.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.pnlPictures.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.pnlPictures.Controls.Add(Me.pctMain)
         Me.pnlPictures.Controls.Add(Me.pctLogo)
         Me.pnlPictures.Dock = System.Windows.Forms.DockStyle.Fill
@@ -2055,7 +2055,7 @@ Partial Class frmMain
         '
         'sptAlbum
         '
-        Me.sptAlbum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.sptAlbum.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.sptAlbum.Dock = System.Windows.Forms.DockStyle.Fill
         Me.sptAlbum.Location = New System.Drawing.Point(0, 0)
         Me.sptAlbum.Name = "sptAlbum"
@@ -2210,7 +2210,7 @@ Partial Class frmMain
         '
         'pnlWishlist
         '
-        Me.pnlWishlist.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.pnlWishlist.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.pnlWishlist.Controls.Add(Me.dgvWishlist)
         Me.pnlWishlist.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlWishlist.Location = New System.Drawing.Point(0, 0)
@@ -2231,7 +2231,7 @@ Partial Class frmMain
         'sptTrack
         '
         Me.sptTrack.BackColor = System.Drawing.SystemColors.ButtonFace
-        Me.sptTrack.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.sptTrack.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.sptTrack.Dock = System.Windows.Forms.DockStyle.Fill
         Me.sptTrack.Location = New System.Drawing.Point(0, 0)
         Me.sptTrack.Name = "sptTrack"
