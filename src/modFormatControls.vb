@@ -195,10 +195,22 @@ Module modFormatControls
                 ' Each strip gets its own renderer instance, and only while the colour scheme is
                 ' on.
                 mnu.Renderer = New JBToolstripRenderer.JBToolstripRenderer
+                SetDropDownRenderer(mnu.Items, mnu.Renderer)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' .NET draws a menu's drop-downs with the strip's renderer of the moment; Mono copies it into a
+    ''' drop-down only when the drop-down is made (here in InitializeComponent, before the scheme).
+    ''' </summary>
+    Private Sub SetDropDownRenderer(items As ToolStripItemCollection, renderer As ToolStripRenderer)
+        For Each itm In items.OfType(Of ToolStripDropDownItem)().Where(Function(i) i.HasDropDownItems)
+            itm.DropDown.Renderer = renderer
+            SetDropDownRenderer(itm.DropDownItems, renderer)
+        Next
     End Sub
 
     Private Sub FormatPanel(pnl As Panel)
@@ -390,6 +402,7 @@ Module modFormatControls
             If clsReferenceData.UseColourScheme Then
                 cms.RenderMode = ToolStripRenderMode.ManagerRenderMode
                 cms.Renderer = New JBToolstripRenderer.JBToolstripRenderer
+                SetDropDownRenderer(cms.Items, cms.Renderer)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
