@@ -61,7 +61,10 @@ Public Class NetworkTests
     <Fact>
     Public Sub TheUpdateFileIsDownloaded()
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "QuataBexNetwork" & Guid.NewGuid.ToString("N"))
-        Assert.True(modNetwork.downloadFile("http://updates.example/ProgramData/Updates/QuataBexUpdate.bin", strDir, "QuataBexUpdate.zip", "Downloading Update...", New frmProgress))
+        Dim frm As New frmProgress
+        Dim handle As IntPtr = frm.Handle
+        ' On a worker thread, as frmProgress runs it: a test thread that made forms holds a forms context Mono's request waits on.
+        Assert.True(Threading.Tasks.Task.Run(Function() modNetwork.downloadFile("http://updates.example/ProgramData/Updates/QuataBexUpdate.bin", strDir, "QuataBexUpdate.zip", "Downloading Update...", frm)).Result)
         Using zip As ZipArchive = ZipFile.OpenRead(Path.Combine(strDir, "QuataBexUpdate.zip"))
             Assert.Contains(zip.Entries, Function(e) e.Name = "UpdateNotes.txt")
         End Using
