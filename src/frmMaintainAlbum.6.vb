@@ -162,7 +162,7 @@ Partial Public Class frmMaintainAlbum
 
                 ' The last "\" segment is the file name and Mid keeps everything before it, e.g.
                 ' "C:\Art\Cover.jpg" gives "Cover.jpg" and "C:\Art\".
-                strSplit = Split(dlgOpenPicture.FileName, "\")
+                strSplit = Split(dlgOpenPicture.FileName, IO.Path.DirectorySeparatorChar)
 
                 strFilename = strSplit(UBound(strSplit))
 
@@ -265,7 +265,7 @@ Partial Public Class frmMaintainAlbum
 
             If dlgOpenPicture.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                strSplit = Split(dlgOpenPicture.FileName, "\")
+                strSplit = Split(dlgOpenPicture.FileName, IO.Path.DirectorySeparatorChar)
 
                 strFilename = strSplit(UBound(strSplit))
 

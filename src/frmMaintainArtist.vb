@@ -838,7 +838,7 @@ Done:
                 ' The last backslash-separated part is the file name, and the directory keeps its
                 ' trailing backslash. So "C:\Pics\Abba\front.jpg" gives "C:\Pics\Abba\" and
                 ' "front.jpg".
-                arrFilename = Split(dlgOpenPicture.FileName, "\")
+                arrFilename = Split(dlgOpenPicture.FileName, IO.Path.DirectorySeparatorChar)
                 strFilename = arrFilename(UBound(arrFilename))
 
                 'with picture file selected, create and save picture with record

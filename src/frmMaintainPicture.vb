@@ -329,7 +329,7 @@ Public Class frmMaintainPicture
 
             SetInitialDialogDirectory()
             If dlgOpenPicture.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                strFolderList = Split(dlgOpenPicture.FileName, "\")
+                strFolderList = Split(dlgOpenPicture.FileName, IO.Path.DirectorySeparatorChar)
                 strtext = strFolderList(UBound(strFolderList))
                 ' The directory keeps its trailing backslash: "C:\Pics\a.jpg" gives "C:\Pics\" and
                 ' "a.jpg".
@@ -941,7 +941,7 @@ Public Class frmMaintainPicture
 
             SetInitialDialogDirectory()
             If dlgOpenPicture.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                strFolderList = Split(dlgOpenPicture.FileName, "\")
+                strFolderList = Split(dlgOpenPicture.FileName, IO.Path.DirectorySeparatorChar)
                 strtext = strFolderList(UBound(strFolderList))
                 strPictureDirectory = Mid(dlgOpenPicture.FileName, 1, Len(dlgOpenPicture.FileName) - Len(strtext))
                 strPictureFileName = strtext
@@ -989,7 +989,7 @@ Public Class frmMaintainPicture
 
             SetInitialDialogDirectory()
             If dlgOpenPicture.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                strFolderList = Split(dlgOpenPicture.FileName, "\")
+                strFolderList = Split(dlgOpenPicture.FileName, IO.Path.DirectorySeparatorChar)
                 strtext = strFolderList(UBound(strFolderList))
                 strPictureDirectory = Mid(dlgOpenPicture.FileName, 1, Len(dlgOpenPicture.FileName) - Len(strtext))
                 strPictureFileName = strtext
