@@ -33,6 +33,7 @@ Public Class MaintainTests
         clsSelectedArtist.Sortname = EvaluateArtistNameText(name, 1)
         clsSelectedArtist.FK_TypeID = 1
         Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
         rsArtist.Filter = "Name = '" & name & "'"
         NewArtist = rsArtist.Fields("ID").Value
         rsArtist.Filter = 0
@@ -83,6 +84,7 @@ Public Class MaintainTests
         PopulateArtistClass(clsSelectedArtist, id)
         clsSelectedArtist.Name = "The Kinks UK"
         Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        strMaintainArtistMode = ""
         Assert.Equal(1, Count("SELECT * FROM Artist WHERE Name = 'The Kinks UK'"))
     End Sub
 
