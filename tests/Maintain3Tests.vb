@@ -32,6 +32,7 @@ Public Class Maintain3Tests
         clsSelectedArtist.Sortname = EvaluateArtistNameText(name, typeID)
         clsSelectedArtist.FK_TypeID = typeID
         Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
         Return Value("SELECT ID FROM Artist WHERE Name = '" & name & "'")
     End Function
 
@@ -129,6 +130,7 @@ Public Class Maintain3Tests
         clsSelectedArtist.Name = "Richard Starkey"
         clsSelectedArtist.Sortname = EvaluateArtistNameText(clsSelectedArtist.Name, 2)
         Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        strMaintainArtistMode = ""
         Assert.Equal("Starkey, Richard", Value("SELECT SortName FROM Artist WHERE ID = " & id))
         Assert.True(DeleteData(id, "Starkey, Richard", "Artist"))
         Assert.Equal(0, SelectGenericSQL("SELECT * FROM Artist WHERE ID = " & id).RecordCount)

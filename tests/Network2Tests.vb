@@ -33,6 +33,7 @@ Public Class Network2Tests
         clsSelectedArtist.Sortname = artist
         clsSelectedArtist.FK_TypeID = 1
         Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
         rsArtist.Filter = "Name = '" & artist & "'"
         Dim intArtist As Integer = rsArtist.Fields("ID").Value
         rsArtist.Filter = 0
