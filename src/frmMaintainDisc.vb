@@ -315,7 +315,7 @@ Public Class frmMaintainDisc
                 ' The text after the last "\" is the file name; the rest, with its trailing
                 ' backslash, is the directory. Example: "D:\Pictures\front.jpg" gives
                 ' "D:\Pictures\" and "front.jpg".
-                strArray = Split(dlgOpenPicture.FileName, "\", -1)
+                strArray = dlgOpenPicture.FileName.Split("\"c, IO.Path.DirectorySeparatorChar)
                 strFilename = strArray(UBound(strArray))
                 ' Only the in-memory entries change; btnSave_Click writes them to the disc
                 ' record.

@@ -258,7 +258,7 @@ Module modMusic
 
                 ' "C:\Music\A\01.mp3" gives file "01.mp3" and directory "C:\Music\A\", which keeps
                 ' the trailing backslash.
-                strArray = Split(dlgOpen.FileName, "\")
+                strArray = dlgOpen.FileName.Split("\"c, IO.Path.DirectorySeparatorChar)
                 strFile = strArray(UBound(strArray))
 
                 'Maintain Track Music Record (clear existing media marked with this filename)
