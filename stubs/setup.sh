@@ -4,7 +4,7 @@
 set -eu
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb exim4-daemon-light xdg-utils python3 openssl; do
+for p in mono-complete xvfb exim4-daemon-light xdg-utils python3 openssl sox lame ffmpeg; do
     dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
