@@ -376,6 +376,8 @@ Exit_MaintainTrackRecord:
             rsTrack.Filter = "ID = " & ID
             rsTrack.Fields("MediaDirectory").Value = Directory
             rsTrack.Fields("MediaFileName").Value = Filename
+            SelectedTrack.MediaDirectory = Directory
+            SelectedTrack.MediaFilename = Filename
             rsTrack.Update()
             rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
             ' The minor flag is raised only after the save succeeds. If the save fails, the Catch
