@@ -1859,6 +1859,7 @@ Partial Class frmMain
         '
         'rtbArtistWebsite
         '
+        Me.rtbArtistWebsite.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.rtbArtistWebsite.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.rtbArtistWebsite.Location = New System.Drawing.Point(24, 19)
         Me.rtbArtistWebsite.Name = "rtbArtistWebsite"
@@ -1881,6 +1882,7 @@ Partial Class frmMain
         'txtCountry
         '
         Me.txtCountry.AccessibleDescription = "ReadOnly"
+        Me.txtCountry.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtCountry.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCountry.Location = New System.Drawing.Point(5, 26)
         Me.txtCountry.Name = "txtCountry"
@@ -1892,6 +1894,7 @@ Partial Class frmMain
         'txtArtistName
         '
         Me.txtArtistName.AccessibleDescription = "ReadOnly"
+        Me.txtArtistName.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtArtistName.Dock = System.Windows.Forms.DockStyle.Top
         Me.txtArtistName.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtArtistName.Location = New System.Drawing.Point(0, 0)
@@ -1916,6 +1919,7 @@ Partial Class frmMain
         '
         'rtbArtistNotes
         '
+        Me.rtbArtistNotes.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.rtbArtistNotes.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.rtbArtistNotes.Location = New System.Drawing.Point(24, 19)
         Me.rtbArtistNotes.Name = "rtbArtistNotes"
@@ -2165,6 +2169,7 @@ Partial Class frmMain
         'txtAlbumName
         '
         Me.txtAlbumName.AccessibleDescription = "ReadOnly"
+        Me.txtAlbumName.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtAlbumName.Dock = System.Windows.Forms.DockStyle.Top
         Me.txtAlbumName.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAlbumName.Location = New System.Drawing.Point(0, 0)
@@ -2189,6 +2194,7 @@ Partial Class frmMain
         '
         'rtbAlbumNotes
         '
+        Me.rtbAlbumNotes.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.rtbAlbumNotes.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.rtbAlbumNotes.Location = New System.Drawing.Point(21, 15)
         Me.rtbAlbumNotes.Name = "rtbAlbumNotes"
@@ -2314,6 +2320,7 @@ Partial Class frmMain
         '
         'rtbTrackNotes
         '
+        Me.rtbTrackNotes.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.rtbTrackNotes.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.rtbTrackNotes.Location = New System.Drawing.Point(13, 15)
         Me.rtbTrackNotes.Name = "rtbTrackNotes"
@@ -2337,6 +2344,7 @@ Partial Class frmMain
         '
         'rtbSongLyrics
         '
+        Me.rtbSongLyrics.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.rtbSongLyrics.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.rtbSongLyrics.Location = New System.Drawing.Point(22, 19)
         Me.rtbSongLyrics.Name = "rtbSongLyrics"
@@ -2349,6 +2357,7 @@ Partial Class frmMain
         '
         'rtbTemp
         '
+        Me.rtbTemp.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.rtbTemp.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.rtbTemp.Location = New System.Drawing.Point(648, 327)
         Me.rtbTemp.Name = "rtbTemp"
@@ -2363,6 +2372,7 @@ Partial Class frmMain
         'txtTrackComposers
         '
         Me.txtTrackComposers.AccessibleDescription = "ReadOnly"
+        Me.txtTrackComposers.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtTrackComposers.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtTrackComposers.Location = New System.Drawing.Point(8, 38)
         Me.txtTrackComposers.Name = "txtTrackComposers"
@@ -2374,6 +2384,7 @@ Partial Class frmMain
         'txtTrackName
         '
         Me.txtTrackName.AccessibleDescription = "ReadOnly"
+        Me.txtTrackName.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.txtTrackName.Cursor = System.Windows.Forms.Cursors.IBeam
         Me.txtTrackName.Dock = System.Windows.Forms.DockStyle.Top
         Me.txtTrackName.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
