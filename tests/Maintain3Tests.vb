@@ -5,11 +5,7 @@ Public Class Maintain3Tests
     Private Shared ReadOnly Made As Boolean = Create()
 
     Private Shared Function Create() As Boolean
-        CloseAllRecordSet()
-        CloseDatabase()
-        strDataBaseDirectory = Path.Combine(Path.GetTempPath(), "QuataBexMaintain3" & Guid.NewGuid.ToString("N")) & "/"
-        strDatabaseName = "Test.mdb"
-        Create = modMain.Main(True, True)
+        Create = NewCatalogue("QuataBexMaintain3")
         strSelectGenericMode = "Add"
         MaintainArtistTypeRecord(0, "Band", True, 1)
         MaintainArtistTypeRecord(0, "Person", False, 2)

@@ -2,15 +2,8 @@
 ' on a catalogue the program's create path makes in a temp folder.
 Public Class MaintainTests
 
-    Private Shared ReadOnly Made As Boolean = Create()
+    Private Shared ReadOnly Made As Boolean = NewCatalogue("QuataBexMaintain")
 
-    Private Shared Function Create() As Boolean
-        CloseAllRecordSet()
-        CloseDatabase()
-        strDataBaseDirectory = Path.Combine(Path.GetTempPath(), "QuataBexMaintain" & Guid.NewGuid.ToString("N")) & "/"
-        strDatabaseName = "Test.mdb"
-        Return modMain.Main(True, True)
-    End Function
 
     Public Sub New()
         Assert.True(Made)

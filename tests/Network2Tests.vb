@@ -4,16 +4,9 @@ Imports System.Globalization
 
 Public Class Network2Tests
 
-    Private Shared ReadOnly Made As Boolean = Create()
+    Private Shared ReadOnly Made As Boolean = NewCatalogue("QuataBexNetwork2")
     Private Shared ReadOnly LyricsFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Lyrics")
 
-    Private Shared Function Create() As Boolean
-        CloseAllRecordSet()
-        CloseDatabase()
-        strDataBaseDirectory = Path.Combine(Path.GetTempPath(), "QuataBexNetwork2" & Guid.NewGuid.ToString("N")) & "/"
-        strDatabaseName = "Test.mdb"
-        Return modMain.Main(True, True)
-    End Function
 
     Public Sub New()
         Assert.True(Made)

@@ -46,15 +46,6 @@ Public Class PlaybackCatalogue
         End Using
     End Sub
 
-    Private Shared Function Add(rs As ADODB.Recordset, ParamArray pairs() As Object) As Integer
-        rs.Filter = ADODB.FilterGroupEnum.adFilterNone
-        rs.AddNew()
-        For i = 0 To pairs.Length - 1 Step 2
-            rs.Fields(pairs(i)).Value = pairs(i + 1)
-        Next
-        rs.Update()
-        Return If(pairs(0).StartsWith("FK_"), 0, CInt(rs.Fields("ID").Value))
-    End Function
 End Class
 
 Public Class PlaybackTests

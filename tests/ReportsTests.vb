@@ -59,15 +59,6 @@ Public Class ReportsCatalogue
         Return id
     End Function
 
-    Private Shared Function Add(rs As ADODB.Recordset, ParamArray pairs() As Object) As Integer
-        rs.Filter = ADODB.FilterGroupEnum.adFilterNone
-        rs.AddNew()
-        For i = 0 To pairs.Length - 1 Step 2
-            rs.Fields(pairs(i)).Value = pairs(i + 1)
-        Next
-        rs.Update()
-        Return If(pairs(0).StartsWith("FK_"), 0, CInt(rs.Fields("ID").Value))
-    End Function
 End Class
 
 ''' <summary>Issue 7: each report as the Reports menu runs it below frmReportParameters: ProduceXxx opens frmProgress,
