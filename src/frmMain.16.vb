@@ -216,7 +216,7 @@ Partial Public Class frmMain
             ' The help file is looked up relative to strDefaultDir.
             strHelpFile = strDefaultDir + "\Help\TORVIRIA Music Catalogue User Manual.pdf"
             If System.IO.File.Exists(strHelpFile) Then
-                Process.Start(strHelpFile)
+                Process.Start("xdg-open", """" & strHelpFile.Replace("\"c, IO.Path.DirectorySeparatorChar) & """")
             Else
                 DisplayMessagebox("TORVIRIA Music Catalogue Help", "Cannot find the help file.", MsgBoxStyle.Critical)
             End If

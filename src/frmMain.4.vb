@@ -300,6 +300,9 @@ Partial Public Class frmMain
 		Try
 			' The filter box takes whatever width the three buttons and a 7 margin leave. The
 			' progress bar shares the row with the loading label and the alpha-status button.
+			' Under Mono the strip lays the box out at its preferred width, which is 0 for an empty box without a
+			' border, so the box is given the same width as its least first.
+			tbrTreeviewtxtFilter.TextBox.MinimumSize = New Size(tbrTreeview.Width - tbrTreeviewbtnChangeFilterAlphaStatus.Width - tbrTreeviewbtnGo.Width - tbrTreeviewbtnShowAll.Width - 7, 0)
 			tbrTreeviewtxtFilter.Width = tbrTreeview.Width - tbrTreeviewbtnChangeFilterAlphaStatus.Width - tbrTreeviewbtnGo.Width - tbrTreeviewbtnShowAll.Width - 7
 			tbrTreeviewProgressBar.Width = tbrTreeview.Width - tbrTreeviewLblLoading.Width - tbrTreeviewbtnChangeFilterAlphaStatus.Width - 7
 

@@ -236,7 +236,7 @@ Module modFormatControls
         Try
             pct.BorderStyle = BorderStyle.None
             ' This Tag sets the control background even when the colour scheme is off.
-            If pct.Tag = "clrControlBack" Then
+            If TypeOf pct.Tag Is String AndAlso pct.Tag = "clrControlBack" Then
                 pct.BackColor = clrControlBack
             Else
                 If clsReferenceData.UseColourScheme = True Then pct.BackColor = clrFormBackground

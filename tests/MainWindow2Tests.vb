@@ -126,6 +126,16 @@ Public Class MainWindow2Tests
     End Sub
 
     <Fact>
+    Public Sub ColourSchemeAppliesAfterAThumbnailView()
+        ' The album tiles keep their album ID in the Tag that FormatPictureBox reads too.
+        Main.tvwMain.SelectedNode = Main.tvwMain.Nodes(0)
+        Main.PopulateTreeview(False, False, False)
+        Main.mnuViewMediumThumbnails.PerformClick()
+        Main.mnuViewDetails.PerformClick()
+        Assert.Null(FromDialog(Of frmError)(Sub() Main.ReloadColourScheme(), Function(f) strErrorDetails))
+    End Sub
+
+    <Fact>
     Public Sub ColourSchemeMenuListsTheSchemesToMaintain()
         Dim names = FromDialog(Of frmSelectGenericSingleColumn)(Sub() Main.mnuToolsColourScheme.PerformClick(),
             Function(f) String.Join(",", f.dgvSelectionGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Name").Value)))
