@@ -173,8 +173,8 @@ Partial Module modReports
             '******************************************************************************************************************************
 
             ''=====used to create xsd kept here for tuture use with no report format 11/21/2008
-            ' The root of the system drive, as MONO_IOMAP once mapped "c:\": Mono took the path as a relative folder "c:" and the report failed.
-            dtGetData.WriteXmlSchema("c:\dtAlbumWithLookUpData.xsd".Replace("c:\", IO.Path.GetPathRoot(IO.Path.GetTempPath())))
+            ' In the temporary folder, as the other reports' temporary files: Mono took "c:\" as a relative folder "c:", and an ordinary user can't write "/".
+            dtGetData.WriteXmlSchema("c:\dtAlbumWithLookUpData.xsd".Replace("c:\", IO.Path.GetTempPath()))
 
             crPurchaseByYear.SetDataSource(dtGetData)
 
