@@ -1,5 +1,6 @@
 ' Stand-in for SAP Crystal Reports for .NET (CrystalDecisions.*): a report keeps the table given to SetDataSource and
-' its named sections and report objects; the viewer control shows the report title and its rows in a grid.
+' its named sections and report objects; the viewer control shows the report title and its rows in a grid, a column X
+' headed by the report's text object txtX where one is set.
 Namespace CrystalDecisions.Shared
     Public Enum ReportObjectKind
         FieldObject
@@ -120,6 +121,20 @@ Namespace CrystalDecisions.Windows.Forms
             Controls.Add(lblTitle)
             AddHandler dgvRows.CellFormatting, AddressOf FormatPicture
             AddHandler dgvRows.DataBindingComplete, AddressOf SizeColumns
+            AddHandler dgvRows.DataBindingComplete, AddressOf HeadColumns
+        End Sub
+
+        ' A column X is headed by the text of the report's text object txtX where one is set, and hidden where that is suppressed.
+        Private Sub HeadColumns(sender As Object, e As DataGridViewBindingCompleteEventArgs)
+            Dim rpt = TryCast(objReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+            If rpt Is Nothing Then Return
+            Dim texts = rpt.GetType.GetProperties.Where(Function(p) p.PropertyType Is GetType(CrystalDecisions.CrystalReports.Engine.Section)).
+                SelectMany(Function(p) DirectCast(p.GetValue(rpt), CrystalDecisions.CrystalReports.Engine.Section).ReportObjects.OfType(Of CrystalDecisions.CrystalReports.Engine.TextObject))
+            For Each col As DataGridViewColumn In dgvRows.Columns
+                Dim txt = texts.FirstOrDefault(Function(t) t.Name = "txt" & col.Name)
+                If txt?.Text <> "" Then col.HeaderText = txt.Text
+                If txt IsNot Nothing Then col.Visible = Not txt.ObjectFormat.EnableSuppress
+            Next
         End Sub
 
         Private Sub SizeColumns(sender As Object, e As DataGridViewBindingCompleteEventArgs)

@@ -67,6 +67,7 @@ Public Class ReportsTests
     Implements IClassFixture(Of ReportsCatalogue)
     Private ReadOnly C As ReportsCatalogue
     Private Message As String
+    Private Headings As String()
 
     Public Sub New(catalogue As ReportsCatalogue)
         C = catalogue
@@ -86,6 +87,7 @@ Public Class ReportsTests
         Dim viewer = Application.OpenForms.OfType(Of frmReportViewer).FirstOrDefault
         If viewer Is Nothing Then Return Nothing
         Run = viewer.crViewer.ReportSource
+        Headings = viewer.crViewer.Controls.OfType(Of DataGridView).Single.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray
         viewer.Close()
     End Function
 
@@ -181,6 +183,8 @@ Public Class ReportsTests
         Dim rpt = Run("Merchant Media Summary", Sub() ProduceMerchantMediaSummaryReport({-2}))
         Assert.Equal({"Amazon", "HMV", "No Merchant"}, Col(rpt, "Merchant"))
         Assert.Equal({"1", "1", "1"}, Col(rpt, "Total"))
+        ' The viewer heads the media type columns with the report's text objects and hides the unused ones.
+        Assert.Contains("CD", Headings) : Assert.Contains("Vinyl", Headings) : Assert.DoesNotContain("MediaType3", Headings)
     End Sub
 
     <Fact>
