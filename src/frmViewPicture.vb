@@ -275,6 +275,8 @@ Public Class frmViewPicture
 
             ' Load current picture
             modPicture.LoadPicture(rsViewPicture.Fields("PictureDirectory").Value, rsViewPicture.Fields("PictureFileName").Value, Me.pctViewPicture, rsViewPicture.Fields("SourceType").Value, CStr(False), True, True, False)
+            ' Under Mono a 24-bit picture (a JPEG) that fills the box is not painted; a 32-bit copy of it is.
+            If pctViewPicture.Image IsNot Nothing Then pctViewPicture.Image = New Bitmap(pctViewPicture.Image)
 
             ' Disable Next button if last image. Disable Prev if 1st image.
             EnablePrevNextButtons()
