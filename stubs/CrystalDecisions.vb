@@ -120,8 +120,8 @@ Namespace CrystalDecisions.Windows.Forms
             Controls.Add(dgvRows)
             Controls.Add(lblTitle)
             AddHandler dgvRows.CellFormatting, AddressOf FormatPicture
-            AddHandler dgvRows.DataBindingComplete, AddressOf SizeColumns
             AddHandler dgvRows.DataBindingComplete, AddressOf HeadColumns
+            AddHandler dgvRows.DataBindingComplete, AddressOf SizeColumns
         End Sub
 
         ' A column X is headed by the text of the report's text object txtX where one is set, and hidden where that is suppressed.

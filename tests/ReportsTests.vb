@@ -201,7 +201,7 @@ Public Class ReportsTests
         Dim rpt = Run("Purchases by Year", Sub() ProducePurchasesByYearReport({"2007"}))
         Assert.Equal("", Message)
         ' Its schema file goes to the temporary folder, not to "/", which an ordinary user can't write.
-        Assert.False(File.Exists("/dtAlbumWithLookUpData.xsd") AndAlso File.GetLastWriteTime("/dtAlbumWithLookUpData.xsd") >= start)
+        Assert.True(File.GetLastWriteTime(Path.GetTempPath() & "dtAlbumWithLookUpData.xsd") >= start)
         Assert.IsType(Of crPurchasesByYearWithAlbumArt)(rpt)
         Assert.Equal({"Kind of Blue"}, Col(rpt, "Name"))
     End Sub
