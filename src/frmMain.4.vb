@@ -303,7 +303,7 @@ Partial Public Class frmMain
 			' Under Mono the strip lays the box out at its preferred width, which is 0 for an empty box without a
 			' border, so the box is given the same width as its least first.
 			tbrTreeviewtxtFilter.TextBox.MinimumSize = New Size(tbrTreeview.Width - tbrTreeviewbtnChangeFilterAlphaStatus.Width - tbrTreeviewbtnGo.Width - tbrTreeviewbtnShowAll.Width - 7, 0)
-			tbrTreeviewtxtFilter.Width = tbrTreeview.Width - tbrTreeviewbtnChangeFilterAlphaStatus.Width - tbrTreeviewbtnGo.Width - tbrTreeviewbtnShowAll.Width - 7
+			tbrTreeviewtxtFilter.Width = tbrTreeviewtxtFilter.TextBox.MinimumSize.Width
 			tbrTreeviewProgressBar.Width = tbrTreeview.Width - tbrTreeviewLblLoading.Width - tbrTreeviewbtnChangeFilterAlphaStatus.Width - 7
 
 		Catch ex As Exception

@@ -129,7 +129,7 @@ Namespace CrystalDecisions.Windows.Forms
             Dim rpt = TryCast(objReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
             If rpt Is Nothing Then Return
             Dim texts = rpt.GetType.GetProperties.Where(Function(p) p.PropertyType Is GetType(CrystalDecisions.CrystalReports.Engine.Section)).
-                SelectMany(Function(p) DirectCast(p.GetValue(rpt), CrystalDecisions.CrystalReports.Engine.Section).ReportObjects.OfType(Of CrystalDecisions.CrystalReports.Engine.TextObject))
+                SelectMany(Function(p) DirectCast(p.GetValue(rpt), CrystalDecisions.CrystalReports.Engine.Section).ReportObjects.OfType(Of CrystalDecisions.CrystalReports.Engine.TextObject)).ToList()
             For Each col As DataGridViewColumn In dgvRows.Columns
                 Dim txt = texts.FirstOrDefault(Function(t) t.Name = "txt" & col.Name)
                 If txt?.Text <> "" Then col.HeaderText = txt.Text
