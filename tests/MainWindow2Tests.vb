@@ -8,22 +8,11 @@ Public Class MainWindow2Catalogue
     Public SplitPanelHandlesMade As Integer
     Private songId As Integer
 
-    Private Sub Put(rs As ADODB.Recordset, ParamArray values() As Object)
-        rs.AddNew()
-        For i = 0 To values.Length - 1 Step 2 : rs.Fields(values(i)).Value = values(i + 1) : Next
-        rs.Update()
-    End Sub
-
-    Private Function Add(rs As ADODB.Recordset, ParamArray values() As Object) As Integer
-        Put(rs, values)
-        Return rs.Fields("ID").Value
-    End Function
-
     Private Sub AddAlbum(artistId As Integer, name As String, mediaId As Integer, music As String)
         Dim albumId = Add(rsAlbum, "Name", name, "ReleaseYear", "1969", "Rating", -1, "FK_MediaID", mediaId, "FK_CountryID", 0, "Fk_GenreID", 0, "Fk_MerchantID", 0,
             "FK_PackagingID", 0, "FK_RecordLabelID", 0, "PurchasePrice", 0, "CurrentValue", 0, "RereleaseYear", "", "CatalogueNumber", "", "Barcode", "", "Notes", "",
             "PictureThumbnailDirectory", "", "PictureThumbnailFileName", "", "PictureDirectory", "", "PictureFileName", "", "PurchaseDate", "")
-        Put(rsAlbumArtist, "FK_ArtistID", artistId, "FK_AlbumID", albumId, "Sequence", 0, "FK_ArtistRoleID", 1)
+        Add(rsAlbumArtist, "FK_ArtistID", artistId, "FK_AlbumID", albumId, "Sequence", 0, "FK_ArtistRoleID", 1)
         Dim discId = Add(rsDisc, "Name", "Disc 1", "Sequence", 1, "FK_AlbumID", albumId, "BonusDisc", 0, "PictureDirectory", "", "PictureFilename", "")
         Add(rsTrack, "Name", name & " Song", "FK_AlbumID", albumId, "FK_DiscID", discId, "FK_SongID", songId, "TrackNo", "1", "TrackSubNo", "", "Sequence", 1, "Length", 100,
             "Notes", "", "SortTrackNo", 1, "MultiTrackSequence", 0, "MediaDirectory", music, "MediaFilename", If(music = "", "", "a.mp3"))

@@ -21,17 +21,6 @@ Public Class Maintain3Tests
         Return SelectGenericSQL(sql).Fields(0).Value
     End Function
 
-    Private Shared Function NewArtist(name As String, typeID As Integer) As Integer
-        strMaintainArtistMode = "Add"
-        ResetArtistClass(clsSelectedArtist)
-        clsSelectedArtist.Name = name
-        clsSelectedArtist.Sortname = EvaluateArtistNameText(name, typeID)
-        clsSelectedArtist.FK_TypeID = typeID
-        Assert.True(MaintainArtistRecord(clsSelectedArtist))
-        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
-        Return Value("SELECT ID FROM Artist WHERE Name = '" & name & "'")
-    End Function
-
     Private Shared Function NewAlbum(name As String, artistIDs As Integer(), roles As Integer()) As Integer
         strMaintainAlbumMode = "Add"
         ResetAlbumClass(clsSelectedAlbum)

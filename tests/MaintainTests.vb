@@ -13,25 +13,6 @@ Public Class MaintainTests
         Return SelectGenericSQL(sql).RecordCount
     End Function
 
-    ' What frmMaintainArtistType, frmMaintainArtist and frmMaintainMedia save on their first use.
-    Private Shared Function NewArtist(name As String) As Integer
-        If rsArtistType.RecordCount = 0 Then
-            strSelectGenericMode = "Add"
-            MaintainArtistTypeRecord(0, "Band", True, 1)
-            MaintainMediaRecord(0, "CD", "1", False, False)
-        End If
-        strMaintainArtistMode = "Add"
-        ResetArtistClass(clsSelectedArtist)
-        clsSelectedArtist.Name = name
-        clsSelectedArtist.Sortname = EvaluateArtistNameText(name, 1)
-        clsSelectedArtist.FK_TypeID = 1
-        Assert.True(MaintainArtistRecord(clsSelectedArtist))
-        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
-        rsArtist.Filter = "Name = '" & name & "'"
-        NewArtist = rsArtist.Fields("ID").Value
-        rsArtist.Filter = 0
-    End Function
-
     ' SaveAlbum in Add mode, with the grid's artists and role combos.
     Private Shared Function NewAlbum(name As String, artistIDs As Integer()) As Integer
         strMaintainAlbumMode = "Add"

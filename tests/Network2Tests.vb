@@ -15,21 +15,7 @@ Public Class Network2Tests
 
     ' The artist's album with one track of the song, as the maintenance forms save them; returns the song's ID.
     Private Shared Function NewTrack(artist As String, song As String) As Integer
-        If rsArtistType.RecordCount = 0 Then
-            strSelectGenericMode = "Add"
-            MaintainArtistTypeRecord(0, "Band", True, 1)
-            MaintainMediaRecord(0, "CD", "1", False, False)
-        End If
-        strMaintainArtistMode = "Add"
-        ResetArtistClass(clsSelectedArtist)
-        clsSelectedArtist.Name = artist
-        clsSelectedArtist.Sortname = artist
-        clsSelectedArtist.FK_TypeID = 1
-        Assert.True(MaintainArtistRecord(clsSelectedArtist))
-        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
-        rsArtist.Filter = "Name = '" & artist & "'"
-        Dim intArtist As Integer = rsArtist.Fields("ID").Value
-        rsArtist.Filter = 0
+        Dim intArtist = NewArtist(artist)
         strMaintainAlbumMode = "Add"
         ResetAlbumClass(clsSelectedAlbum)
         clsSelectedAlbum.Name = song & " Album"

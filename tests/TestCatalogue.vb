@@ -21,4 +21,23 @@ Friend Module TestCatalogue
         Return If(pairs(0).StartsWith("FK_"), 0, CInt(rs.Fields("ID").Value))
     End Function
 
+    ' What frmMaintainArtistType, frmMaintainArtist and frmMaintainMedia save on their first use; returns the artist's ID.
+    Friend Function NewArtist(name As String, Optional typeID As Integer = 1) As Integer
+        If rsArtistType.RecordCount = 0 Then
+            strSelectGenericMode = "Add"
+            MaintainArtistTypeRecord(0, "Band", True, 1)
+            MaintainMediaRecord(0, "CD", "1", False, False)
+        End If
+        strMaintainArtistMode = "Add"
+        ResetArtistClass(clsSelectedArtist)
+        clsSelectedArtist.Name = name
+        clsSelectedArtist.Sortname = EvaluateArtistNameText(name, typeID)
+        clsSelectedArtist.FK_TypeID = typeID
+        Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        strMaintainArtistMode = "" ' as frmMaintainArtist leaves it when it closes
+        rsArtist.Filter = "Name = '" & name & "'"
+        NewArtist = rsArtist.Fields("ID").Value
+        rsArtist.Filter = 0
+    End Function
+
 End Module
