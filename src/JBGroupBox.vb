@@ -55,10 +55,14 @@ Public Class JBGroupBox
         textRectangle.Height = sizeString.Height
 
         ' erase string region before drawing text
-        e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), textRectangle)
+        Using backBrush As New SolidBrush(Me.BackColor)
+            e.Graphics.FillRectangle(backBrush, textRectangle)
+        End Using
 
         ' draw the string
-        e.Graphics.DrawString(Me.Text, Me.Font, New SolidBrush(Me.ForeColor), textRectangle)
+        Using foreBrush As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(Me.Text, Me.Font, foreBrush, textRectangle)
+        End Using
 
 
     End Sub
