@@ -81,7 +81,7 @@ Partial Class MyApplication
             ' The startup calls run once, on the first pass. Later passes only spin until the two
             ' seconds are up. If startup itself takes longer than that, the loop ends right after
             ' it.
-            Do While (DateAndTime.Timer < varExpireTime)
+            Do While blnRunStartup OrElse (DateAndTime.Timer < varExpireTime AndAlso DateAndTime.Timer >= varTimer)
 
                 'Do stuff
                 If blnRunStartup = True Then
