@@ -1,7 +1,7 @@
 Public Class frmAlbumSummary
 
     Dim blnInitialLoad As Boolean = False
-    Dim blnProcessDisplayIndexChanged As Boolean = False
+    Dim blnProcessDisplayIndexChanged As Boolean = True
     Dim blnDataGridUpdate As Boolean = False
 
     Private Sub frmAlbumSummary_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
