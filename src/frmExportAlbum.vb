@@ -201,11 +201,12 @@ Public Class frmExportAlbum
             End If
 
             rsSelectAlbum.MoveFirst()
-            ' While the retry flag is set the recordset stays on the first record, so a retried
-            ' cell shows the first record's value rather than its own row's.
+            ' While the retry flag is set the recordset is still moved to the cell's own row, so a
+            ' retried cell shows its own row's value.
             If blnDatagridError Then
                 'This is to stop an error loop
-                'Loses the place where posing the sort on first Artist, second Album Year
+                'Keeps the place in the current sort for the retried cell
+                rsSelectAlbum.Move(e.RowIndex, 0)
             Else
                 ' In virtual mode the grid holds no data, so each cell request repositions the
                 ' shared recordset: MoveFirst, then Move by the row index. Grid row 3 therefore
@@ -224,13 +225,23 @@ Public Class frmExportAlbum
                             ' present the cell gets Nothing.
                             If rsSelectAlbum.Fields("PictureThumbnail").Value <> "" And System.IO.File.Exists(CStr(rsSelectAlbum.Fields("PictureThumbnail").Value)) Then
                                 fstImage = New System.IO.FileStream(CStr(rsSelectAlbum.Fields("PictureThumbnail").Value), System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                                imgCell = System.Drawing.Image.FromStream(fstImage)
-                                fstImage.Dispose()
+                                Try
+                                    imgPicture = System.Drawing.Image.FromStream(fstImage)
+                                    imgCell = New System.Drawing.Bitmap(imgPicture)
+                                    imgPicture.Dispose()
+                                Finally
+                                    fstImage.Dispose()
+                                End Try
                             ElseIf rsSelectAlbum.Fields("Picture").Value <> "" And System.IO.File.Exists(CStr(rsSelectAlbum.Fields("Picture").Value)) Then
                                 imgPicture = Nothing
                                 fstImage2 = New System.IO.FileStream(CStr(rsSelectAlbum.Fields("Picture").Value), System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                                imgCell = System.Drawing.Image.FromStream(fstImage2)
-                                fstImage2.Dispose()
+                                Try
+                                    imgPicture = System.Drawing.Image.FromStream(fstImage2)
+                                    imgCell = New System.Drawing.Bitmap(imgPicture)
+                                    imgPicture.Dispose()
+                                Finally
+                                    fstImage2.Dispose()
+                                End Try
                             Else
                                 imgCell = Nothing
                             End If
@@ -295,7 +306,7 @@ Public Class frmExportAlbum
             ' again.
             blnDatagridError = False
         Catch ex As Exception
-            'Retry once from the first record, then stop to avoid an endless loop
+            'Retry once from the cell's own row, then stop to avoid an endless loop
             If Not blnDatagridError Then
                 blnDatagridError = True
                 ' Retries the same cell once with the flag set. If the retry also fails, the flag
@@ -364,7 +375,7 @@ Public Class frmExportAlbum
                     GenericColumnSorting(rsSelectAlbum, dgvExportAlbum, dgvExportAlbum.Name, dgvExportAlbum.Columns(e.ColumnIndex))
 
                     'set up array of filters to apply
-                    arrFilter(0) = Me.txtFilterName.Text
+                    arrFilter(0) = Trim(Me.txtFilterName.Text)
                     arrFilterField(0) = "Name"
 
                     arrFilter(1) = Trim(Me.txtFilterArtistName.Text)
@@ -471,7 +482,9 @@ Public Class frmExportAlbum
             'If up arrow pressed and selected row is not at the top
             If e.KeyCode = Keys.Up And dgvExportAlbum.SelectedRows(0).Index > 0 Then
                 'Move the selected row up by 1
-                dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index - 1).Selected = True
+                Dim intNewRow As Integer = dgvExportAlbum.SelectedRows(0).Index - 1
+                dgvExportAlbum.ClearSelection()
+                dgvExportAlbum.Rows(intNewRow).Selected = True
                 ' After the selection moves, SelectedRows(0) is the new row; selecting its Name
                 ' cell moves the current cell with it.
                 dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index).Cells("Name").Selected = True
@@ -480,7 +493,9 @@ Public Class frmExportAlbum
             'If down arrow pressed and selected row is not at the bottom
             If e.KeyCode = Keys.Down And dgvExportAlbum.SelectedRows(0).Index < dgvExportAlbum.RowCount - 1 Then
                 'Move the selected row down by 1
-                dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index + 1).Selected = True
+                Dim intNewRow As Integer = dgvExportAlbum.SelectedRows(0).Index + 1
+                dgvExportAlbum.ClearSelection()
+                dgvExportAlbum.Rows(intNewRow).Selected = True
                 dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index).Cells("Name").Selected = True
             End If
         Catch ex As Exception
@@ -536,14 +551,18 @@ Public Class frmExportAlbum
             'If up arrow pressed and selected row is not at the top
             If e.KeyCode = Keys.Up And dgvExportAlbum.SelectedRows(0).Index > 0 Then
                 'Move the selected row up by 1
-                dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index - 1).Selected = True
+                Dim intNewRow As Integer = dgvExportAlbum.SelectedRows(0).Index - 1
+                dgvExportAlbum.ClearSelection()
+                dgvExportAlbum.Rows(intNewRow).Selected = True
                 dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index).Cells("Name").Selected = True
             End If
 
             'If down arrow pressed and selected row is not at the bottom
             If e.KeyCode = Keys.Down And dgvExportAlbum.SelectedRows(0).Index < dgvExportAlbum.RowCount - 1 Then
                 'Move the selected row down by 1
-                dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index + 1).Selected = True
+                Dim intNewRow As Integer = dgvExportAlbum.SelectedRows(0).Index + 1
+                dgvExportAlbum.ClearSelection()
+                dgvExportAlbum.Rows(intNewRow).Selected = True
                 dgvExportAlbum.Rows(dgvExportAlbum.SelectedRows(0).Index).Cells("Name").Selected = True
             End If
         Catch ex As Exception
@@ -646,8 +665,10 @@ Public Class frmExportAlbum
             dgvExportAlbum.ClearSelection()
             ' After clearing, the first row and its first cell are reselected, so a grid with rows
             ' is never left with no selection.
-            dgvExportAlbum.Rows(0).Selected = True
-            dgvExportAlbum.Rows(0).Cells(0).Selected = True
+            If dgvExportAlbum.RowCount > 0 Then
+                dgvExportAlbum.Rows(0).Selected = True
+                dgvExportAlbum.Rows(0).Cells(0).Selected = True
+            End If
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
