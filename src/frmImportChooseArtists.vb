@@ -3,7 +3,7 @@ Option Explicit On
 Public Class frmImportChooseArtists
 
     ''' <summary>
-    ''' Set when a cell read fails, so the retry skips the Move.
+    ''' Set when a cell read fails, so the cell is retried only once.
     ''' </summary>
     Dim blnDatagridError As Boolean = False
     Dim arrFilter(0) As String
@@ -153,20 +153,22 @@ Public Class frmImportChooseArtists
                 rsImportFilesArtists.MoveFirst()
             End If
 
-            If Not blnDatagridError Then
-                ' Row 0 is the "<All>" row, so grid row n shows recordset record n - 1. For
-                ' example, row 3 is reached by MoveFirst then Move(2).
-                rsImportFilesArtists.Move(e.RowIndex - 1)
-            End If
+            ' Row 0 is the "<All>" row, so grid row n shows recordset record n - 1. For
+            ' example, row 3 is reached by MoveFirst then Move(2).
+            rsImportFilesArtists.Move(e.RowIndex - 1)
 
             ' The column names of the grid are the field names of the recordset
             e.Value = rsImportFilesArtists.Fields(sender.Columns(e.ColumnIndex).Name).Value
             blnDatagridError = False
         Catch excError As Exception
-            ' A failed read is retried once more with this flag set, so the Move is skipped and
-            ' the value comes from the record left current by MoveFirst.
-            blnDatagridError = True
-            dgv_CellValueNeeded(sender, e)
+            ' A failed read is retried once more from the same row with this flag set; if that
+            ' fails too, the flag is cleared and the cell is left empty.
+            If blnDatagridError Then
+                blnDatagridError = False
+            Else
+                blnDatagridError = True
+                dgv_CellValueNeeded(sender, e)
+            End If
         End Try
     End Sub
 
@@ -192,11 +194,11 @@ Public Class frmImportChooseArtists
                 ' Only columns with programmatic sorting are handled here; the grid is refilled
                 ' from the re-sorted recordset.
                 If dgvImportImagesArtists.Columns(e.ColumnIndex).SortMode = DataGridViewColumnSortMode.Programmatic Then
-                    GenericColumnSorting(rsImportFilesArtists, sender, "dgvReportParameters_Name", sender.columns(e.ColumnIndex))
+                    GenericColumnSorting(rsImportFilesArtists, sender, dgvImportImagesArtists.Name, sender.columns(e.ColumnIndex))
                     arrFilter(0) = ""  'Dont filter
                     arrFilterField(0) = "Name"
 
-                    PopulateJITDataGrid(rsImportFilesArtists, sender, "dgvReportParameters_Name", "NormalHeight", arrFilter, arrFilterField, 0, False)
+                    PopulateJITDataGrid(rsImportFilesArtists, sender, dgvImportImagesArtists.Name, "NormalHeight", arrFilter, arrFilterField, 0, False)
                     dgvImportImagesArtists.Rows.Add()
 
                     If dgvImportImagesArtists.RowCount > 0 Then
