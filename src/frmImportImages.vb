@@ -317,20 +317,22 @@ Public Class frmImportImages
                 Exit Sub
             End If
             rsMediaImageKey.MoveFirst()
-            If blnDatagridError Then
-            Else
-                rsMediaImageKey.Move(e.RowIndex - 1, 0)
-            End If
+            rsMediaImageKey.Move(e.RowIndex - 1, 0)
 
 
             e.Value = rsMediaImageKey.Fields(sender.Columns(e.ColumnIndex).Name).Value
             blnDatagridError = False
 
         Catch ex As Exception
-            ' The error flag makes the retry skip the Move, so the cell takes the first record's
-            ' value. A later successful read clears the flag.
-            blnDatagridError = True
-            dgv_CellValueNeeded(sender, e)
+            ' The error flag lets the cell be retried once from its own row. A later successful
+            ' read clears the flag; if the retry fails too, the flag is cleared and the cell is
+            ' left empty.
+            If Not blnDatagridError Then
+                blnDatagridError = True
+                dgv_CellValueNeeded(sender, e)
+            Else
+                blnDatagridError = False
+            End If
         End Try
     End Sub
     Private Sub dgvSelectArtist_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvImageKey.MouseClick
