@@ -430,19 +430,20 @@ Public Class frmImportMusic
             ' Move to the requested ROW of the data grid.
             ' ----------------------------------------------------------------------------------------------------
             rsMusicFormat.MoveFirst()
-            If blnDatagridError = False Then
-                rsMusicFormat.Move(CType(e.RowIndex, Integer))
-            End If
+            rsMusicFormat.Move(CType(e.RowIndex, Integer))
             ' ----------------------------------------------------------------------------------------------------
             ' Set the value of the requested data grid cell.
             ' ----------------------------------------------------------------------------------------------------
             e.Value = rsMusicFormat.Fields(sender.Columns(e.ColumnIndex).Name).Value
             blnDatagridError = False
         Catch ex As Exception
-            ' Flags the failure so the repeated lookup reads the first record instead of moving to
-            ' the row.
-            blnDatagridError = True
-            dgvMusicFormat_CellValueNeeded(sender, e)
+            ' Flags the failure so the lookup is repeated only once, from the same row.
+            If blnDatagridError = False Then
+                blnDatagridError = True
+                dgvMusicFormat_CellValueNeeded(sender, e)
+            Else
+                blnDatagridError = False
+            End If
         End Try
     End Sub
 
@@ -502,18 +503,20 @@ Public Class frmImportMusic
             ' Move to the requested ROW of the data grid.
             ' ----------------------------------------------------------------------------------------------------
             rsMediaImageKey.MoveFirst()
-            If blnDatagridError = False Then
-                ' Grid row n maps to record n - 1, e.g. grid row 1 reads the first record.
-                rsMediaImageKey.Move(CType(e.RowIndex - 1, Integer))
-            End If
+            ' Grid row n maps to record n - 1, e.g. grid row 1 reads the first record.
+            rsMediaImageKey.Move(CType(e.RowIndex - 1, Integer))
             ' ----------------------------------------------------------------------------------------------------
             ' Set the value of the requested data grid cell.
             ' ----------------------------------------------------------------------------------------------------
             e.Value = rsMediaImageKey.Fields(sender.Columns(e.ColumnIndex).Name).Value
             blnDatagridError = False
         Catch ex As Exception
-            blnDatagridError = True
-            dgvImageKey_CellValueNeeded(sender, e)
+            If blnDatagridError = False Then
+                blnDatagridError = True
+                dgvImageKey_CellValueNeeded(sender, e)
+            Else
+                blnDatagridError = False
+            End If
         End Try
     End Sub
 
