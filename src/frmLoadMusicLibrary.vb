@@ -209,7 +209,7 @@ Public Class frmLoadMusicLibrary
                     strExistingFileName = strDirectories(UBound(strDirectories))  ' This should be iTunes Music Library.xml
                     strExistingFileLocation = Mid(txtMusicLibraryLocation.Text, 1, Len(txtMusicLibraryLocation.Text) - Len(strExistingFileName))
 
-                    If Len(txtMusicLibraryLocation.Text) > 0 Then
+                    If Len(strExistingFileLocation) > 0 Then
                         If System.IO.Directory.Exists(strExistingFileLocation) = True Then
                             dlgOpenFile.InitialDirectory = strExistingFileLocation
                             dlgOpenFile.FileName = strExistingFileName
@@ -303,6 +303,7 @@ Public Class frmLoadMusicLibrary
                         strProgressMode = ""
                     Else
                         DisplayMessagebox("File Error", "The specified file does not exist." & vbCrLf & "Please select a file that exists", MsgBoxStyle.OkOnly)
+                        Exit Sub
                     End If
 
                 Case "MP3 / WMA"
@@ -319,12 +320,13 @@ Public Class frmLoadMusicLibrary
                         strProgressMode = ""
                     Else
                         DisplayMessagebox("Folder Error", "The specified folder does not exist." & vbCrLf & "Please select a folder that exists", MsgBoxStyle.OkOnly)
+                        Exit Sub
                     End If
 
             End Select
 
-            ' Runs whether or not the path check passed, so a failed check still closes the dialog
-            ' after its message.
+            ' A failed path check leaves the sub after its message, so the dialog stays open for
+            ' the entry to be corrected.
             Me.Close()
             Me.Cursor = Cursors.Default
 
