@@ -83,6 +83,7 @@ Partial Public Class frmMain
                 Me.Cursor = Cursors.Default
             End If
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
     End Sub
@@ -191,24 +192,27 @@ Partial Public Class frmMain
             ' Move with start 0 counts from the current record, which is the first. Row 3
             ' therefore reads the fourth record.
             rsAlbumsWithSameSong.MoveFirst()
-            ' On the retry after a failure, the row move is skipped and the first record is used.
-            If blnDataGridError Then
-            Else
-                rsAlbumsWithSameSong.Move(e.RowIndex, 0)
-            End If
+            ' The retry after a failure also moves to the row, so it reads the same record.
+            rsAlbumsWithSameSong.Move(e.RowIndex, 0)
             Select Case sender.Columns(e.ColumnIndex).CellType.Name
                 Case "DataGridViewImageCell"
                     Select Case sender.Columns(e.ColumnIndex).Name
                         Case "PictureThumbnail"
-                            If Len(rsAlbumsWithSameSong.Fields("PictureThumbnail").Value) > 0 And File.Exists(rsAlbumsWithSameSong.Fields("PictureThumbnail").Value) Then
+                            If Len(rsAlbumsWithSameSong.Fields("PictureThumbnail").Value & "") > 0 AndAlso File.Exists(rsAlbumsWithSameSong.Fields("PictureThumbnail").Value) Then
                                 imgFSThumbnail = New FileStream(rsAlbumsWithSameSong.Fields("PictureThumbnail").Value, FileMode.Open, FileAccess.Read)
-                                imgThePicture = System.Drawing.Image.FromStream(imgFSThumbnail)
-                                imgFSThumbnail.Dispose()
-                            ElseIf Len(rsAlbumsWithSameSong.Fields("Picture").Value) > 0 And File.Exists(rsAlbumsWithSameSong.Fields("Picture").Value) Then
+                                Using imgFSThumbnail
+                                    Using imgTemp As Image = System.Drawing.Image.FromStream(imgFSThumbnail)
+                                        imgThePicture = New Bitmap(imgTemp)
+                                    End Using
+                                End Using
+                            ElseIf Len(rsAlbumsWithSameSong.Fields("Picture").Value & "") > 0 AndAlso File.Exists(rsAlbumsWithSameSong.Fields("Picture").Value) Then
                                 imgNoPicture = Nothing
                                 imgFS = New FileStream(rsAlbumsWithSameSong.Fields("Picture").Value, FileMode.Open, FileAccess.Read)
-                                imgThePicture = Image.FromStream(imgFS)
-                                imgFS.Dispose()
+                                Using imgFS
+                                    Using imgTemp As Image = Image.FromStream(imgFS)
+                                        imgThePicture = New Bitmap(imgTemp)
+                                    End Using
+                                End Using
                             Else
                                 imgThePicture = Nothing
                             End If
