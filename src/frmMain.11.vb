@@ -310,7 +310,8 @@ Partial Public Class frmMain
                         Call ResetPictureThumbnails()
                         Call SelectDetailsOfAlbumWithSameSong(rsTemp, clsSelectedSong.ID, arrTreeviewMediaFilter, SelectedNode.MediaTypeID)
                         rsDataGridProperties.Filter = "DataGridName = '" & dgvAlbumsWithSameSong.Name & "' and ColumnName = 'ReleaseYear'"
-                        rsAlbumsWithSameSong.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsTemp.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsDataGridProperties.Filter = ADODB.FilterGroupEnum.adFilterNone
                         'loads pictures for selected album
                         pnlTrackThumbnail.Visible = True
                         Call CalculateNumberOfPictureBoxes(pnlTrackThumbnail)
@@ -328,7 +329,8 @@ Partial Public Class frmMain
                         Call ResetPictureThumbnails()
                         Call SelectDetailsOfAlbumWithSameSong(rsTemp, clsSelectedSong.ID, arrTreeviewMediaFilter, SelectedNode.MediaTypeID)
                         rsDataGridProperties.Filter = "DataGridName = '" & dgvAlbumsWithSameSong.Name & "' and ColumnName = 'ReleaseYear'"
-                        rsAlbumsWithSameSong.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsTemp.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsDataGridProperties.Filter = ADODB.FilterGroupEnum.adFilterNone
                         'loads pictures for selected album
                         pnlTrackThumbnail.Visible = True
                         Call CalculateNumberOfPictureBoxes(pnlTrackThumbnail)
@@ -346,7 +348,8 @@ Partial Public Class frmMain
                         ResetPictureThumbnails()
                         Call SelectDetailsOfAlbumWithSameSong(rsTemp, clsSelectedSong.ID, arrTreeviewMediaFilter, SelectedNode.MediaTypeID)
                         rsDataGridProperties.Filter = "DataGridName = '" & dgvAlbumsWithSameSong.Name & "' and ColumnName = 'ReleaseYear'"
-                        rsAlbumsWithSameSong.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsTemp.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsDataGridProperties.Filter = ADODB.FilterGroupEnum.adFilterNone
                         'loads pictures for selected album
                         pnlTrackThumbnail.Visible = True
                         Call CalculateNumberOfPictureBoxes(pnlTrackThumbnail)
