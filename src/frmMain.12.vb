@@ -93,7 +93,7 @@ Partial Public Class frmMain
                 Catch
                     rtbSongLyrics.Rtf = ""  'Reset the rtb
                     rtbSongLyrics.Font = fntNormalSize  'Reset the font
-                    rtbSongLyrics.Text = rsSong("Lyrics").Value  'Assign the text but no rtf formatting
+                    rtbSongLyrics.Text = Convert.ToString(rsSong("Lyrics").Value)  'Assign the text but no rtf formatting
                 End Try
                 ' The filter is cleared so other users of rsSong see every record.
                 rsSong.Filter = 0
