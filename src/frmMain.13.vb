@@ -490,8 +490,14 @@ Partial Public Class frmMain
 
             ' The old arrows are removed before new ones with the same names are added, so a name
             ' lookup finds only one pctPrevious and one pctNext.
-            pnlThumbnail.Controls.Remove(pnlThumbnail.Controls("pctPrevious"))
-            pnlThumbnail.Controls.Remove(pnlThumbnail.Controls("pctNext"))
+            For Each strOldName As String In New String() {"pctPrevious", "pctNext"}
+                Dim ctlOld As Control = pnlThumbnail.Controls(strOldName)
+                If ctlOld IsNot Nothing Then
+                    ttpMain.SetToolTip(ctlOld, Nothing)
+                    pnlThumbnail.Controls.Remove(ctlOld)
+                    ctlOld.Dispose()
+                End If
+            Next
 
             pctPrevious = New PictureBox
             pct = New PictureBox
