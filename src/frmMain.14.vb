@@ -196,6 +196,9 @@ Partial Public Class frmMain
                     pnlThumbnail.Controls.Remove(pct)
                     pnlThumbnail.Controls.Remove(lblNumber)
                     pnlThumbnail.Controls.Remove(lblPageNumber)
+                    If pct IsNot Nothing Then pct.Dispose()
+                    If lblNumber IsNot Nothing Then lblNumber.Dispose()
+                    If lblPageNumber IsNot Nothing Then lblPageNumber.Dispose()
                 Next
 
             End If
