@@ -321,8 +321,8 @@ Partial Public Class frmMain
             ' SelectedRows(0) throws when no row is selected. The empty Catch lets the routine
             ' carry on in that case.
             Try
-                dgvAlbumDetails.Rows(dgvAlbumDetails.SelectedRows(0).Index).Selected = False
-                dgvAlbumsWithSameSong.Rows(dgvAlbumsWithSameSong.SelectedRows(0).Index).Selected = False
+                If dgvAlbumDetails.SelectedRows.Count > 0 Then dgvAlbumDetails.Rows(dgvAlbumDetails.SelectedRows(0).Index).Selected = False
+                If dgvAlbumsWithSameSong.SelectedRows.Count > 0 Then dgvAlbumsWithSameSong.Rows(dgvAlbumsWithSameSong.SelectedRows(0).Index).Selected = False
             Catch
             End Try
 
