@@ -63,10 +63,10 @@ Partial Public Class frmMain
                             ' this one wishlist's rows.
                             rsWishlistArtist.Filter = 0
                             AddAlbum(intArtistAlbumID, 0, -1, -1, clsSelectedWishlist.ReleaseYear, clsSelectedWishlist.Live, clsSelectedWishlist.Compilation, clsSelectedWishlist.AlbumName)
-                            ' The wishlist entry is deleted straight after AddAlbum. The
-                            ' clsSelectedAlbum.ID test below only decides whether the discography
-                            ' gets linked.
-                            If clsSelectedWishlist.ID > 0 Then
+                            ' The wishlist entry is deleted after AddAlbum only when an album was
+                            ' saved. The clsSelectedAlbum.ID test below decides whether the
+                            ' discography gets linked.
+                            If clsSelectedWishlist.ID > 0 AndAlso clsSelectedAlbum.ID > 0 Then
                                 DeleteData(clsSelectedWishlist.ID, clsSelectedWishlist.AlbumName, "Wishlist")
                             End If
 
@@ -318,7 +318,11 @@ Partial Public Class frmMain
                 Case "LyricsImport"
                     ' Fetching lyrics needs an internet connection. Without one the sub ends
                     ' before any lookup.
-                    If Not IsConnectedToInternet(True) Then Exit Sub
+                    If Not IsConnectedToInternet(True) Then
+                        blnItemClicked = False
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     Select Case strSelectedContextMenuControl
                         Case tvwMain.Name
                             If SelectedNode.SongID > 0 Then
@@ -645,6 +649,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             ' Any error raised while running an action is passed to ErrorProcess instead of
             ' reaching the menu.
+            blnItemClicked = False
+            Me.Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
 
