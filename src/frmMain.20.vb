@@ -381,6 +381,9 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
+            tvwMain.EndUpdate()
+            tvwMain.Visible = True
+            Me.Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
     End Sub
