@@ -178,6 +178,7 @@ Partial Public Class frmMain
             ' selection already matched the node.
             If blnRedisplayDetails And Not blnTreeviewExpandAll Then MainScreenDisplay(nod.Name, True)
         Catch ex As Exception
+            Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
     End Sub
