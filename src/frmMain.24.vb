@@ -62,12 +62,15 @@ Partial Public Class frmMain
                         ' for that track. A track linked to a song therefore enables the song
                         ' actions as well.
                         rsTrack.Filter = "id = " & SelectedNode.TrackID
-                        If rsTrack.Fields("FK_SongID").Value > 0 Then
-                            blnSong = True
-                        End If
-                        ' The filter must be cleared straight away, or every other reader of
-                        ' rsTrack would see only this one track.
-                        rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
+                        Try
+                            If rsTrack.Fields("FK_SongID").Value > 0 Then
+                                blnSong = True
+                            End If
+                        Finally
+                            ' The filter must be cleared straight away, or every other reader of
+                            ' rsTrack would see only this one track.
+                            rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
+                        End Try
 
                     Case "E"            'Song
                         SelectedNode.SongID = CInt(Mid(KeySplit(intLoop), 2))
