@@ -191,6 +191,8 @@ Partial Public Class frmMain
             blnDataGridClear = False
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            blnDataGridClear = False
+            Me.Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
     End Sub
