@@ -476,7 +476,7 @@ Partial Public Class frmMain
         Try
 
             ' The 14 covers the left and right margins, and 2 is added back.
-            dgvAlbumData.Width = sptMain.Width - 14 + 2
+            dgvAlbumData.Width = sptAlbum.Panel1.ClientSize.Width - 14 + 2
 
             'Note:  the height of the datagrid is kept at 70 as 
             '       the datagrid increases it from 32 to 70 height dynamically
