@@ -22,7 +22,7 @@ Partial Public Class frmMain
 			txtTrackComposers.Left = txtTrackName.Left + 7
 			txtTrackComposers.Top = txtTrackName.Top + txtTrackName.Height + 7
 			txtTrackComposers.Height = 21
-			txtTrackComposers.Width = sptMain.Width - 14
+			txtTrackComposers.Width = sptTrack.Panel1.ClientSize.Width - 14
 
 			fraTrackData.Width = 234
 			fraTrackData.Left = txtTrackComposers.Left
@@ -626,7 +626,7 @@ Partial Public Class frmMain
 				If Len(rsMenu.Fields("Image").Value) > 0 Then
 					mnuParent.Image = imgIcon.Images.Item(rsMenu.Fields("Image").Value)
 				Else
-					mnuTreeview.Image = Nothing
+					mnuParent.Image = Nothing
 				End If
 
 				mnuTreeview.DropDownItems.Add(mnuParent)
