@@ -197,6 +197,7 @@ Partial Public Class frmMain
             If ChangeColumnOrder(sender, "dgvAlbumDiscTracks") Then
                 PopulateContextMenuStrip("dgvAlbumDiscTracks", cmsDgvTrackDetailsColumnHeader)
             Else
+                blnProcessDisplayIndexChanged = True
                 Exit Sub
             End If
 
