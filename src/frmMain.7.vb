@@ -313,27 +313,33 @@ Partial Public Class frmMain
             ' in the recordset's current order; MoveFirst must come before Move.
             rsAlbumDetails.MoveFirst()
 
-            'If data grid error then move to require row
-            'otherwise move to required row once recordset has been created.
-            If blnDataGridError = True Then
-            Else
-                rsAlbumDetails.Move(e.RowIndex)
-            End If
+            ' The retry after a failure also moves to the row, so it reads the same record.
+            rsAlbumDetails.Move(e.RowIndex)
 
             'If a graphics column then may want to show image
             If sender.Columns(e.ColumnIndex).CellType.Name = "DataGridViewImageCell" Then
                 If sender.Columns(e.ColumnIndex).Name = "PictureThumbnail" Then
                     ' Uses the thumbnail file first, then the full picture, otherwise Nothing,
                     ' which leaves the cell blank.
-                    If Len(rsAlbumDetails.Fields("PictureThumbnail").Value) > 0 And File.Exists(rsAlbumDetails.Fields("PictureThumbnail").Value) Then
+                    If Len(rsAlbumDetails.Fields("PictureThumbnail").Value & "") > 0 AndAlso File.Exists(rsAlbumDetails.Fields("PictureThumbnail").Value) Then
                         isAlbumImageThumbnail = New FileStream(rsAlbumDetails.Fields("PictureThumbnail").Value, FileMode.Open, FileAccess.Read)
-                        imgAlbumImageThumbnail = Image.FromStream(isAlbumImageThumbnail)
-                        isAlbumImageThumbnail.Dispose()
-                    ElseIf Len(rsAlbumDetails.Fields("Picture").Value) > 0 And File.Exists(rsAlbumDetails.Fields("Picture").Value) Then
+                        Try
+                            Using imgLoaded As Image = Image.FromStream(isAlbumImageThumbnail)
+                                imgAlbumImageThumbnail = New Bitmap(imgLoaded)
+                            End Using
+                        Finally
+                            isAlbumImageThumbnail.Dispose()
+                        End Try
+                    ElseIf Len(rsAlbumDetails.Fields("Picture").Value & "") > 0 AndAlso File.Exists(rsAlbumDetails.Fields("Picture").Value) Then
                         imgPicture = Nothing
                         isAlbumImage = New FileStream(rsAlbumDetails.Fields("Picture").Value, FileMode.Open, FileAccess.Read)
-                        imgAlbumImageThumbnail = Image.FromStream(isAlbumImage)
-                        isAlbumImage.Dispose()
+                        Try
+                            Using imgLoaded As Image = Image.FromStream(isAlbumImage)
+                                imgAlbumImageThumbnail = New Bitmap(imgLoaded)
+                            End Using
+                        Finally
+                            isAlbumImage.Dispose()
+                        End Try
                     Else
                         imgAlbumImageThumbnail = Nothing
                     End If
@@ -360,10 +366,14 @@ Partial Public Class frmMain
             End If
             blnDataGridError = False
         Catch ex As Exception
-            blnDataGridError = True
-            ' Runs the handler again with the error flag set, so the cell is filled from the first
-            ' record instead of being left empty.
-            dgvAlbumDetails_CellValueNeeded(sender, e)
+            If blnDataGridError = True Then
+                blnDataGridError = False
+            Else
+                blnDataGridError = True
+                ' Runs the handler once more with the error flag set; a second failure leaves the cell
+                ' empty.
+                dgvAlbumDetails_CellValueNeeded(sender, e)
+            End If
         End Try
     End Sub
 
