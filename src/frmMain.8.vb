@@ -193,6 +193,9 @@ Partial Public Class frmMain
                     ' Clearing the panel lets the numbered names restart at 1. If the old grids
                     ' stayed, Controls("dgvDiscographyGroup_1") could return an earlier artist's
                     ' grid instead of the new one.
+                    For intTabCounter = pnlDiscography.Controls.Count - 1 To 0 Step -1
+                        pnlDiscography.Controls(intTabCounter).Dispose()
+                    Next
                     pnlDiscography.Controls.Clear()
 
                     Do While rsDiscographyWithDetails.EOF = False
@@ -327,7 +330,7 @@ Partial Public Class frmMain
 
                         'apply default sorting to the recordset
                         rsDataGridProperties.Filter = "DataGridName = '" & dgvAlbumDetails.Name & "' and ColumnName = 'ReleaseYear'"
-                        rsAlbumDetails.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsTemp.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
 
                         pnlArtistThumbnail.Visible = True
 
@@ -365,7 +368,7 @@ Partial Public Class frmMain
 
                         'apply default sorting to the recordset
                         rsDataGridProperties.Filter = "DataGridName = '" & dgvAlbumDetails.Name & "' and ColumnName = 'ReleaseYear'"
-                        rsAlbumDetails.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsTemp.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
 
                         pnlArtistThumbnail.Visible = True
 
@@ -403,7 +406,7 @@ Partial Public Class frmMain
 
                         'apply default sorting to the recordset
                         rsDataGridProperties.Filter = "DataGridName = '" & dgvAlbumDetails.Name & "' and ColumnName = 'ReleaseYear'"
-                        rsAlbumDetails.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
+                        rsTemp.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
 
                         pnlArtistThumbnail.Visible = True
 
