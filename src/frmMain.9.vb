@@ -56,6 +56,8 @@ Partial Public Class frmMain
             Cursor = Cursors.Default
         Catch ex As Exception
             ErrorProcess(ex)
+        Finally
+            Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -118,6 +120,7 @@ Partial Public Class frmMain
                 ' check. Setting DisplayIndex on the other grids below therefore does not start
                 ' the same work again.
                 blnDataGridFormatting = True
+                Try
 
                 'Change the order of the columns in the other discography grids
                 rsDataGridProperties.Filter = FilterGroupEnum.adFilterNone
@@ -149,7 +152,9 @@ Partial Public Class frmMain
                 Catch
                 End Try
 
+                Finally
                 blnDataGridFormatting = False
+                End Try
             End If
         Catch ex As Exception
             ErrorProcess(ex)
