@@ -41,7 +41,7 @@ Partial Public Class frmMaintainAlbum
                 ' hits the two-digit limit.
                 intStringPosition = InStr(sender.Text, ".")
 
-                If sender.SelectionStart > intStringPosition And sender.SelectionLength = 0 Then 'User is adding to the number AFTER the decimal point
+                If sender.SelectionStart >= intStringPosition And sender.SelectionLength = 0 Then 'User is adding to the number AFTER the decimal point
 
                     ' Example: in "12.34" the point is at 3 and Len is 5. With the caret at the
                     ' end (SelectionStart 5, nothing selected), 5 - 3 = 2 digits are already
@@ -106,8 +106,8 @@ Partial Public Class frmMaintainAlbum
 
             Cursor = Cursors.WaitCursor
 
-            ' SaveAlbum reports its own errors through ErrorProcess and does not rethrow, so the
-            ' steps below run whatever the save outcome.
+            ' SaveAlbum passes any error back to this handler's ErrorProcess, so the steps below
+            ' run only after a successful save.
             Call SaveAlbum()
 
             Select Case sender.name
@@ -347,7 +347,7 @@ Partial Public Class frmMaintainAlbum
             Cursor = Cursors.Default
 
         Catch ex As Exception
-            Call ErrorProcess(ex)
+            Throw
         End Try
     End Sub
 
