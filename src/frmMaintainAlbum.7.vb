@@ -362,6 +362,8 @@ Partial Public Class frmMaintainAlbum
 
 
         Catch ex As Exception
+            'set the mouse pointer back to the default
+            Me.Cursor = Cursors.Default
             'call the error handling module
             modMain.ErrorProcess(ex)
         Finally
@@ -419,6 +421,8 @@ Partial Public Class frmMaintainAlbum
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
+            'set the mouse pointer back to the default
+            Me.Cursor = Cursors.Default
             'call the error handling module
             modMain.ErrorProcess(ex)
         Finally
