@@ -62,10 +62,13 @@ Partial Public Class frmMaintainAlbum
                                 rsPicture.Update()
                                 clsSelectedAlbum.PictureDirectory = rsPicture.Fields("PictureDirectory").Value
                                 clsSelectedAlbum.PictureFileName = rsPicture.Fields("PictureFileName").Value
-                                ' Every "." in the file name gets the thumbnail suffix in front of
+                                ' The last "." in the file name gets the thumbnail suffix in front of
                                 ' it. For example, "cover.jpg" with suffix "_t" gives
                                 ' "cover_t.jpg".
-                                strThumbnailFileName = Replace(clsSelectedAlbum.PictureFileName, ".", clsReferenceData.PictureThumbnailFileNameSuffix & ".")
+                                strThumbnailFileName = clsSelectedAlbum.PictureFileName
+                                If InStrRev(strThumbnailFileName, ".") > 0 Then
+                                    strThumbnailFileName = Mid(strThumbnailFileName, 1, InStrRev(strThumbnailFileName, ".") - 1) & clsReferenceData.PictureThumbnailFileNameSuffix & Mid(strThumbnailFileName, InStrRev(strThumbnailFileName, "."))
+                                End If
                                 ' The thumbnail is recorded only if its file exists on disk.
                                 ' Otherwise both thumbnail fields are blanked, so the thumbnail
                                 ' box is loaded with empty values.
@@ -291,7 +294,8 @@ Partial Public Class frmMaintainAlbum
 
             ' Refresh each row's name from rsArtist. A row whose artist no longer exists is
             ' dropped together with its role combo.
-            For Each dgvr In dgvArtists.Rows
+            For intRow As Integer = dgvArtists.Rows.Count - 1 To 0 Step -1
+                dgvr = dgvArtists.Rows(intRow)
                 rsArtist.Filter = "ID = " & dgvr.Cells("Id").Value
                 If rsArtist.RecordCount > 0 Then
                     dgvr.Cells("Name").Value = rsArtist.Fields("Name").Value
@@ -600,7 +604,7 @@ Partial Public Class frmMaintainAlbum
                     End If
                 End If
                 If e.KeyCode = Keys.Down Then
-                    If dgvArtists.SelectedRows.Count < dgvArtists.RowCount - 1 Then
+                    If dgvArtists.SelectedRows.Count > 0 AndAlso dgvArtists.SelectedRows(0).Index < dgvArtists.RowCount - 1 Then
                         If dgvArtists.SelectedRows.Count > 0 Then
                             ' Moving down scrolls to 17 × the current index. For example, index 2
                             ' gives 34.
