@@ -39,7 +39,7 @@ Partial Public Class frmMaintainAlbum
                 'add the artist row
                 dgvArtists.Rows.Add(rsAlbumArtist.Fields("FK_ArtistID").Value, rsArtist.Fields("Name").Value)
                 'see if this artist has an artist role assigned (artist role ID is not 0 or null)
-                If rsAlbumArtist.Fields("FK_ArtistRoleID").Value > 0 Then
+                If Not IsDBNull(rsAlbumArtist.Fields("FK_ArtistRoleID").Value) AndAlso rsAlbumArtist.Fields("FK_ArtistRoleID").Value > 0 Then
                     'set the artist role table filter
                     rsArtistRole.Filter = "ID = " & rsAlbumArtist.Fields("FK_ArtistRoleID").Value
                     'select the combo box item
@@ -168,14 +168,16 @@ Partial Public Class frmMaintainAlbum
 
             'find the combo box being removed and remove it
             If ArtistRoleNumber = 0 Then
-                cmb = pnlArtists.Controls("cmbArtistRole" & 1)
+                cmb = pnlArtists.Controls("cmbArtistRole" & 0)
                 pnlArtists.Controls.Remove(cmb)
+                If cmb IsNot Nothing Then cmb.Dispose()
                 cmb = Nothing
-                'reset the artistrolenumber to 1 as it was decremented in the delete sub
-                ArtistRoleNumber = 1
+                'reset the artistrolenumber to 0 as it was decremented in the delete sub
+                ArtistRoleNumber = 0
             Else
                 cmb = pnlArtists.Controls("cmbArtistRole" & ArtistRoleNumber)
                 pnlArtists.Controls.Remove(cmb)
+                If cmb IsNot Nothing Then cmb.Dispose()
                 cmb = Nothing
             End If
 
