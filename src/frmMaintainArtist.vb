@@ -1154,6 +1154,7 @@ Done:
                     txtName.SelectionStart = Len(txtName.Text)
 
                     rtbNotes.Rtf = ""
+                    rtbWebsite.Rtf = ""
 
                     pctArtist.Image = frmMain.imgPicture.Images("NoImage")
 
