@@ -57,6 +57,9 @@ Public Class frmMaintainArtistType
             'Populate the sortname formatting combo box
             PopulateSortnameFormattingComboBox()
 
+            'Set the tooltip text for the form controls
+            SetToolTipText()
+
             'Set the form controls to reflect the database for the selected item
             If strSelectGenericMode = "Maintain" Then
 
