@@ -9,7 +9,7 @@ Public Class frmMaintainCatalogueAlbum
 
     Private blnInitialLoad As Boolean = False
     Private blnDataGridUpdate As Boolean = False
-    Private blnProcessDisplayIndexChanged As Boolean = False
+    Private blnProcessDisplayIndexChanged As Boolean = True
     Private blnAllowMaintain As Boolean = False
 
     Private strSongName As String = ""
@@ -1240,7 +1240,7 @@ Public Class frmMaintainCatalogueAlbum
                     Else
                         'create media type
                         clsMediaType = New clsMediaType
-                        clsMediaType.DataGridRowHighlightColour = RGB_ToString(clrAlternateRow.R, clrAlternateRow.B, clrAlternateRow.G)
+                        clsMediaType.DataGridRowHighlightColour = RGB_ToString(clrAlternateRow.R, clrAlternateRow.G, clrAlternateRow.B)
                         clsMediaType.ImageLocation = ""
                         clsMediaType.Name = "iTunes"
                         Call MaintainMediaTypeRecord(clsMediaType)
@@ -1270,7 +1270,7 @@ Public Class frmMaintainCatalogueAlbum
                     Else
                         'create media type
                         clsMediaType = New clsMediaType
-                        clsMediaType.DataGridRowHighlightColour = RGB_ToString(clrAlternateRow.R, clrAlternateRow.B, clrAlternateRow.G)
+                        clsMediaType.DataGridRowHighlightColour = RGB_ToString(clrAlternateRow.R, clrAlternateRow.G, clrAlternateRow.B)
                         clsMediaType.ImageLocation = ""
                         clsMediaType.Name = "MP3"
                         Call MaintainMediaTypeRecord(clsMediaType)
