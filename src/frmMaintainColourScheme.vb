@@ -549,7 +549,7 @@ Public Class frmMaintainColourScheme
             If e.KeyCode = Keys.Enter Then
                 e.SuppressKeyPress = True
                 'Save
-                btnSave_Click(sender, e)
+                If btnSave.Enabled Then btnSave_Click(sender, e)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
