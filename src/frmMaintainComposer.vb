@@ -202,7 +202,7 @@ Public Class frmMaintainComposer
                 'Suppress key press
                 e.SuppressKeyPress = True
                 'Execute save code
-                btnSave_Click(sender, e)
+                If btnSave.Enabled Then btnSave_Click(sender, e)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
@@ -255,7 +255,7 @@ Public Class frmMaintainComposer
                 'Suppress key press
                 e.SuppressKeyPress = True
                 'Execute save code
-                btnSave_Click(sender, e)
+                If btnSave.Enabled Then btnSave_Click(sender, e)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
@@ -283,7 +283,7 @@ Public Class frmMaintainComposer
                 'Suppress key press
                 e.SuppressKeyPress = True
                 'Execute save code
-                btnSave_Click(sender, e)
+                If btnSave.Enabled Then btnSave_Click(sender, e)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
