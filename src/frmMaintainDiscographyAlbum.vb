@@ -525,7 +525,8 @@ Public Class frmMaintainDiscographyAlbum
             blnSelectArtistOkButton = False
 
             'Check if artists have been removed from the artist table
-            For Each dgvRow In dgvArtists.Rows
+            For intRow As Integer = dgvArtists.RowCount - 1 To 0 Step -1
+                dgvRow = dgvArtists.Rows(intRow)
                 rsArtist.Filter = "ID = " & dgvRow.Cells("Id").Value
 
                 If rsArtist.RecordCount > 0 Then
@@ -539,7 +540,7 @@ Public Class frmMaintainDiscographyAlbum
                 End If
                 rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
 
-            Next dgvRow
+            Next intRow
 
             'Add the artist to the datagrid
             If clsSelectedArtist.ID > 0 Then
@@ -724,8 +725,8 @@ Public Class frmMaintainDiscographyAlbum
                 End If
                 'Check the key stroke is the down arrow and the currently selectred row is not the last in the data grid
                 If e.KeyCode = Keys.Down Then
-                    If dgvArtists.SelectedRows.Count < dgvArtists.RowCount - 1 Then
-                        If dgvArtists.SelectedRows.Count > 0 Then
+                    If dgvArtists.SelectedRows.Count > 0 Then
+                        If dgvArtists.SelectedRows(0).Index < dgvArtists.RowCount - 1 Then
                             pnlArtists.VerticalScroll.Value = 17 * dgvArtists.SelectedRows(0).Index
                         End If
                     End If
@@ -841,10 +842,10 @@ Public Class frmMaintainDiscographyAlbum
 
             'Delete the artist role combo box
             If ArtistRoleNumber = 0 Then
-                cmbArtistRoleDelete = pnlArtists.Controls("cmbArtistRole" & 1)
+                cmbArtistRoleDelete = pnlArtists.Controls("cmbArtistRole" & 0)
                 pnlArtists.Controls.Remove(cmbArtistRoleDelete)
                 cmbArtistRoleDelete = Nothing
-                ArtistRoleNumber = 1
+                ArtistRoleNumber = 0
             Else
                 cmbArtistRoleDelete = pnlArtists.Controls("cmbArtistRole" & ArtistRoleNumber)
                 pnlArtists.Controls.Remove(cmbArtistRoleDelete)
@@ -875,8 +876,10 @@ Public Class frmMaintainDiscographyAlbum
             If e.KeyCode = Keys.Enter Then
                 'Suppress the beep when control has the focus
                 e.SuppressKeyPress = True
-                SaveDiscographyAlbum()
-                Me.Close()
+                If btnSave.Enabled Then
+                    SaveDiscographyAlbum()
+                    Me.Close()
+                End If
             End If
         Catch ex As Exception
             ErrorProcess(ex)
