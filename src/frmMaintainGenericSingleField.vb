@@ -44,6 +44,7 @@ Public Class frmMaintainGenericSingleField
             Me.Text = strSelectGenericMode & " " & ReplaceUnderscore(strSelectGenericType)
             FormatForm(Me)
             SizeAndPositionControls()
+            SetToolTipText()
             ' For long type names only the last underscore-separated part is shown, e.g.
             ' "Music_Genre_Name" (16 characters) gives "Name".
             If Len(strSelectGenericType) > 15 Then
