@@ -213,7 +213,7 @@ Public Class frmMaintainMedia
                 e.SuppressKeyPress = True
                 ' The sender here is txtName, so it falls into Case Else and the form closes after
                 ' a successful save.
-                btnSave_Click(sender, e)
+                If btnSave.Enabled Then btnSave_Click(sender, e)
             End If
         Catch ex As Exception
             ErrorProcess(ex)
@@ -304,7 +304,7 @@ Public Class frmMaintainMedia
         Try
             Cursor = Cursors.WaitCursor
             Me.Close()
-            Cursor = Cursors.WaitCursor
+            Cursor = Cursors.Default
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
