@@ -235,7 +235,7 @@ Public Class frmMaintainMediaType
 
             End If
 
-            If Len(clsMaintainMediaType.ImageLocation) > 0 Then
+            If Len(clsMaintainMediaType.ImageLocation) > 0 AndAlso CBool(clsMaintainMediaType.AllowEdit) Then
 
                 btnIconRemove.Enabled = True
 
@@ -276,7 +276,7 @@ Public Class frmMaintainMediaType
 
         Try
 
-            If e.KeyCode = Keys.Enter Then
+            If e.KeyCode = Keys.Enter AndAlso btnSave.Enabled Then
 
                 ' Suppressing the key stops Enter from reaching the text box.
                 e.SuppressKeyPress = True
@@ -381,7 +381,7 @@ Public Class frmMaintainMediaType
 
             ' A stored image location is used as the starting folder; otherwise the reference data
             ' image directory is used.
-            If Len(Trim(clsMaintainMediaType.ImageLocation)) > 0 Then dlgOpenPicture.InitialDirectory = clsMaintainMediaType.ImageLocation Else dlgOpenPicture.InitialDirectory = clsReferenceData.ImageDirectory
+            If Len(Trim(clsMaintainMediaType.ImageLocation)) > 0 Then dlgOpenPicture.InitialDirectory = Path.GetDirectoryName(clsMaintainMediaType.ImageLocation) Else dlgOpenPicture.InitialDirectory = clsReferenceData.ImageDirectory
 
             If dlgOpenPicture.ShowDialog = DialogResult.OK Then
 
@@ -391,8 +391,13 @@ Public Class frmMaintainMediaType
                     Dim bmp As Image = Nothing
 
                     fs = New FileStream(dlgOpenPicture.FileName, FileMode.Open, FileAccess.Read)
-                    bmp = Image.FromStream(fs)
-                    fs.Dispose()
+                    Try
+                        Using imgLoaded As Image = Image.FromStream(fs)
+                            bmp = New Bitmap(imgLoaded)
+                        End Using
+                    Finally
+                        fs.Dispose()
+                    End Try
                     pctIcon.Image = bmp
                     ' The chosen file path is kept on the picture box as well as on the record.
                     pctIcon.Tag = dlgOpenPicture.FileName
