@@ -458,7 +458,7 @@ Public Class frmMaintainPicture
                 Dim lbl As New Label
                 ' The labels were just reset to the texts 1 to 9, so lblNumberN stands for page N
                 ' here. ChangePage then moves the window if needed.
-                lbl = fraMaintainPicture.Controls("lblNumber" & IntCurrentPageNumber)
+                If IntCurrentPageNumber > 9 Then lblNumber9.Text = IntCurrentPageNumber : lbl = lblNumber9 Else lbl = fraMaintainPicture.Controls("lblNumber" & IntCurrentPageNumber)
                 ChangePage(lbl)
             Else
                 IntCurrentPageNumber = 0
@@ -525,6 +525,7 @@ Public Class frmMaintainPicture
     ''' </summary>
     Private Sub pctNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctNext.Click
         Try
+            If IntCurrentPageNumber >= intNumberOfPages Then Exit Sub
             Me.Cursor = Cursors.WaitCursor
             Dim lblNumber As New Label
             lblNumber = fraMaintainPicture.Controls("lblNumber" & (intLblNumberSelected + 1))
@@ -540,6 +541,7 @@ Public Class frmMaintainPicture
     ''' </summary>
     Private Sub pctPrevious_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctPrevious.Click
         Try
+            If IntCurrentPageNumber <= 1 Then Exit Sub
             Me.Cursor = Cursors.WaitCursor
             Dim lblNumber As New Label
             lblNumber = fraMaintainPicture.Controls("lblNumber" & (intLblNumberSelected - 1))
@@ -636,6 +638,8 @@ Public Class frmMaintainPicture
                     lblCaptionOld = fraMaintainPicture.Controls("lblCaption" & i)
                     fraMaintainPicture.Controls.Remove(pctOld)
                     fraMaintainPicture.Controls.Remove(lblCaptionOld)
+                    pctOld.Dispose()
+                    lblCaptionOld.Dispose()
                 Next i
             End If
         Catch ex As Exception
@@ -1073,6 +1077,7 @@ Public Class frmMaintainPicture
                 OpenForm(frmMaintainPictureDetails)
                 rsPicture.Fields("Caption").Value = SelectedPicture.Caption
                 rsPicture.Fields("Notes").Value = SelectedPicture.Notes
+                rsPicture.Update()
 
             End If
             rsPicture.Filter = ADODB.FilterGroupEnum.adFilterNone
@@ -1121,10 +1126,12 @@ Public Class frmMaintainPicture
                         clsSelectedAlbum.PictureDirectory = rsPicture.Fields("PictureDirectory").Value
                         clsSelectedAlbum.PictureFileName = rsPicture.Fields("PictureFileName").Value
                         Dim strThumbNailFileName As String
-                        ' The suffix is inserted before every ".", so with suffix "_thumb" the
-                        ' name "cover.jpg" becomes "cover_thumb.jpg". A name with several dots
-                        ' gets the suffix at each one.
-                        strThumbNailFileName = Replace(clsSelectedAlbum.PictureFileName, ".", clsReferenceData.PictureThumbnailFileNameSuffix & ".")
+                        ' The suffix is inserted before the last ".", so with suffix "_thumb" the
+                        ' name "cover.jpg" becomes "cover_thumb.jpg".
+                        strThumbNailFileName = clsSelectedAlbum.PictureFileName
+                        If InStrRev(strThumbNailFileName, ".") > 0 Then
+                            strThumbNailFileName = Mid(strThumbNailFileName, 1, InStrRev(strThumbNailFileName, ".") - 1) & clsReferenceData.PictureThumbnailFileNameSuffix & Mid(strThumbNailFileName, InStrRev(strThumbNailFileName, "."))
+                        End If
                         ' A thumbnail is recorded only if that file exists on disk; otherwise the
                         ' thumbnail fields are cleared.
                         If File.Exists(Trim(clsSelectedAlbum.PictureDirectory) & Trim(strThumbNailFileName)) = True Then
