@@ -23,7 +23,7 @@ Public Class frmMaintainSong
     ''' </summary>
     Private intNumberOfCoposerRoleCombos As Integer = 0
     ''' <summary>
-    ''' After a failed cell read, the next CellValueNeeded call skips the Move.
+    ''' When set, the next CellValueNeeded call skips the Move.
     ''' </summary>
     Private blnDataGridError As Boolean = False
     ''' <summary>
@@ -96,6 +96,8 @@ Public Class frmMaintainSong
             Call modFormatControls.FormatContextMenuStrip(Me.cmsRichTextBox)
 
             Call Me.SizeAndPositionControls()
+
+            Call Me.SetToolTipText()
 
             ' format data grid which contains selected composers
             Call modDataGrid.GenericFormatDatagrid(Me.dgvSelectedComposers, "dgvSelectedComposers", Nothing, False, False, False, False, False, False, True)
@@ -705,7 +707,7 @@ Public Class frmMaintainSong
     ''' </summary>
     Private Sub chkInstrumental_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkInstrumental.CheckedChanged
 
-        Dim rtbTemp As RichTextBox
+        Dim rtbTemp As RichTextBox = Nothing
 
         Try
 
@@ -734,6 +736,8 @@ Public Class frmMaintainSong
             End If
 
         Catch ex As Exception
+        Finally
+            If rtbTemp IsNot Nothing Then rtbTemp.Dispose()
         End Try
 
     End Sub
@@ -943,6 +947,7 @@ Public Class frmMaintainSong
         Dim contextMenuItem As Object
         Dim intComposerId As Integer
         Dim intRowIndex As Integer
+        Dim intRow As Integer
         Dim row As DataGridViewRow
 
         Try
@@ -1024,7 +1029,9 @@ Public Class frmMaintainSong
                         ' if deleted composer in dgvSelectedComposers delete that composer's row from datagrid.
                         With dgvSelectedComposers
 
-                            For Each row In .Rows
+                            For intRow = .Rows.Count - 1 To 0 Step -1
+
+                                row = .Rows(intRow)
 
                                 If row.Cells("Id").Value = intComposerId Then
 
@@ -1124,11 +1131,10 @@ Public Class frmMaintainSong
 
         Catch ex As Exception
 
-            ' On any failure the flag is set and the handler calls itself. The second pass skips
-            ' the Move, so it reads the record left current by MoveFirst.
-            Me.blnDataGridError = True
+            ' On any failure the cell is left empty, and later cells still move to their own row.
+            Me.blnDataGridError = False
 
-            dgvComposers_CellValueNeeded(sender, e)
+            e.Value = Nothing
 
         End Try
 
@@ -1515,7 +1521,8 @@ Public Class frmMaintainSong
 
             Me.intNumberOfCoposerRoleCombos = Me.intNumberOfCoposerRoleCombos - 1
 
-            Me.dgvSelectedComposers.Height = (17 * Me.dgvSelectedComposers.RowCount) + 1
+            ' The row is removed after this call, so the combo count is the new row count.
+            Me.dgvSelectedComposers.Height = (17 * Me.intNumberOfCoposerRoleCombos) + 1
             Me.dgvSelectedComposers.BringToFront()
 
         Catch ex As Exception
@@ -1689,8 +1696,8 @@ Public Class frmMaintainSong
                 End If
 
                 If e.KeyCode = Keys.Down Then
-                    If Me.dgvSelectedComposers.SelectedRows.Count < (Me.dgvSelectedComposers.RowCount - 1) Then
-                        If Me.dgvSelectedComposers.SelectedRows.Count > 0 Then
+                    If Me.dgvSelectedComposers.SelectedRows.Count > 0 Then
+                        If Me.dgvSelectedComposers.SelectedRows.Item(0).Index < (Me.dgvSelectedComposers.RowCount - 1) Then
                             Me.pnlSelectedComposers.VerticalScroll.Value = 17 * Me.dgvSelectedComposers.SelectedRows.Item(0).Index
                         End If
                     End If
