@@ -107,7 +107,7 @@ Public Class frmMaintainSongLyrics
 
             txtComposers.Top = txtSongName.Top + txtSongName.Height + 7
 
-            txtComposers.Left = txtSongName.Left + 7
+            txtComposers.Left = txtSongName.Left
 
             txtComposers.Width = Me.ClientSize.Width - 14
 
