@@ -52,9 +52,11 @@ Partial Public Class frmMaintainTrack
                     rsSong.Filter = ADODB.FilterGroupEnum.adFilterNone
                     'selected song composers
                     strNewComposer = FormatSongComposers(clsSelectedSong.ID, 0, "Name")
-                    ' When the new song has no composers, txtComposers keeps its earlier text.
+                    ' When the new song has no composers, txtComposers is cleared.
                     If Len(strNewComposer) > 0 Then
                         txtComposers.Text = "(" & strNewComposer & ")"
+                    Else
+                        txtComposers.Text = ""
                     End If
                     ResetSongClass(clsSelectedSong)
                 Else
@@ -84,6 +86,7 @@ Partial Public Class frmMaintainTrack
                     Else
                         dgvMultiTrack.SelectedRows(0).Cells("TrackInstrumental").Value = ""
                     End If
+                    rsSong.Filter = ADODB.FilterGroupEnum.adFilterNone
                     ResetSongClass(clsSelectedSong)
                 End If
             End If
@@ -351,6 +354,10 @@ Partial Public Class frmMaintainTrack
 
             cmbrecord = pnlAdditionalComposers.Controls("cmbComposerRole" & ComposerRoleNumber)
             pnlAdditionalComposers.Controls.Remove(cmbrecord)
+            If cmbrecord IsNot Nothing Then
+                RemoveHandler cmbrecord.DrawItem, AddressOf cmb_DrawItem
+                cmbrecord.Dispose()
+            End If
             cmbrecord = Nothing
 
             ' Later combos move up one 17 pixel row and are renamed one index lower, so the names
@@ -365,7 +372,7 @@ Partial Public Class frmMaintainTrack
             intNumberOfComposerRoleCombos = intNumberOfComposerRoleCombos - 1
 
             'resize grid and panel to hold new record within bounds
-            dgvAdditionalComposers.Height = (17 * dgvAdditionalComposers.RowCount) + 1
+            dgvAdditionalComposers.Height = (17 * intNumberOfComposerRoleCombos) + 1
             dgvAdditionalComposers.BringToFront()
         Catch ex As Exception
             ErrorProcess(ex)
@@ -437,7 +444,8 @@ Partial Public Class frmMaintainTrack
 
             ' Refreshes each row's SortName from rsComposer and drops rows, with their combos,
             ' whose composer ID is no longer found.
-            For Each drNewComposer In dgvAdditionalComposers.Rows
+            For intRowIndex As Integer = dgvAdditionalComposers.RowCount - 1 To 0 Step -1
+                drNewComposer = dgvAdditionalComposers.Rows(intRowIndex)
                 rsComposer.Filter = "ID = " & drNewComposer.Cells("Id").Value
                 If rsComposer.RecordCount > 0 Then
                     drNewComposer.Cells("SortName").Value = rsComposer.Fields("SortName").Value
@@ -455,7 +463,7 @@ Partial Public Class frmMaintainTrack
 
                 dgvAdditionalComposers.Rows(dgvAdditionalComposers.RowCount - 1).Selected = True
                 dgvAdditionalComposers.Rows(dgvAdditionalComposers.RowCount - 1).Cells(1).Selected = True
-                rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+                rsComposer.Filter = ADODB.FilterGroupEnum.adFilterNone
 
                 AddComposerRoleComboBoxesToForm(intNumberOfComposerRoleCombos, dgvAdditionalComposers.RowCount)
                 Dim cmbComposerRole As New ComboBox
