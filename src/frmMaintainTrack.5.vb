@@ -75,7 +75,7 @@ Partial Public Class frmMaintainTrack
                     End If
                 End If
                 If e.KeyCode = Keys.Down Then
-                    If dgvAdditionalComposers.SelectedRows.Count < dgvAdditionalComposers.RowCount - 1 Then
+                    If dgvAdditionalComposers.SelectedRows.Count > 0 AndAlso dgvAdditionalComposers.SelectedRows(0).Index < dgvAdditionalComposers.RowCount - 1 Then
                         If dgvAdditionalComposers.SelectedRows.Count > 0 Then
                             ' move so that below row is visible if cursor goes below visible area
                             pnlAdditionalComposers.VerticalScroll.Value = 17 * dgvAdditionalComposers.SelectedRows(0).Index
@@ -203,6 +203,7 @@ Partial Public Class frmMaintainTrack
             End If
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
 
@@ -226,7 +227,7 @@ Partial Public Class frmMaintainTrack
             blnSelectSongOkButton = False
 
             ' remove existing songs
-            For Each Row In dgvMultiTrack.Rows
+            For Each Row In New System.Collections.ArrayList(dgvMultiTrack.Rows)
                 ' Drops rows whose song no longer exists in rsSong, as they may have been deleted
                 ' during selection.
                 If Row.Cells("SongId").Value > 0 Then
@@ -477,12 +478,22 @@ Partial Public Class frmMaintainTrack
                     dgvMultiTrack.BeginEdit(False)
                 End If
 
+            End If
+
+        Catch ex As Exception
+            ErrorProcess(ex)
+        End Try
+
+    End Sub
+
+    Private Sub dgvMultiTrack_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvMultiTrack.CellEndEdit
+
+        Try
+            If dgvMultiTrack.Columns(e.ColumnIndex).Name = "Name" Then
                 If blnTrackMainSong Then
                     ' check if main Track - if so, no subtrack names are created or added
                 ElseIf blnNameConcatenated Then
-                    ' Runs before the edited value is committed to the cell, so the rebuilt name
-                    ' uses the cell's previous value. It also runs when the edit has just been
-                    ' rejected.
+                    ' Runs after the edited value is committed to the cell.
                     txtName.Text = ConcatenateMultiTrackName()
                 End If
             End If
