@@ -335,7 +335,8 @@ Partial Public Class frmMaintainTrack
             blnSelectArtistOkButton = False
 
             'Update any artists for first track
-            For Each dgvrQT In dgvArtists.Rows
+            For intRow As Integer = dgvArtists.RowCount - 1 To 0 Step -1
+                dgvrQT = dgvArtists.Rows(intRow)
                 ' Each grid artist is looked up again, because the select form may have renamed or
                 ' deleted it.
                 rsArtist.Filter = "ID = " & dgvrQT.Cells("Id").Value
@@ -535,9 +536,9 @@ Partial Public Class frmMaintainTrack
             'Open ArtistRole form
             AddLookupData("Artist_Role")
 
-            ' The name suffix is intCounter - 1, so this refills cmbArtistRole1 up to the last
+            ' The name suffix is intCounter - 1, so this refills cmbArtistRole0 up to the last
             ' row's combo with the new roles.
-            For intCounter = 2 To dgvArtists.RowCount
+            For intCounter = 1 To dgvArtists.RowCount
                 cboBox = pnlArtists.Controls.Item("cmbArtistRole" & intCounter - 1)
 
                 PopulateArtistRoleComboBox(cboBox)
@@ -638,7 +639,7 @@ Partial Public Class frmMaintainTrack
                 End If
 
                 If e.KeyCode = Keys.Down Then
-                    If dgvArtists.SelectedRows.Count < dgvArtists.RowCount - 1 Then
+                    If dgvArtists.SelectedRows.Count > 0 AndAlso dgvArtists.SelectedRows(0).Index < dgvArtists.RowCount - 1 Then
                         If dgvArtists.SelectedRows.Count > 0 Then
                             ' Pressing down scrolls the panel to the currently selected row.
                             pnlArtists.VerticalScroll.Value = (17 * dgvArtists.SelectedRows(0).Index)
