@@ -8,6 +8,8 @@ Partial Public Class frmMaintainTrack
     ' Number of Artist Role combo boxes and Format of Track Sub-Numbers
     ' Track Cancelled from Add-on
 
+    Private blnTrackSaveFailed As Boolean
+
     Private Sub RemoveArtistRoleComboBox(ByVal ArtistRoleNumber As Integer)
 
         Dim cmbTextBox As ComboBox
@@ -19,13 +21,12 @@ Partial Public Class frmMaintainTrack
             sh = 0
             cmbTextBox = New ComboBox
 
-            ' Zero is treated as the first combo, because the combos are named from
-            ' "cmbArtistRole1" upward.
+            ' Zero is the first combo, because the combos are named from "cmbArtistRole0"
+            ' upward.
             If ArtistRoleNumber = 0 Then
-                cmbTextBox = pnlArtists.Controls("cmbArtistRole" & CStr(1))
+                cmbTextBox = pnlArtists.Controls("cmbArtistRole" & CStr(0))
                 pnlArtists.Controls.Remove(cmbTextBox)
                 cmbTextBox = Nothing
-                ArtistRoleNumber = 1
             Else
 
                 cmbTextBox = pnlArtists.Controls("cmbArtistRole" & CStr(ArtistRoleNumber))
@@ -45,8 +46,9 @@ Partial Public Class frmMaintainTrack
             Next sh
 
             intNumberofArtistRoleCombos = intNumberofArtistRoleCombos - 1
-            ' The grid is sized to 17 pixels per row plus 1, so 3 rows give a height of 52.
-            dgvArtists.Height = 17 * dgvArtists.RowCount + 1
+            ' The grid is sized to 17 pixels per combo plus 1, so 3 combos give a height of 52. The
+            ' row is removed after this call, so the combo count is the new row count.
+            dgvArtists.Height = 17 * intNumberofArtistRoleCombos + 1
             dgvArtists.BringToFront()
 
 
@@ -69,6 +71,10 @@ Partial Public Class frmMaintainTrack
             intCount = 0
 
             SaveTrack()
+            If blnTrackSaveFailed Then
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End If
 
             ' Both buttons share this handler and are told apart by name. The call is late-bound,
             ' so a renamed button drops through without doing anything.
@@ -116,10 +122,10 @@ Partial Public Class frmMaintainTrack
 
                     ' Delete additional Artist combo boxes 
                     intCount = intNumberofArtistRoleCombos
-                    ' This runs one fewer time than there are artist combos, so 3 combos gives 2
+                    ' This runs once for each artist combo, so 3 combos gives 3
                     ' calls; the counter is then forced to zero.
-                    For sh = 0 To intCount - 2
-                        Call RemoveArtistRoleComboBox(1)
+                    For sh = 0 To intCount - 1
+                        Call RemoveArtistRoleComboBox(0)
                     Next sh
                     ' Delete Additional Artists Grid
                     dgvArtists.Rows.Clear()
@@ -165,7 +171,6 @@ Partial Public Class frmMaintainTrack
             blnCancelled = True
             ' Clearing this tells the disc form that no track was added when the window closes.
             blnTrackAdded = False
-            blnCancelled = False
 
             Me.Close()
 
@@ -299,6 +304,8 @@ Partial Public Class frmMaintainTrack
 
         Try
 
+            blnTrackSaveFailed = False
+
             ' With no combos this is ReDim to -1, which gives an empty array and not an error.
             ReDim arrArtistRoleID(intNumberofArtistRoleCombos - 1)
             ReDim arrComposerRoleID(intNumberOfComposerRoleCombos - 1)
@@ -353,6 +360,7 @@ Partial Public Class frmMaintainTrack
 
         Catch exError As Exception
             ErrorProcess(exError)
+            blnTrackSaveFailed = True
         End Try
 
     End Sub
