@@ -20,7 +20,7 @@ Public Class frmMaintainWishlistAlbum
     Private Sub frmMaintainWishlistAlbum_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             'Remove any current maintain mode
-            strMaintainDiscographyAlbumMode = ""
+            strMaintainWishlistAlbumMode = ""
             'Reset any data in the Wishlist object.
             ResetWishlistClass(clsSelectedWishlist)
         Catch ex As Exception
@@ -428,7 +428,8 @@ Public Class frmMaintainWishlistAlbum
             blnSelectArtistOkButton = False
             'Select the artist selected in the select artist screen and add it to the screen
             'Remove any artists no longer in the database
-            For Each dgRowArtist In dgvArtists.Rows
+            For intRow As Integer = dgvArtists.RowCount - 1 To 0 Step -1
+                dgRowArtist = dgvArtists.Rows(intRow)
                 ' Rows whose artist ID no longer has a record in rsArtist are removed along with
                 ' their role combo. Rows that still match get the current name.
                 rsArtist.Filter = "ID = " & dgRowArtist.Cells("Id").Value
@@ -620,8 +621,8 @@ Public Class frmMaintainWishlistAlbum
                     End If
                 ElseIf e.KeyCode = Keys.Down Then
                     'If there are rows selected then don't do anything
-                    If dgvArtists.SelectedRows.Count < dgvArtists.RowCount - 1 Then
-                        If dgvArtists.SelectedRows.Count > 0 Then
+                    If dgvArtists.SelectedRows.Count > 0 Then
+                        If dgvArtists.SelectedRows(0).Index < dgvArtists.RowCount - 1 Then
                             ' 17 * index puts the currently selected row at the top of the panel.
                             ' For example, index 2 gives 34.
                             pnlArtists.VerticalScroll.Value = 17 * dgvArtists.SelectedRows(0).Index
@@ -767,11 +768,10 @@ Public Class frmMaintainWishlistAlbum
 
             'Remove the relevent combo box
             If ArtistRoleNumber = 0 Then
-                'If the selected combo box is the first one (ie index zero) then the combo box with index 1 is that one to be deleted
-                cmbArtistRole = pnlArtists.Controls.Item("cmbArtistRole" & 1)
+                'If the selected combo box is the first one (ie index zero) then the combo box with index 0 is the one to be deleted
+                cmbArtistRole = pnlArtists.Controls.Item("cmbArtistRole" & 0)
                 pnlArtists.Controls.Remove(cmbArtistRole)
                 cmbArtistRole = Nothing
-                ArtistRoleNumber = 1
             Else
                 'All other removed article types have the same index
                 cmbArtistRole = pnlArtists.Controls.Item("cmbArtistRole" & ArtistRoleNumber)
@@ -793,9 +793,9 @@ Public Class frmMaintainWishlistAlbum
             'Decrease the count for the number of article type combo boxes
             intNumberOfArtistRoleCombos = intNumberOfArtistRoleCombos - 1
 
-            'Reset the NumberArticles to reflect the number of rows in the datagrid (which has already been changed.)
+            'Reset the height to reflect the number of combo boxes, which equals the number of rows in the datagrid once the row is removed.
             'The height of the datagrid is the (number of rows * 17) + 1 pixel for the header
-            dgvArtists.Height = (17 * dgvArtists.RowCount) + 1
+            dgvArtists.Height = (17 * intNumberOfArtistRoleCombos) + 1
             'As the datagrid now has a scroll bar, bring it to the front so that the article type combo box doesn't cover the scroll bar.
             dgvArtists.BringToFront()
         Catch ex As Exception
@@ -809,8 +809,10 @@ Public Class frmMaintainWishlistAlbum
             If e.KeyCode = Keys.Enter Then
                 e.SuppressKeyPress = True 'It a key press enter then set the system to ignore it as it may propagate other non relevent controls
                 'If the enter key has been pressed then calculate the pay details
-                SaveWishlistAlbum()
-                Me.Close()
+                If btnSave.Enabled Then
+                    SaveWishlistAlbum()
+                    Me.Close()
+                End If
             End If
         Catch ex As Exception
             ErrorProcess(ex)
@@ -828,8 +830,10 @@ Public Class frmMaintainWishlistAlbum
             If e.KeyCode = Keys.Enter Then
                 e.SuppressKeyPress = True 'It a key press enter then set the system to ignore it as it may propagate other non relevent controls
                 'If the enter key has been pressed then calculate the pay details
-                SaveWishlistAlbum()
-                Me.Close()
+                If btnSave.Enabled Then
+                    SaveWishlistAlbum()
+                    Me.Close()
+                End If
             End If
         Catch ex As Exception
             ErrorProcess(ex)
@@ -1024,7 +1028,7 @@ Public Class frmMaintainWishlistAlbum
                     Me.Close()
                 Case "btnSaveAdd"
                     'Set the maintain mode to add
-                    strMaintainDiscographyAlbumMode = "Add"
+                    strMaintainWishlistAlbumMode = "Add"
                     'Reset any data on the form
                     ResetWishlistClass(clsSelectedWishlist)
                     ' Save + clears the album fields but keeps the artist grid, its role combos
