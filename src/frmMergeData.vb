@@ -71,17 +71,18 @@ Public Class frmMergeData
             dgvMergeData.VirtualMode = True
 
             ' Picks the stored sort row by whether field 1 is Name or Sort_Name. If the filter
-            ' matches no row, reading SortField fails and the rest of Load is skipped through
-            ' ErrorProcess.
+            ' matches no row, the stored sort is skipped and the recordset keeps its order.
             If Trim(rsGeneric.Fields(1).Name.ToString) = "Name" Then
-                rsDataGridProperties.Filter = "DataGridName = 'dgvSelectionGridName' and ColumnName = 'Name'"
+                rsDataGridProperties.Filter = "DataGridName = '" & dgvMergeData.Name & "Name' and ColumnName = 'Name'"
             Else
-                rsDataGridProperties.Filter = "DataGridName = 'dgvSelectionGridSort_Name' and ColumnName = 'Sort_Name'"
+                rsDataGridProperties.Filter = "DataGridName = '" & dgvMergeData.Name & "Sort_Name' and ColumnName = 'Sort_Name'"
             End If
 
             ' The sort is applied before the first population, so the grid opens already in the
             ' stored order.
-            rsGeneric.Sort = rsDataGridProperties.Fields("SortField").Value
+            If Not rsDataGridProperties.EOF Then
+                rsGeneric.Sort = rsDataGridProperties.Fields("SortField").Value
+            End If
             ' Clears the filter straight after reading SortField, so other users of
             ' rsDataGridProperties see every row again.
             rsDataGridProperties.Filter = ADODB.FilterGroupEnum.adFilterNone
@@ -326,22 +327,21 @@ Public Class frmMergeData
 
             rsGeneric.MoveFirst()
 
-            ' After a failed call, the retry skips the Move and reads the first record, so the
-            ' cell shows the first record's value. The flag is cleared once a value has been read.
-            If blnDataGridError = True Then
-                e.Value = rsGeneric.Fields(dgvMergeData.Columns(e.ColumnIndex).Name).Value
-            Else
-                rsGeneric.Move(e.RowIndex)
-                e.Value = rsGeneric.Fields(dgvMergeData.Columns(e.ColumnIndex).Name).Value
-            End If
+            ' The flag is cleared once a value has been read.
+            rsGeneric.Move(e.RowIndex)
+            e.Value = rsGeneric.Fields(dgvMergeData.Columns(e.ColumnIndex).Name).Value
 
             blnDataGridError = False
 
         Catch ex As Exception
-            ' Sets the flag and calls this handler again with the same arguments, so the retry
-            ' takes the no-Move branch above.
-            blnDataGridError = True
-            dgvSelectionGrid_CellValueNeeded(sender, e)
+            ' Sets the flag and calls this handler again with the same arguments. If the retry
+            ' fails too, the flag is cleared and the cell is left empty.
+            If blnDataGridError = False Then
+                blnDataGridError = True
+                dgvSelectionGrid_CellValueNeeded(sender, e)
+            Else
+                blnDataGridError = False
+            End If
         End Try
 
     End Sub
