@@ -385,7 +385,7 @@ Public Class frmOptions
             btnButton.Left = CInt(LeftOfColumn + OPTIONS_LABEL_WIDTH + 7 + 7 + 184)
             btnButton.Text = "..."
             AddHandler btnButton.Click, AddressOf btnBrowseDirectory_Click
-            dlgFileBrowser.Description = BrowseDirectoryBoxDescription
+            btnButton.Tag = BrowseDirectoryBoxDescription
             ctl.Controls.Add(btnButton)
 
         Catch excep As Exception
@@ -497,7 +497,7 @@ Public Class frmOptions
             Else
                 ValidateInputData = True
             End If
-            rsOptionsGroup.Filter = ADODB.FilterGroupEnum.adFilterAffectedRecords
+            rsOptionsItems.Filter = ADODB.FilterGroupEnum.adFilterNone
 
         Catch excep As Exception
             Call ErrorProcess(excep)
@@ -510,6 +510,7 @@ Public Class frmOptions
             ' The text box is looked up by name in the same parent as the button.
             Dim cntr As Control = CType(sender.parent, Control)
             Directory = cntr.Controls(Mid(sender.name, 4))
+            dlgFileBrowser.Description = CStr(sender.tag)
 
             If Directory Is Nothing Then
             Else
