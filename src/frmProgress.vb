@@ -671,7 +671,7 @@ Public Class frmProgress
             'explicitly clean up
             obj = Nothing
         Else
-            displayReportImpl(obj)
+            catalogueUtilsEndProcessingImpl(obj)
             'explicitly clean up
             obj = Nothing
         End If
