@@ -1023,71 +1023,43 @@ Public Class frmReportParameters
                     ' pattern.
                     If rsArtist.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsArtist.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsArtist.Move(e.RowIndex - 1)
-                    End If
+                    rsArtist.Move(e.RowIndex - 1)
                     e.Value = rsArtist.Fields(sender.Columns(e.ColumnIndex).Name).Value
 
                 Case "ArtistType"
                     If rsArtistType.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsArtistType.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsArtistType.Move(e.RowIndex - 1)
-                    End If
+                    rsArtistType.Move(e.RowIndex - 1)
                     e.Value = rsArtistType.Fields(sender.Columns(e.ColumnIndex).Name).Value
 
                 Case "ComposerSortName"
                     If rsComposer.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsComposer.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsComposer.Move(e.RowIndex - 1)
-                    End If
+                    rsComposer.Move(e.RowIndex - 1)
                     e.Value = rsComposer.Fields(sender.Columns(e.ColumnIndex).Name).Value
 
                 Case "MediaType"
                     If rsMediaType.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsMediaType.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsMediaType.Move(e.RowIndex - 1)
-                    End If
+                    rsMediaType.Move(e.RowIndex - 1)
                     e.Value = rsMediaType.Fields(sender.Columns(e.ColumnIndex).Name).Value
 
                 Case "MediaTypeTop8"
                     If rsMediaType.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsMediaType.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsMediaType.Move(e.RowIndex - 1)
-                    End If
+                    rsMediaType.Move(e.RowIndex - 1)
                     e.Value = rsMediaType.Fields(sender.Columns(e.ColumnIndex).Name).Value
                 Case "Merchant"
                     If rsMerchant.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsMerchant.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsMerchant.Move(e.RowIndex - 1)
-                    End If
+                    rsMerchant.Move(e.RowIndex - 1)
                     e.Value = rsMerchant.Fields(sender.Columns(e.ColumnIndex).Name).Value
 
                 Case "PurchaseYear"
 
                     If rsPurchaseYear.RecordCount = 0 Or blnDataGridClear Then Exit Sub
                     rsPurchaseYear.MoveFirst()
-                    If blnDataGridError Then
-                        'Do not add the next row
-                    Else
-                        rsPurchaseYear.Move(e.RowIndex - 1)
-                    End If
+                    rsPurchaseYear.Move(e.RowIndex - 1)
                     e.Value = rsPurchaseYear.Fields(sender.Columns(e.ColumnIndex).Name).Value
             End Select
 
@@ -1095,11 +1067,15 @@ Public Class frmReportParameters
             blnDataGridError = False
         Catch ex As Exception
             ' If reading a cell fails, for example when Move goes past the last record, the flag
-            ' is set and the handler runs again for the same cell. On that pass the Move is
-            ' skipped, so the cell shows the first record's value. The flag is cleared after the
-            ' next read that succeeds.
-            blnDataGridError = True
-            dgv_CellValueNeeded(sender, e)
+            ' is set and the handler runs again for the same cell. The flag is cleared after the
+            ' next read that succeeds. If that pass fails too, the flag is cleared and the cell
+            ' is left empty.
+            If blnDataGridError Then
+                blnDataGridError = False
+            Else
+                blnDataGridError = True
+                dgv_CellValueNeeded(sender, e)
+            End If
         End Try
     End Sub
     Private Sub dgv_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -1658,6 +1634,7 @@ Public Class frmReportParameters
             'also thereby allows the routine to handle multiple instances
             Close()
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             ErrorProcess(ex)
         End Try
     End Sub
