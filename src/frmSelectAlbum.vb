@@ -284,14 +284,7 @@ Public Class frmSelectAlbum
             'Move to first record in recordset
             rsSelectAlbum.MoveFirst()
             'Move to required record
-            If blnDataGridError Then
-
-            Else
-
-                ' Skipped while blnDataGridError is set; the cell is then read from the first
-                ' record.
-                rsSelectAlbum.Move(e.RowIndex)
-            End If
+            rsSelectAlbum.Move(e.RowIndex)
 
             Select Case dgvSelectAlbum.Columns.Item(e.ColumnIndex).CellType.Name
 
@@ -305,16 +298,22 @@ Public Class frmSelectAlbum
                             If rsSelectAlbum.Fields("PictureThumbnail").Value <> "" And _
                                System.IO.File.Exists(rsSelectAlbum.Fields("PictureThumbnail").Value) Then
                                 fs = New FileStream(rsSelectAlbum.Fields("PictureThumbnail").Value, FileMode.Open, FileAccess.Read)
-                                img = System.Drawing.Image.FromStream(fs)
-                                fs.Dispose()
+                                Using fs
+                                    Using imgThumb As Image = System.Drawing.Image.FromStream(fs)
+                                        img = New Bitmap(imgThumb)
+                                    End Using
+                                End Using
                             ElseIf rsSelectAlbum.Fields("Picture").Value <> "" And _
                                    System.IO.File.Exists(rsSelectAlbum.Fields("Picture").Value) Then
 
                                 Dim imgTmp As Image = Nothing
 
                                 fs = New FileStream(rsSelectAlbum.Fields("Picture").Value, FileMode.Open, FileAccess.Read)
-                                img = System.Drawing.Image.FromStream(fs)
-                                fs.Dispose()
+                                Using fs
+                                    Using imgPicture As Image = System.Drawing.Image.FromStream(fs)
+                                        img = New Bitmap(imgPicture)
+                                    End Using
+                                End Using
                             Else
                                 img = Nothing
                             End If
@@ -388,10 +387,14 @@ Public Class frmSelectAlbum
 
         Catch ex As Exception
 
-            ' A failed read sets the flag and runs the handler again. On that second pass the Move
-            ' is skipped, so the cell is read from the first record instead of row e.RowIndex.
-            blnDataGridError = True
-            dgvSelectAlbum_CellValueNeeded(sender, e)
+            ' A failed read sets the flag and runs the handler again for the same row. If that
+            ' second pass fails too, the flag is cleared and the cell is left empty.
+            If blnDataGridError Then
+                blnDataGridError = False
+            Else
+                blnDataGridError = True
+                dgvSelectAlbum_CellValueNeeded(sender, e)
+            End If
 
         End Try
 
@@ -996,6 +999,8 @@ Public Class frmSelectAlbum
 
         Catch ex As Exception
 
+            ErrorProcess(ex)
+
         End Try
 
     End Sub
@@ -1022,6 +1027,7 @@ Public Class frmSelectAlbum
                 arrFilterField(1) = "ArtistName"
                 PopulateJITDataGrid(rsSelectAlbum, dgvSelectAlbum, dgvSelectAlbum.Name, _
                                     "NormalHeight", arrFilter, arrFilterField, clsSelectedAlbum.ID, False)
+                SetButtonState()
             End If
 
             txtFilterName.Focus()
