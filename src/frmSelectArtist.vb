@@ -220,7 +220,8 @@ Public Class frmSelectArtist
             'This is OK as the default recordset is a static client side recordset
             rsArtist.MoveFirst()
             If blnDataGridError Then
-
+                'Retry the move to the correct record
+                rsArtist.Move(e.RowIndex, 0)
             Else
                 'Move to the correct record using the row id passed by the datagrid
                 rsArtist.Move(e.RowIndex, 0)
@@ -236,9 +237,13 @@ Public Class frmSelectArtist
             'Try again, this will happen the first time some one views the data grid offset
             'This bug has happened fewer times when try again is implemented properly
             'Bug can happen without this, it just doesn't display values
-            blnDataGridError = True
+            If Not blnDataGridError Then
+                blnDataGridError = True
 
-            Call dgvSelectArtist_CellValueNeeded(sender, e)
+                Call dgvSelectArtist_CellValueNeeded(sender, e)
+            Else
+                blnDataGridError = False
+            End If
         End Try
     End Sub
 
