@@ -12,8 +12,7 @@ Public Class frmSelectCatalogueAlbum
 
     Dim intSelectedItunesAlbumID As Boolean = False 'If this is set then only that ID is extracted from the table
     ''' <summary>
-    ''' Starts True, so the first value request after the form opens reads from the first record
-    ''' without calling Move.
+    ''' Starts True, so a failed first value request after the form opens is not retried.
     ''' </summary>
     Dim blnDataGridError As Boolean = True
 
@@ -235,15 +234,7 @@ Public Class frmSelectCatalogueAlbum
                     If rsItunesAlbum.RecordCount = 0 Or blnDataGridClear Then Exit Sub
 
                     rsItunesAlbum.MoveFirst()
-
-                    ' After a failed read the next request takes its value from the first record
-                    ' instead of moving by row index. The flag is cleared again after the next
-                    ' read that succeeds.
-                    If blnDataGridError Then
-                        'if there is an error then navigate to the first record
-                    Else
-                        rsItunesAlbum.Move(e.RowIndex)
-                    End If
+                    rsItunesAlbum.Move(e.RowIndex)
 
                     ' Only text box columns tagged "Normal" are filled, and the column Name must
                     ' match a field name in the recordset.
@@ -262,12 +253,7 @@ Public Class frmSelectCatalogueAlbum
                     If rsMP3Album.RecordCount = 0 Or blnDataGridClear Then Exit Sub
 
                     rsMP3Album.MoveFirst()
-
-                    If blnDataGridError Then
-                        'if there is an error then navigate to the first record
-                    Else
-                        rsMP3Album.Move(e.RowIndex)
-                    End If
+                    rsMP3Album.Move(e.RowIndex)
 
                     Select Case dgvSelectCatalogueAlbum.Columns(e.ColumnIndex).CellType.Name
 
@@ -285,8 +271,12 @@ Public Class frmSelectCatalogueAlbum
 
         Catch
 
-            ' The flag is set before the handler is called again, so that second pass reads from
-            ' the first record without Move.
+            ' The flag is set before the handler is called again, so the same row is read only
+            ' once more; if that fails too, the flag is cleared and the cell is left empty.
+            If blnDataGridError Then
+                blnDataGridError = False
+                Exit Sub
+            End If
             blnDataGridError = True
 
             'Error is likely to occur if the datagrid is re-sized.  An error is trapped during autoresizing.  Therefore, when the error is found
@@ -454,12 +444,16 @@ Public Class frmSelectCatalogueAlbum
             ' Up and Down in either filter box move the grid selection by one row while focus
             ' stays in the box. The bounds checks keep the row index between 0 and RowCount - 1.
             If e.KeyCode = Keys.Up And dgvSelectCatalogueAlbum.SelectedRows(0).Index > 0 Then
-                dgvSelectCatalogueAlbum.Rows(dgvSelectCatalogueAlbum.SelectedRows(0).Index - 1).Selected = True
+                Dim intNewRow As Integer = dgvSelectCatalogueAlbum.SelectedRows(0).Index - 1
+                dgvSelectCatalogueAlbum.ClearSelection()
+                dgvSelectCatalogueAlbum.Rows(intNewRow).Selected = True
                 dgvSelectCatalogueAlbum.Rows(dgvSelectCatalogueAlbum.SelectedRows(0).Index).Cells("Name").Selected = True
             End If
 
             If e.KeyCode = Keys.Down And dgvSelectCatalogueAlbum.SelectedRows(0).Index < dgvSelectCatalogueAlbum.RowCount - 1 Then
-                dgvSelectCatalogueAlbum.Rows(dgvSelectCatalogueAlbum.SelectedRows(0).Index + 1).Selected = True
+                Dim intNewRow As Integer = dgvSelectCatalogueAlbum.SelectedRows(0).Index + 1
+                dgvSelectCatalogueAlbum.ClearSelection()
+                dgvSelectCatalogueAlbum.Rows(intNewRow).Selected = True
                 dgvSelectCatalogueAlbum.Rows(dgvSelectCatalogueAlbum.SelectedRows(0).Index).Cells("Name").Selected = True
             End If
         Catch excError As Exception
@@ -850,6 +844,7 @@ Public Class frmSelectCatalogueAlbum
                 arrFilterField(1) = "ArtistName"
 
                 PopulateJITDataGrid(rsMP3Album, dgvSelectCatalogueAlbum, dgvSelectCatalogueAlbum.Name, "NormalHeight", arrFilter, arrFilterField, intSelectedID, False)
+                blnCatalgoueAlbumChanged = False
                 EnableButtons()
             Else
                 ' The filter is rebuilt from the text boxes, and an empty result clears it.
