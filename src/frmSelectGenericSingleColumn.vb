@@ -14,8 +14,8 @@ Public Class frmSelectGenericSingleColumn
     ''' </summary>
     Private blnResetVariables As Boolean = True
     ''' <summary>
-    ''' Set when reading a cell fails. The retry in CellValueNeeded then reads from the first record
-    ''' instead of the requested row. A later successful read clears it.
+    ''' Set when reading a cell fails, so CellValueNeeded retries the requested row only once. A
+    ''' later successful read or a second failure clears it.
     ''' </summary>
     Private blnDataGridError As Boolean = False
     ''' <summary>
@@ -248,21 +248,20 @@ Public Class frmSelectGenericSingleColumn
             'Go to the first record
             rsGeneric.MoveFirst()
 
-            'Move to correct record if we haven't just experienced an error
-            'If we've just experienced an error we stay on the first record
-            If blnDataGridError Then
-                'Stay on the first record
-            Else
-                rsGeneric.Move(e.RowIndex)
-            End If
+            'Move to correct record
+            rsGeneric.Move(e.RowIndex)
 
             'Show data
             e.Value = rsGeneric.Fields(dgvSelectionGrid.Columns(e.ColumnIndex).Name).Value
             blnDataGridError = False
 
         Catch Excep As Exception
-            ' The handler calls itself once more with the flag set, so the cell shows the first
-            ' record's value instead of staying empty. No message is shown.
+            ' The handler calls itself once more with the flag set; if that fails too, the cell
+            ' stays empty. No message is shown.
+            If blnDataGridError Then
+                blnDataGridError = False
+                Exit Sub
+            End If
             blnDataGridError = True
             'No message displayed to user because this error is handled in this routine
             dgvSelectionGrid_CellValueNeeded(sender, e)
