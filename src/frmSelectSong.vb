@@ -23,8 +23,8 @@ Public Class frmSelectSong
     ''' </summary>
     Private blnResetVariables As Boolean = True
     ''' <summary>
-    ''' Set when reading a cell fails. The retry then skips the row move and reads from the first
-    ''' record; a good read clears it.
+    ''' Set when reading a cell fails, so the cell is retried only once from its own row; a good
+    ''' read or a second failure clears it.
     ''' </summary>
     Private blnDataGridError As Boolean = False
 
@@ -362,12 +362,8 @@ Public Class frmSelectSong
             ' record's position under the current sort and filter.
             rsSelectSong.MoveFirst()
 
-            '*** Infinite loop so we don't need to retry more than once
-            If blnDataGridError Then
-            Else
-                ' Skipped on the retry after an error, so the retry reads the first record.
-                rsSelectSong.Move(e.RowIndex)
-            End If
+            '*** The first try and the retry both read the cell's own row
+            rsSelectSong.Move(e.RowIndex)
 
             '*** In the case of an error, and multiple artists displayed...
             If rsSelectSong("MoreComposers").Value = "Y" And dgvSelectSong.Columns(e.ColumnIndex).Name = "ComposerDisplayName" Then
@@ -387,9 +383,14 @@ Public Class frmSelectSong
 
         Catch ex As Exception
             'Caused by "download all lyrics" command clicked but dialogbox not confirmed
-            blnDataGridError = True
-            ' Retries once with blnDataGridError set, reading from the first record.
-            Call dgvSelectSong_CellValueNeeded(sender, e)
+            If blnDataGridError Then
+                ' The retry failed as well, so the cell is left empty.
+                blnDataGridError = False
+            Else
+                blnDataGridError = True
+                ' Retries once with blnDataGridError set.
+                Call dgvSelectSong_CellValueNeeded(sender, e)
+            End If
         End Try
     End Sub
 
@@ -444,9 +445,11 @@ Public Class frmSelectSong
 
             '*** Do action depending upon which mode was invoked
             If blnSelectSongOkButton Then
-                Call SelectSong()
+                If e.RowIndex >= 0 Then
+                    Call SelectSong()
+                End If
             Else
-                ' In track mode a double-click always selects; in maintenance mode only after a
+                ' In track mode a double-click on a row selects; in maintenance mode only after a
                 ' plain left click on a cell.
                 If blnAllowMaintain Then
                     Call MaintainSelectedSong()
@@ -721,6 +724,7 @@ Public Class frmSelectSong
 
                     '*** Exit if no internet connection
                     If Not IsConnectedToInternet(True) Then
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
 
