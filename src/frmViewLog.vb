@@ -203,7 +203,7 @@ Public Class frmViewLog
 	Public Function SaveLog() As Boolean
 		'Save log.
 
-		Dim txtfile As System.IO.StreamWriter
+		Dim txtfile As System.IO.StreamWriter = Nothing
 		Dim x2 As Integer
         Dim line_of_data As String
 			
@@ -223,6 +223,12 @@ Public Class frmViewLog
             SaveLog = True
 
 		Catch ex As Exception
+			If txtfile IsNot Nothing Then
+				Try
+					txtfile.Close()
+				Catch
+				End Try
+			End If
 			SaveLog = False
 		End Try
 		
