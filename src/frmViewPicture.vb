@@ -141,6 +141,8 @@ Public Class frmViewPicture
         Dim blnResizeForAll As Boolean = False
         Dim intTempFormClientHeight As Integer = 0
         Dim intTempFormClientWidth As Integer = 0
+        Dim intThisPictureHeight As Integer = 0
+        Dim intThisPictureWidth As Integer = 0
 
         Try
 
@@ -172,14 +174,8 @@ Public Class frmViewPicture
 
                     ' Width and height maxima are kept separately, so they may come from different
                     ' pictures.
-                    If pctViewPicture.Image.Size.Height > intPictureHeight Then
-                        intPictureHeight = pctViewPicture.Image.Size.Height
-
-                    End If
-
-                    If pctViewPicture.Image.Size.Width > intPictureWidth Then
-                        intPictureWidth = pctViewPicture.Image.Size.Width
-                    End If
+                    intThisPictureHeight = pctViewPicture.Image.Size.Height
+                    intThisPictureWidth = pctViewPicture.Image.Size.Width
 
                     ' Adjust width if picture width > work area width
                     If pctViewPicture.Image.Size.Width > SystemInformation.WorkingArea.Width Then
@@ -191,12 +187,12 @@ Public Class frmViewPicture
 
 
                         ' Keep height to same ratio
-                        intPictureHeight = intPictureHeight * (pctViewPicture.Width / intPictureWidth)
-                        intPictureWidth = pctViewPicture.Width 'there is statement to set to width + 14 later!
+                        intThisPictureHeight = intThisPictureHeight * (pctViewPicture.Width / intThisPictureWidth)
+                        intThisPictureWidth = pctViewPicture.Width 'there is statement to set to width + 14 later!
                     End If
 
                     ' Adjust height if picture height + others + borders is > work area height
-                    If pctViewPicture.Image.Size.Height + 24 + 28 + SystemInformation.CaptionHeight + (2 * BorderSize) + 21 + 50 > SystemInformation.WorkingArea.Height Then
+                    If intThisPictureHeight + 24 + 28 + SystemInformation.CaptionHeight + (2 * BorderSize) + 21 + 50 > SystemInformation.WorkingArea.Height Then
 
 
                         ' Zoom keeps the picture's aspect ratio inside the reduced box. The height
@@ -205,8 +201,16 @@ Public Class frmViewPicture
                         pctViewPicture.Height = SystemInformation.WorkingArea.Height - 24 - 28 - SystemInformation.CaptionHeight - (2 * BorderSize) - 21 - 50
 
                         'Reduce width by ratio as well
-                        intPictureWidth = intPictureWidth * (pctViewPicture.Height / intPictureHeight)
-                        intPictureHeight = pctViewPicture.Height
+                        intThisPictureWidth = intThisPictureWidth * (pctViewPicture.Height / intThisPictureHeight)
+                        intThisPictureHeight = pctViewPicture.Height
+                    End If
+
+                    If intThisPictureHeight > intPictureHeight Then
+                        intPictureHeight = intThisPictureHeight
+                    End If
+
+                    If intThisPictureWidth > intPictureWidth Then
+                        intPictureWidth = intThisPictureWidth
                     End If
 
                     rsViewPicture.MoveNext()
@@ -234,8 +238,8 @@ Public Class frmViewPicture
 
                 If ClientSize.Height < MinimumSize.Height Then
                     ClientSize = New Size(ClientSize.Width, MinimumSize.Height)
-                    ' Centres the picture vertically in the space above the close button.
-                    pctViewPicture.Top = (ClientSize.Height - 7 - btnClose.Height - pctViewPicture.Height) / 2
+                    ' Centres the picture vertically in the space above the caption and notes.
+                    pctViewPicture.Top = (ClientSize.Height - 7 - btnClose.Height - 21 - 50 - pctViewPicture.Height) / 2
                 End If
 
             End If
