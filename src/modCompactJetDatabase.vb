@@ -94,9 +94,9 @@ Module modCompactJetDatabase
                 End If
                 CreateDir(strPrevBackupDirectory)
 
-                ' Only the first character of the OS version is compared. For example, "6.1.7601"
+                ' Only the major part of the OS version is compared. For example, "6.1.7601"
                 ' gives 6, which takes the zip path.
-                If clsReferenceData.DatabaseBackupCompress And My.Computer.Info.OSVersion.Substring(0, 1) > 5 Then
+                If clsReferenceData.DatabaseBackupCompress And CInt(My.Computer.Info.OSVersion.Split("."c)(0)) > 5 Then
 
                     strBackupFile = strBackupFile.Replace(".mdb", ".zip")
 
@@ -151,6 +151,8 @@ Module modCompactJetDatabase
                 intNumberZipTries = intNumberZipTries + 1
                 Thread.Sleep(200)
                 CheckIfFileIsZipped(Shell, strBackupFile)
+            Else
+                Throw
             End If
         End Try
     End Sub
