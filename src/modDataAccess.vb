@@ -519,13 +519,14 @@ Module modDataAccess
                 My.Settings.DatabaseDirectory = strDataBaseDirectory
                 My.Settings.DatabaseName = strDatabaseName
                 If blnPopulateRs Then
-                    Main(True, True)
+                    blnOK = Main(True, True)
                 Else
-                    Main(True, True)
+                    blnOK = Main(True, True)
                 End If
-                blnOK = True
 
-                strDatabaseResult = "DatabaseOpened"
+                If blnOK Then
+                    strDatabaseResult = "DatabaseOpened"
+                End If
                 Cursor.Current = Cursors.Default
             End If
             ' Cleared whether or not the dialog was confirmed.
