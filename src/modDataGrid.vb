@@ -413,6 +413,7 @@ Module modDataGrid
                             Else
                                 DataGrid.Rows(intCount).Height = 17
                             End If
+                            rtbTemp.Dispose()
 
                         Case "Image"
                             ' The main path is tried first, then the path in AlternateField. If
@@ -431,11 +432,15 @@ Module modDataGrid
 
                                 Dim se As IO.FileStream
                                 se = New IO.FileStream(rsDatagridTemp.Fields(rsDataGridProperties.Fields("ColumnName").Value).Value, IO.FileMode.Open, IO.FileAccess.Read)
-                                imgDisplayedImage = Image.FromStream(se)
+                                Try
+                                    imgDisplayedImage = Image.FromStream(se)
+                                Finally
+                                    se.Dispose()
+                                End Try
 
-                                se.Dispose()
-
-                                DataGrid.Rows(intCount).Cells.Item(rsDataGridProperties.Fields("ColumnName").Value).value = ResizeImage(imgDisplayedImage, 50, 50)
+                                Dim imgResizedImage As Image = ResizeImage(imgDisplayedImage, 50, 50)
+                                If imgResizedImage IsNot imgDisplayedImage Then imgDisplayedImage.Dispose()
+                                DataGrid.Rows(intCount).Cells.Item(rsDataGridProperties.Fields("ColumnName").Value).value = imgResizedImage
                             ElseIf rsDatagridTemp.Fields(rsDataGridProperties.Fields("AlternateField").Value).Value <> "" And File.Exists(rsDatagridTemp.Fields(rsDataGridProperties.Fields("AlternateField").Value).Value) Then
                                 'Resize the datagrid row if the image is visible in the column.
                                 If rsDataGridProperties.Fields("Visible").Value = True Then
@@ -445,10 +450,15 @@ Module modDataGrid
 
                                 Dim se As IO.FileStream
                                 se = New IO.FileStream(rsDatagridTemp.Fields(rsDataGridProperties.Fields("AlternateField").Value).Value, IO.FileMode.Open, IO.FileAccess.Read)
-                                imgDisplayedImage = Image.FromStream(se)
-                                se.Dispose()
+                                Try
+                                    imgDisplayedImage = Image.FromStream(se)
+                                Finally
+                                    se.Dispose()
+                                End Try
 
-                                DataGrid.Rows(intCount).Cells.Item(rsDataGridProperties.Fields("ColumnName").Value).value = ResizeImage(imgDisplayedImage, 50, 50)
+                                Dim imgResizedImage As Image = ResizeImage(imgDisplayedImage, 50, 50)
+                                If imgResizedImage IsNot imgDisplayedImage Then imgDisplayedImage.Dispose()
+                                DataGrid.Rows(intCount).Cells.Item(rsDataGridProperties.Fields("ColumnName").Value).value = imgResizedImage
 
                             Else
                                 DataGrid.Rows(intCount).Height = 17
@@ -1070,6 +1080,7 @@ Module modDataGrid
             blnDataGridReset = False
 
         Catch ex As Exception
+            blnDataGridReset = False
             ErrorProcess(ex)
 
         End Try
