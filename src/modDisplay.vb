@@ -15,9 +15,9 @@ Module modDisplay
 
             ElseIf Trim(albumArtists) = Mid(trackArtists, 1, Len(albumArtists)) Then
 
-                ' For example, album "Ann" and track "Ann feat. Bo" give "feat. Bo". Replace
-                ' removes every occurrence of the album artists, not only the leading one.
-                cleanStringEnd = Trim(Replace(trackArtists, albumArtists, ""))
+                ' For example, album "Ann" and track "Ann feat. Bo" give "feat. Bo". Only the
+                ' leading album artists text is removed.
+                cleanStringEnd = Trim(Mid(trackArtists, Len(albumArtists) + 1))
 
                 ' A leftover that starts with a comma, as from "Ann, Bo", is a plain list of
                 ' names, so the full track credit is kept.
