@@ -147,9 +147,9 @@ Module modDrawControls
         Dim fnt As Font
 
         Try
-            Dim brOff As New SolidBrush(clrHighlight)
-            Dim brText As New SolidBrush(clrText)
-            Dim brBack As New SolidBrush(CType(sender.Backcolor(), Color))
+            Using brOff As New SolidBrush(clrHighlight), _
+                  brText As New SolidBrush(clrText), _
+                  brBack As New SolidBrush(CType(sender.Backcolor(), Color))
 
             ' A node with no NodeFont takes the tree's font.
             fnt = e.Node.NodeFont
@@ -196,6 +196,7 @@ Module modDrawControls
 
                 End If
             End If
+            End Using
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
@@ -235,6 +236,7 @@ Module modDrawControls
         gr.DrawLine(SpecPen, SpecRect.X + SpecRect.Width - 1, SpecRect.Y, SpecRect.X + SpecRect.Width - 1, SpecRect.Y + SpecRect.Height)
         gr.DrawLine(SpecPen, SpecRect.X, SpecRect.Y + SpecRect.Height - 1, SpecRect.X + SpecRect.Width, SpecRect.Y + SpecRect.Height - 1)
         gr.DrawLine(SpecPen, SpecRect.X, SpecRect.Y, SpecRect.X, SpecRect.Y + SpecRect.Height)
+        SpecPen.Dispose()
 
     End Sub
 
@@ -275,6 +277,7 @@ Module modDrawControls
         SpecRect.X = SpecRect2.Left
         gr.DrawArc(SpecPen, SpecRect, 90, 90)
         gr.DrawLine(SpecPen, SpecRect2.X, SpecRect2.Y + CInt(Curve / 2), SpecRect2.X, SpecRect2.Y + SpecRect2.Height - CInt(Curve / 2))
+        SpecPen.Dispose()
 
 
     End Sub
