@@ -37,7 +37,9 @@ Module modFonts
 
                 intCount -= 1
 
+                Dim fntPrev As Font = lblTemp.Font
                 lblTemp.Font = New Font(fontFamilyTahoma, intCount, FontStyle.Bold, GraphicsUnit.Point)
+                If fntPrev IsNot fntLargeSize Then fntPrev.Dispose()
 
             Loop
             ' If the text fitted at once, the text box keeps fntLargeSize.
