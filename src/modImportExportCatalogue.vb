@@ -107,8 +107,9 @@ Module modImportExportCatalogue
     Public Function ImportAlbums(ByVal xmlFileName As String, ByVal arrAlbumID As ArrayList, ByVal frmProgressActual As frmProgress)
         'imports Albums and associated entities from the specified external Xml file
 
+        Dim rdImport As System.Xml.XmlTextReader = Nothing
         Try
-            Dim rdImport As New System.Xml.XmlTextReader(xmlFileName)
+            rdImport = New System.Xml.XmlTextReader(xmlFileName)
             ' External DTDs and entities are not resolved while reading.
             rdImport.XmlResolver = Nothing
             Dim fieldName As String = ""
@@ -446,6 +447,8 @@ Module modImportExportCatalogue
             frmProgressActual.moveToNextWorkListItem(0)
             Return Nothing
         Catch ex As Exception
+            If rdImport IsNot Nothing Then rdImport.Close()
+            CloseImportRecordsets()
             ErrorProcess(ex)
             Return Nothing
         End Try
@@ -705,8 +708,8 @@ exit_loop:
             End Select
             ' Only applies when type is Artist, which here comes from a picture's SourceType.
             If type = IMPORT_EXPORT_ARTIST Then
-                If rsData.RecordCount > 0 Then
-                    If ignoredArtistIds.Contains(rsData.Fields("SourceId").Value) Then
+                If ignoredArtistIds.Count > 0 Then
+                    If ignoredArtistIds.Contains(CStr(GetNewID("SourceID", rsImport.Fields("SourceID").Value, type))) Then
                         isIgnoredArtist = True
                     End If
                 End If
@@ -1000,6 +1003,7 @@ exit_loop:
         'exports Albums and associated entities to a external Xml file
 
         Dim Album As Integer = 0
+        Dim xmlWriter As Xml.XmlWriter = Nothing
         Try
             Dim xmlSettings As New Xml.XmlWriterSettings
             xmlSettings.Indent = True
@@ -1007,7 +1011,7 @@ exit_loop:
             xmlSettings.OmitXmlDeclaration = False
             xmlSettings.NewLineOnAttributes = True
             ' The file written is clsReferenceData.ExportFileLocation.
-            Dim xmlWriter As Xml.XmlWriter = Xml.XmlWriter.Create(clsReferenceData.ExportFileLocation, xmlSettings)
+            xmlWriter = Xml.XmlWriter.Create(clsReferenceData.ExportFileLocation, xmlSettings)
 
             'Write Product Constant Data
             xmlWriter.WriteStartElement("QuataBex")
@@ -1058,6 +1062,7 @@ exit_loop:
             frmProgressActual.moveToNextWorkListItem(0)
             Return Nothing
         Catch ex As Exception
+            If xmlWriter IsNot Nothing Then xmlWriter.Close()
             ErrorProcess(ex)
             Return Nothing
         End Try
@@ -1281,7 +1286,11 @@ exit_loop:
                     If rsField.Type = 203 Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_SONG, rsField.Name, SongID))
                     Else
-                        writer.WriteAttributeString(rsField.Name, rsField.Value)
+                        If IsDBNull(rsField.Value) Then
+                            writer.WriteAttributeString(rsField.Name, "")
+                        Else
+                            writer.WriteAttributeString(rsField.Name, rsField.Value)
+                        End If
                     End If
                 Next
                 'Write all child SongComposers
