@@ -595,6 +595,8 @@ Module modLaunchForms
                 SelectedTrack.ID = TrackID
             End If
 
+            rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
+
 
             PopulateTrackVariables(SelectedTrack.ID)
 
