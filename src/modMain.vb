@@ -1085,6 +1085,7 @@ Module modMain
                 SelectedTrack.MultiTrackSequence = 0
 
             End If
+            rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
 
         Catch ex As Exception
             ErrorProcess(ex)
@@ -1619,6 +1620,8 @@ Module modMain
             Dim dstImage As New Bitmap(CInt(srcImage.Width / ratio), CInt(srcImage.Height / ratio))
             Dim g As Graphics = Graphics.FromImage(dstImage)
             g.DrawImage(srcImage, 0, 0, dstImage.Width, dstImage.Height)
+            g.Dispose()
+            srcImage.Dispose()
             imgResult = dstImage
         Catch ex As Exception
             ErrorProcess(ex)
@@ -1865,7 +1868,7 @@ Module modMain
     Friend Sub LoadColourScheme()
         Try
 
-            rsColourScheme.Filter = "Name = '" & clsReferenceData.SelectedColourScheme & "'"
+            rsColourScheme.Filter = "Name = '" & FormatApostrophe(clsReferenceData.SelectedColourScheme) & "'"
             If rsColourScheme.RecordCount > 0 Then
 
                 clrHighlight = RGB_FromString(rsColourScheme.Fields("clrHighlight").Value)
@@ -2061,9 +2064,9 @@ Module modMain
                         Try
                             ' The file is opened read-only. Any failure reading it falls back to
                             ' the "New" icon.
-                            Dim fs As FileStream = New FileStream(rsMediaType.Fields("ImageLocation").Value, FileMode.Open, FileAccess.Read)
-                            MediaImage = System.Drawing.Image.FromStream(fs)
-                            fs.Dispose()
+                            Using fs As FileStream = New FileStream(rsMediaType.Fields("ImageLocation").Value, FileMode.Open, FileAccess.Read)
+                                MediaImage = System.Drawing.Image.FromStream(fs)
+                            End Using
                         Catch ex As Exception
                             MediaImage = Nothing
                         End Try
@@ -2114,9 +2117,9 @@ Module modMain
                 If Len(rsMediaType.Fields("ImageLocation").Value) > 0 Then
                     If File.Exists(rsMediaType.Fields("ImageLocation").Value) Then
                         Try
-                            Dim fs As FileStream = New FileStream(rsMediaType.Fields("ImageLocation").Value, FileMode.Open, FileAccess.Read)
-                            MediaImage = Image.FromStream(fs)
-                            fs.Dispose()
+                            Using fs As FileStream = New FileStream(rsMediaType.Fields("ImageLocation").Value, FileMode.Open, FileAccess.Read)
+                                MediaImage = Image.FromStream(fs)
+                            End Using
                         Catch ex As Exception
                             MediaImage = Nothing
                         End Try
