@@ -77,6 +77,9 @@ Partial Module modMaintainData
             DeleteAlbum = True
             rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
             rsDisc.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsTrackArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsAlbumArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
             Call albumArtistRoleUpdate()
             Call albumArtistUpdate()
             Call albumCountryUpdate()
@@ -135,6 +138,7 @@ Partial Module modMaintainData
                         Else
                             DisplayErrorMessageBox("Delete Disallowed", "Delete Artist", "Artist '" & ArtsistName & "' is used by " & rsDiscographyArtist.RecordCount & " discography albums", MsgBoxStyle.OkOnly)
                         End If
+                        rsDiscographyArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
                     Else
                         rsWishlistArtist.Filter = "Fk_ArtistId = " & ArtistID
                         If rsWishlistArtist.RecordCount > 0 Then
@@ -143,10 +147,15 @@ Partial Module modMaintainData
                             Else
                                 DisplayErrorMessageBox("Delete Disallowed", "Delete Artist", "Artist '" & ArtsistName & "' is used by " & rsWishlistArtist.RecordCount & " wishlist albums", MsgBoxStyle.OkOnly)
                             End If
+                            rsWishlistArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
                         Else
                             rsArtist.Filter = "id = " & ArtistID
                             rsArtist.Delete()
                             rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+                            rsAlbumArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+                            rsTrackArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+                            rsDiscographyArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+                            rsWishlistArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
                             ' Pictures are removed under the same ID with the "Artist" key, after
                             ' the artist row itself is gone.
                             Call DeletePictures(ArtistID, "Artist")
@@ -200,6 +209,8 @@ Partial Module modMaintainData
                     rsArtistRole.Filter = "id = " & ArtistRoleID
                     rsArtistRole.Delete()
                     rsArtistRole.Filter = ADODB.FilterGroupEnum.adFilterNone
+                    rsAlbumArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
+                    rsTrackArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
                     DeleteArtistRole = True
                 End If
             End If
@@ -229,6 +240,7 @@ Partial Module modMaintainData
                 rsArtistType.Filter = "id = " & ArtistTypeID
                 rsArtistType.Delete()
                 rsArtistType.Filter = ADODB.FilterGroupEnum.adFilterNone
+                rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
                 DeleteArtistType = True
             End If
 
@@ -282,6 +294,7 @@ Partial Module modMaintainData
                 rsComposer.Filter = "id = " & ComposerID
                 rsComposer.Delete()
                 rsComposer.Filter = ADODB.FilterGroupEnum.adFilterNone
+                rsSongComposer.Filter = ADODB.FilterGroupEnum.adFilterNone
                 DeleteComposer = True
             End If
 
@@ -310,6 +323,7 @@ Partial Module modMaintainData
                 rsComposerRole.Filter = "id = " & ComposerRoleID
                 rsComposerRole.Delete()
                 rsComposerRole.Filter = ADODB.FilterGroupEnum.adFilterNone
+                rsSongComposer.Filter = ADODB.FilterGroupEnum.adFilterNone
                 DeleteComposerRole = True
             End If
 
@@ -329,7 +343,7 @@ Partial Module modMaintainData
             rsAlbum.Filter = "Fk_CountryID = " & CountryID
             rsArtist.Filter = "Fk_CountryID = " & CountryID
             ' Both filters are set first, but album use is tested before artist use. When albums
-            ' use the country, only the album count is shown and the artist filter is left as set.
+            ' use the country, only the album count is shown. Both filters are cleared at the end.
             If rsAlbum.RecordCount > 0 Then
                 If rsAlbum.RecordCount = 1 Then
                     DisplayErrorMessageBox("Delete Disallowed", "Delete Country", "Country '" & CountryName & "' is used by " & rsAlbum.RecordCount & " album", MsgBoxStyle.OkOnly)
@@ -352,6 +366,8 @@ Partial Module modMaintainData
                     DeleteCountry = True
                 End If
             End If
+            rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
 
         Catch Ex As Exception
             ErrorProcess(Ex)
