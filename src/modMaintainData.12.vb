@@ -140,6 +140,7 @@ Partial Module modMaintainData
 
                         DeleteDiscographyGroup = True
                 End Select
+                .Filter = 0
             End With
 
         Catch ex As Exception
@@ -185,6 +186,7 @@ Partial Module modMaintainData
 
                         DeleteFormat = True
                 End Select
+                .Filter = 0
             End With
 
         Catch ex As Exception
@@ -227,6 +229,7 @@ Partial Module modMaintainData
                         End With
                         DeleteGenre = True
                 End Select
+                .Filter = 0
             End With
 
         Catch ex As Exception
@@ -475,6 +478,7 @@ Partial Module modMaintainData
 
                         DeleteMerchant = True
                 End Select
+                .Filter = 0
             End With
 
         Catch ex As Exception
@@ -518,6 +522,7 @@ Partial Module modMaintainData
                         End With
                         DeletePackaging = True
                 End Select
+                .Filter = 0
             End With
 
         Catch ex As Exception
@@ -590,6 +595,7 @@ Partial Module modMaintainData
 
                         DeleteRecordLabel = True
                 End Select
+                .Filter = 0
             End With
 
         Catch ex As Exception
