@@ -48,6 +48,9 @@ Partial Module modMaintainData
             trackComposerUpdate()
             trackMajorUpdate()
             trackMinorUpdate()
+
+            'track was deleted
+            DeleteTrack = True
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
@@ -81,6 +84,9 @@ Partial Module modMaintainData
             'do updates
             trackMajorUpdate()
             trackMinorUpdate()
+
+            'track was deleted
+            DeleteMultiTrack = True
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
@@ -126,6 +132,7 @@ Partial Module modMaintainData
                 'reset filters
                 rsSong.Filter = FilterGroupEnum.adFilterNone
                 rsSongComposer.Filter = FilterGroupEnum.adFilterNone
+                rsTrack.Filter = FilterGroupEnum.adFilterNone
 
                 'song was deleted
                 DeleteSong = True
