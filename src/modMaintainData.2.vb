@@ -337,6 +337,7 @@ Partial Module modMaintainData
                 ' The message shows the name as typed. FormatApostrophe is applied only in the
                 ' filter text, so the stored name keeps its apostrophes.
                 DisplayErrorMessageBox(strMaintainArtistMode & " Artist", "Save Artist", "Artist Name '" & clsSaveArtist.Name & "' already exists.", MsgBoxStyle.OkOnly)
+                rsArtist.Filter = FilterGroupEnum.adFilterNone
                 Exit Function
             End If
 
