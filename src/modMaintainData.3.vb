@@ -255,6 +255,7 @@ Partial Module modMaintainData
                     ' The minor update is recorded once for each track written.
                     discographyMinorUpdate()
                 End While
+                rsDiscography.Filter = ADODB.FilterGroupEnum.adFilterNone
             End If
 
             ' When only main details are saved, the album row and the track ratings above are
@@ -368,6 +369,7 @@ Partial Module modMaintainData
                 Next
                 rsArtistRole.Filter = ADODB.FilterGroupEnum.adFilterNone
             End If
+            rsAlbumArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
         Catch ex As Exception
             ' Any error ends the save at that point. Steps already written, such as the album row
             ' or the track ratings, are not undone here.
