@@ -411,6 +411,9 @@ Partial Module modMaintainData
 
             End If
 
+            rsDiscographyArtist.Filter = 0
+            rsDiscographyArtist.Sort = ""
+
         Catch ex As Exception
 
             ErrorProcess(ex)
