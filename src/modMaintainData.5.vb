@@ -202,6 +202,8 @@ Partial Module modMaintainData
                     rsArtistRole.Filter = FilterGroupEnum.adFilterNone
                 End If
 
+                rsWishlistArtist.Filter = FilterGroupEnum.adFilterNone
+
             End If
 
 
