@@ -103,13 +103,13 @@ Partial Module modMaintainData
                 End If
 
 
-                If rsTrack.Fields("Length").Value = SelectedTrack.Length Then
+                If Not IsDBNull(rsTrack.Fields("Length").Value) AndAlso rsTrack.Fields("Length").Value = SelectedTrack.Length Then
                     'No update required
                 Else
                     rsTrack.Fields("Length").Value = SelectedTrack.Length
                     trackMinorUpdate()
                 End If
-                If rsTrack.Fields("Notes").Value = SelectedTrack.Notes Then
+                If Not IsDBNull(rsTrack.Fields("Notes").Value) AndAlso rsTrack.Fields("Notes").Value = SelectedTrack.Notes Then
                     'No update required
                 Else
                     rsTrack.Fields("Notes").Value = SelectedTrack.Notes
@@ -187,13 +187,13 @@ Partial Module modMaintainData
                     rsTrack.Fields("Video").Value = SelectedTrack.Video
                     trackMinorUpdate()
                 End If
-                If rsTrack.Fields("MediaDirectory").Value = SelectedTrack.MediaDirectory Then
+                If Not IsDBNull(rsTrack.Fields("MediaDirectory").Value) AndAlso rsTrack.Fields("MediaDirectory").Value = SelectedTrack.MediaDirectory Then
                     'No update required
                 Else
                     rsTrack.Fields("MediaDirectory").Value = SelectedTrack.MediaDirectory
                     trackMinorUpdate()
                 End If
-                If rsTrack.Fields("MediaFilename").Value = SelectedTrack.MediaFilename Then
+                If Not IsDBNull(rsTrack.Fields("MediaFilename").Value) AndAlso rsTrack.Fields("MediaFilename").Value = SelectedTrack.MediaFilename Then
                     'No update required
                 Else
                     rsTrack.Fields("MediaFilename").Value = SelectedTrack.MediaFilename
