@@ -148,7 +148,7 @@ Partial Module modMaintainData
                             strReturnMessage = modMain.DisplayMessagebox("Song Exists With Same Composer(s)", "A song with the same name and the same composer(s) but in a different order already exists" & vbCrLf & "Cancel saving the song", MsgBoxStyle.ApplicationModal Or MsgBoxStyle.YesNo)
                             If strReturnMessage = MsgBoxResult.No Then
                                 blnProcessSongComposer = True
-                                Exit Do
+                                Continue Do
                             Else
                                 blnSongIsUnique = False
                                 blnProcessSongComposer = False
