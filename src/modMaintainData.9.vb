@@ -238,7 +238,7 @@ Partial Module modMaintainData
 
         Try
             'First check if the name has changed for an existing record, or if an existing record already has this name for a new record
-            rsArtistType.Filter = "Name = '" & FormatApostrophe(FormatApostrophe(ArtistTypeName)) & "' and ID <> " & ArtistTypeID
+            rsArtistType.Filter = "Name = '" & Trim(FormatApostrophe(ArtistTypeName)) & "' and ID <> " & ArtistTypeID
 
             If rsArtistType.RecordCount > 0 Then
                 'Name is used by a different record.
