@@ -18,12 +18,13 @@ Partial Module modMaintainData
                 Case "C"
                     strSortnameFormatText = ArtistName
             End Select
+        Catch exError As Exception
+            ErrorProcess(exError)
+        Finally
             ' Both recordsets are shared module state, so their filters are cleared here for later
             ' lookups.
             rsArtistType.Filter = ADODB.FilterGroupEnum.adFilterNone
             rsSortnameFormatting.Filter = ADODB.FilterGroupEnum.adFilterNone
-        Catch exError As Exception
-            ErrorProcess(exError)
         End Try
         Return strSortnameFormatText
     End Function
@@ -135,7 +136,7 @@ Partial Module modMaintainData
     Public Sub PopulateTrackVariables(ByVal TrackID As Integer)
         Try
             ' The filter narrows rsTrack to the one track so Fields reads that row. It is cleared
-            ' once every field has been copied.
+            ' in Finally, whether or not every field was copied.
             rsTrack.Filter = "id = " & TrackID
             ' Fields are copied one at a time. If a conversion fails, for example on a Null
             ' column, the fields after it keep their previous values and the error goes to
@@ -167,9 +168,10 @@ Partial Module modMaintainData
                 .MediaDirectory = CStr(rsTrack.Fields("MediaDirectory").Value)
                 .MediaFilename = CStr(rsTrack.Fields("MediaFilename").Value)
             End With
-            rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
         Catch exError As Exception
             ErrorProcess(exError)
+        Finally
+            rsTrack.Filter = ADODB.FilterGroupEnum.adFilterNone
         End Try
     End Sub
 
@@ -309,9 +311,10 @@ Partial Module modMaintainData
                 .FK_GenreID = CInt(rsAlbum.Fields("FK_GenreID").Value)
                 .Rating = CInt(rsAlbum.Fields("Rating").Value)
             End With
-            rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
         Catch exError As Exception
             ErrorProcess(exError)
+        Finally
+            rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
         End Try
     End Sub
 
@@ -329,9 +332,10 @@ Partial Module modMaintainData
                 .Sortname = CStr(rsArtist.Fields("Sortname").Value)
                 .Website = CStr(rsArtist.Fields("Website").Value)
             End With
-            rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
         Catch exError As Exception
             ErrorProcess(exError)
+        Finally
+            rsArtist.Filter = ADODB.FilterGroupEnum.adFilterNone
         End Try
     End Sub
 
