@@ -48,6 +48,7 @@ Partial Module modMaintainDatabaseVersion
                         rsTemp.MoveNext()
                     Loop
 
+                    CloseRecordSet(rsTemp)
                     rsTemp = Nothing
                 End If
             Catch
@@ -178,8 +179,8 @@ Partial Module modMaintainDatabaseVersion
             ReDim sTemp(0, 0)
 
             Try
-                ' When the table is missing, the lookup throws and the empty Catch skips both the
-                ' read and the delete. The table is then created from defaults alone.
+                ' When the table is missing, the lookup throws and the Catch skips the read. The
+                ' delete below then finds nothing to drop, and the table is created from defaults alone.
                 If catQuataBexDatabase.Tables(sTableName).Columns.Count > 0 Then
                     bTableExists = True
                     SelectAllRecords(rsTemp, sTableName)
@@ -203,12 +204,20 @@ Partial Module modMaintainDatabaseVersion
                         rsTemp.MoveNext()
                     Loop
 
+                    CloseRecordSet(rsTemp)
                     rsTemp = Nothing
 
                     ' Here the old table is dropped only after its rows have been read into sTemp.
                     ' Dropping it first would lose the saved settings.
                     DeleteTable(catQuataBexDatabase, sTableName)
                 End If
+            Catch ex As Exception
+                bTableExists = False
+                CloseRecordSet(rsTemp)
+            End Try
+
+            Try
+                DeleteTable(catQuataBexDatabase, sTableName)
             Catch ex As Exception
             End Try
 
@@ -300,6 +309,7 @@ Partial Module modMaintainDatabaseVersion
                         rsTemp.MoveNext()
                     Loop
 
+                    CloseRecordSet(rsTemp)
                     rsTemp = Nothing
 
                     DeleteTable(catQuataBexDatabase, sTableName)
