@@ -59,7 +59,7 @@ Partial Module modMaintainDatabaseVersion
             strSQl = Trim(strSQl) & "      , trim(IIf(IsNull(songcomposer_Seq01.name1),'',name1 & name2 & name3)) AS ComposerName"
             strSQl = Trim(strSQl) & "      , trim(IIf(IsNull(sortname1),'',sortname1 & sortname2 & sortname3)) AS ComposerSortName"
             strSQl = Trim(strSQl) & "      , trim(IIf(IsNull(Displayname1),'',Displayname1 & Displayname2 & Displayname3)) AS ComposerDisplayName"
-            strSQl = Trim(strSQl) & "      , IIf(name3=' ','N','Y') AS MoreComposers"
+            strSQl = Trim(strSQl) & "      , IIf(IsNull(name3) Or name3=' ','N','Y') AS MoreComposers"
             ' Left joins keep every song, including songs with no composer rows. Those songs get
             ' empty composer strings.
             strSQl = Trim(strSQl) & " FROM ((Song LEFT JOIN SongComposer_Seq01 ON Song.ID=SongComposer_Seq01.FK_SongID)"
