@@ -43,6 +43,7 @@ Partial Module modMaintainDatabaseVersion
             If TableFieldsArray(columnCount).Index Then
                 ' The index takes the column's name, so each indexed column gets its own index
                 ' name.
+                newIndex = New Index
                 newIndex.Name = TableFieldsArray(columnCount).ColumnName
                 newIndex.Columns.Append((TableFieldsArray(columnCount).ColumnName), ADOX.DataTypeEnum.adWChar, 0)
                 newTable.Indexes.Append(newIndex)
