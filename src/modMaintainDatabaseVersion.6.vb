@@ -88,7 +88,8 @@ Partial Module modMaintainDatabaseVersion
                         rsTemp.MoveNext()
                     Loop
 
-                    ' The recordset reference is dropped before the table it read is deleted.
+                    ' The recordset is closed and its reference dropped before the table it read is deleted.
+                    CloseRecordSet(rsTemp)
                     rsTemp = Nothing
 
                     ' From here the user's settings exist only in the array. The old table is
@@ -176,7 +177,7 @@ Partial Module modMaintainDatabaseVersion
             AddDatagridPropertiesRecord("dgvAlbumDetails", 22, "", "Enhanced", "Tick", "", "", "MiddleCentre", "Enhanced", 35, False, True, True, "Enhanced asc, ReleaseYear, RereleaseYear, Name", True, True, True, 22, "", 35, False)
             AddDatagridPropertiesRecord("dgvAlbumDetails", 23, "", "Expanded", "Tick", "", "", "MiddleCentre", "Expanded", 35, False, True, True, "Expanded asc, ReleaseYear, RereleaseYear, Name", True, True, True, 23, "", 35, False)
             AddDatagridPropertiesRecord("dgvAlbumDetails", 24, "", "Bootleg", "Tick", "", "", "MiddleCentre", "Bootleg", 35, False, True, True, "Bootleg asc, ReleaseYear, RereleaseYear, Name", True, True, True, 24, "", 35, False)
-            AddDatagridPropertiesRecord("dgvAlbumDetails", 25, "", "Compilation", "Tick", "", "", "MiddleCentre", "Compilation", 35, False, True, True, "Compilation asc, ReleaseYear, ReeleaseYear, Name", True, True, True, 25, "", 35, False)
+            AddDatagridPropertiesRecord("dgvAlbumDetails", 25, "", "Compilation", "Tick", "", "", "MiddleCentre", "Compilation", 35, False, True, True, "Compilation asc, ReleaseYear, RereleaseYear, Name", True, True, True, 25, "", 35, False)
             AddDatagridPropertiesRecord("dgvAlbumDetails", 26, "", "DataGridHeight", "Normal", "", "", "MiddleLeft", "DataGridHeight", 0, False, True, False, "", False, False, False, 26, "", 0, False)
 
 
