@@ -224,6 +224,7 @@ Partial Module modMaintainDatabaseVersion
                     Loop
                     ' Only the two-column copy is used from here on; the deletion and the restore
                     ' below both rely on it.
+                    CloseRecordSet(rsTemp)
                     rsTemp = Nothing
 
                     DeleteTable(catQuataBexDatabase, TableName)
