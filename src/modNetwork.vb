@@ -144,9 +144,13 @@ Module modNetwork
                         lyrics = ""
                         If lyricWikiSongResult.lyrics.Length > 0 Then
                             ' The service's lyric text up to the first "[" becomes the snippet
-                            ' used to find the lyrics in the page. If there is no "[", IndexOf
-                            ' gives -1, Substring throws, and the catch block's retry handles it.
-                            lyricsSplit = lyricWikiSongResult.lyrics.Substring(0, lyricWikiSongResult.lyrics.IndexOf("["))
+                            ' used to find the lyrics in the page. If there is no "[", the whole
+                            ' text is used.
+                            intSplitPoint = lyricWikiSongResult.lyrics.IndexOf("[")
+                            If intSplitPoint < 0 Then
+                                intSplitPoint = lyricWikiSongResult.lyrics.Length
+                            End If
+                            lyricsSplit = lyricWikiSongResult.lyrics.Substring(0, intSplitPoint)
                             lyrics = OpenRtfFile(My.Computer.FileSystem.SpecialDirectories.Temp & "\", "JBTemp.mht")
                             intLyricPosition = 0
                             blnCurrentlySplitting = False
@@ -189,9 +193,10 @@ Module modNetwork
                             End If
                             ' Lyrics count as located only when the first snippet line occurs
                             ' after position 0 and every snippet line is contained in the matching
-                            ' page line, in order. On a mismatch the loop runs once more: the page
-                            ' now starts with that line, IndexOf returns 0, and the loop exits
-                            ' with blnCurrentlySplitting False, which marks the lyrics invalid.
+                            ' page line, in order. On a mismatch the first character is dropped and
+                            ' the search continues further down; when the line is not found again,
+                            ' the loop exits with blnCurrentlySplitting False, which marks the
+                            ' lyrics invalid.
                             While Not blnCurrentlySplitting And Not blnLyricsFound And htmlLyricAccessInvalid = False
                                 blnCurrentlySplitting = True
                                 intSplitPoint = lyrics.IndexOf(strSplitLyrics(0))
@@ -204,6 +209,9 @@ Module modNetwork
                                             blnCurrentlySplitting = False
                                         End If
                                     Next
+                                    If Not blnCurrentlySplitting Then
+                                        lyrics = lyrics.Substring(1)
+                                    End If
                                 Else
                                     blnCurrentlySplitting = False
                                     blnLyricsFound = True
@@ -217,7 +225,9 @@ Module modNetwork
                                 If strSplitSections.Length > 0 Then
                                     If strSplitSections.Length = 1 Then
                                         strSplitSections = System.Text.RegularExpressions.Regex.Split(strSplitSections(0), ".*Ringtone to your Cell")
-                                        strSplitSections = System.Text.RegularExpressions.Regex.Split(strSplitSections(0), "phone Send.*")
+                                        If strSplitSections.Length = 1 Then
+                                            strSplitSections = System.Text.RegularExpressions.Regex.Split(strSplitSections(0), "phone Send.*")
+                                        End If
                                         If strSplitSections.Length = 1 Then
                                             strSplitSections = System.Text.RegularExpressions.Regex.Split(strSplitSections(0), "&lt;/lyrics>")
                                         End If
@@ -286,6 +296,7 @@ Module modNetwork
                 ' overwriting any existing file.
                 iMsg.DataSource.SaveToObject(oStr, "_Stream")
                 .SaveToFile(FilePath, ADODB.SaveOptionsEnum.adSaveCreateOverWrite)
+                .Close()
             End With
         Catch ex As Exception
             blnSavePageError = True
@@ -370,38 +381,51 @@ Module modNetwork
         Dim byteFile(999) As Byte
         Dim nNumberBytesWritten As Integer
         Dim nTotalBytesWritten As Long
-        Dim streamRead As Stream
+        Dim streamRead As Stream = Nothing
+        Dim wrWebResponse As HttpWebResponse = Nothing
+        Dim nFileLen As Long
 
-        Dim wrWebRequest As HttpWebRequest = CType(HttpWebRequest.Create(url), HttpWebRequest)
-        wrWebRequest.Timeout = 60000
-        wrWebRequest.KeepAlive = True
-        wrWebRequest.ProtocolVersion = HttpVersion.Version11
+        Try
+            Dim wrWebRequest As HttpWebRequest = CType(HttpWebRequest.Create(url), HttpWebRequest)
+            wrWebRequest.Timeout = 60000
+            wrWebRequest.KeepAlive = True
+            wrWebRequest.ProtocolVersion = HttpVersion.Version11
 
-        Dim wrWebResponse As HttpWebResponse = CType(wrWebRequest.GetResponse(), HttpWebResponse)
-        streamRead = wrWebRequest.GetResponse.GetResponseStream
+            wrWebResponse = CType(wrWebRequest.GetResponse(), HttpWebResponse)
+            streamRead = wrWebRequest.GetResponse.GetResponseStream
 
-        ' The progress bar maximum is in thousands of bytes, e.g. 2,500,000 bytes gives 2500. An
-        ' unknown length (-1) gives 0, and the loop below never runs.
-        frmProgressActual.setProgressBarMax(CInt(wrWebResponse.ContentLength / 1000))
-        Dim nFileLen As Long = wrWebResponse.ContentLength
+            ' The progress bar maximum is in thousands of bytes, e.g. 2,500,000 bytes gives 2500. An
+            ' unknown length (-1) gives 0, and the loop below then reads until the stream ends.
+            frmProgressActual.setProgressBarMax(CInt(wrWebResponse.ContentLength / 1000))
+            nFileLen = wrWebResponse.ContentLength
 
-        nTotalBytesWritten = 0
-        While (nTotalBytesWritten < nFileLen And blnProgressCancelled = False)
-            ' Read can return fewer than 1000 bytes, so only the count actually read is written
-            ' and added to the total.
-            nNumberBytesWritten = streamRead.Read(byteFile, 0, 1000)
-            saveFileStream.Write(byteFile, 0, nNumberBytesWritten)
-            nTotalBytesWritten += nNumberBytesWritten
-            frmProgressActual.updateProgress(statusText)
-            ' DoEvents lets the progress form's cancel button set blnProgressCancelled during the
-            ' loop.
-            My.Application.DoEvents()
-        End While
-
-        streamRead.Close()
-        saveFileStream.Close()
-        ' On cancel, the partly written file is deleted after both streams are closed.
-        If blnProgressCancelled Then
+            nTotalBytesWritten = 0
+            While ((nFileLen < 0 Or nTotalBytesWritten < nFileLen) And blnProgressCancelled = False)
+                ' Read can return fewer than 1000 bytes, so only the count actually read is written
+                ' and added to the total.
+                nNumberBytesWritten = streamRead.Read(byteFile, 0, 1000)
+                If nNumberBytesWritten = 0 Then
+                    Exit While
+                End If
+                saveFileStream.Write(byteFile, 0, nNumberBytesWritten)
+                nTotalBytesWritten += nNumberBytesWritten
+                frmProgressActual.updateProgress(statusText)
+                ' DoEvents lets the progress form's cancel button set blnProgressCancelled during the
+                ' loop.
+                My.Application.DoEvents()
+            End While
+        Finally
+            If streamRead IsNot Nothing Then
+                streamRead.Close()
+            End If
+            If wrWebResponse IsNot Nothing Then
+                wrWebResponse.Close()
+            End If
+            saveFileStream.Close()
+            client.Dispose()
+        End Try
+        ' On cancel or a short read, the partly written file is deleted after both streams are closed.
+        If blnProgressCancelled Or (nFileLen >= 0 And nTotalBytesWritten < nFileLen) Then
             System.IO.File.Delete(destinationDir & "\" & fileName)
             Return False
         End If

@@ -102,6 +102,10 @@ Namespace ADODB
         Public Sub SaveToFile(FileName As String, Optional Options As SaveOptionsEnum = SaveOptionsEnum.adSaveCreateOverWrite)
             File.WriteAllText(FileName, Text.ToString, Encoding.GetEncoding(Charset))
         End Sub
+
+        Public Sub Close()
+            Text.Clear()
+        End Sub
     End Class
 
     Public Class Field
