@@ -117,6 +117,7 @@ Module modPicture
                     End If
             End If
         Catch ex As Exception
+            If fs IsNot Nothing Then fs.Dispose()
             ' Any failure gets the UnableToLoadImage picture and Tag "Border". Selected-record
             ' fields already set above keep their new values.
             pct.BorderStyle = BorderStyle.None
@@ -323,36 +324,36 @@ Module modPicture
                                     My.Computer.FileSystem.RenameDirectory(strArtistThumbnailDirectory, strNewSortName)
 
                                     'Rename Album acrchive location of pictures top new artist sort name
-                                    rsAlbum.Filter = "PictureThumbnailDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "*'"
+                                    rsAlbum.Filter = "PictureThumbnailDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "\*'"
                                     Do While rsAlbum.EOF = False
                                         ' The row is picked by its old-folder prefix, then the old
                                         ' sort name becomes the new one. For example, old
                                         ' "Beatles" and new "Beatles, The" turn "...\Beatles\..."
                                         ' into "...\Beatles, The\...".
-                                        rsAlbum.Fields("PictureThumbnailDirectory").Value = Replace(rsAlbum.Fields("PictureThumbnailDirectory").Value, strReplaceSortName, strNewSortName)
+                                        rsAlbum.Fields("PictureThumbnailDirectory").Value = strArtistDirectory & Mid(rsAlbum.Fields("PictureThumbnailDirectory").Value, Len(strArtistThumbnailDirectory) + 1)
                                         rsAlbum.Update()
                                         rsAlbum.MoveNext()
                                     Loop
 
-                                    rsAlbum.Filter = "PictureDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "*'"
+                                    rsAlbum.Filter = "PictureDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "\*'"
                                     Do While rsAlbum.EOF = False
-                                        rsAlbum.Fields("PictureDirectory").Value = Replace(rsAlbum.Fields("PictureDirectory").Value, strReplaceSortName, strNewSortName)
+                                        rsAlbum.Fields("PictureDirectory").Value = strArtistDirectory & Mid(rsAlbum.Fields("PictureDirectory").Value, Len(strArtistThumbnailDirectory) + 1)
                                         rsAlbum.Update()
                                         rsAlbum.MoveNext()
                                     Loop
                                     rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
 
-                                    rsPicture.Filter = "PictureDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "*'"
+                                    rsPicture.Filter = "PictureDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "\*'"
                                     Do While rsPicture.EOF = False
-                                        rsPicture.Fields("PictureDirectory").Value = Replace(rsPicture.Fields("PictureDirectory").Value, strReplaceSortName, strNewSortName)
+                                        rsPicture.Fields("PictureDirectory").Value = strArtistDirectory & Mid(rsPicture.Fields("PictureDirectory").Value, Len(strArtistThumbnailDirectory) + 1)
                                         rsPicture.Update()
                                         rsPicture.MoveNext()
                                     Loop
                                     rsPicture.Filter = ADODB.FilterGroupEnum.adFilterNone
 
-                                    rsArtist.Filter = "PictureDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "*'"
+                                    rsArtist.Filter = "PictureDirectory like '" & FormatApostrophe(strArtistThumbnailDirectory) & "\*'"
                                     Do While rsArtist.EOF = False
-                                        rsArtist.Fields("PictureDirectory").Value = Replace(rsArtist.Fields("PictureDirectory").Value, strReplaceSortName, strNewSortName)
+                                        rsArtist.Fields("PictureDirectory").Value = strArtistDirectory & Mid(rsArtist.Fields("PictureDirectory").Value, Len(strArtistThumbnailDirectory) + 1)
                                         rsArtist.Update()
                                         rsArtist.MoveNext()
                                     Loop
