@@ -554,6 +554,7 @@ Partial Module modReports
             End If
             If Len(strMediaTypeCriteria) > 0 Then
                 strSQL = Trim(strSQL) & strWhere & " (" & strMediaTypeCriteria & ") "
+                strWhere = " and "
             End If
             ' This is the intAlbumID parameter, which hides the module field of the same name. A
             ' value of 0 or less adds no album filter. With no other criteria, strWhere is still "
