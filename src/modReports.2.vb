@@ -28,7 +28,7 @@ Partial Module modReports
             rsReportFields.Filter = "Report  = '" & strReportSelected & "' and ControlType = 'RadioButton' and ControlName = 'optArtistSortName'"
             blnClearLine = rsReportFields.Fields("CheckBoxValue").Value
 
-            rsReportParameters.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsReportFields.Filter = ADODB.FilterGroupEnum.adFilterNone
 
             strSQL = FormatAlbumWithMissingArtworkSQL(intMediaTypeID)
 
