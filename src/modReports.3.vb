@@ -39,30 +39,30 @@ Partial Module modReports
 
             '****** Get For "New Page After Album" Value From The Database
 
-            rsReportFields.Filter = "Report  = '" & strReportSelected & "' and ControlType = 'CheckBox' and ControlName = 'chkPageAlbum'"
+            rsReportFields.Filter = "Report  = '" & FormatApostrophe(strReportSelected) & "' and ControlType = 'CheckBox' and ControlName = 'chkPageAlbum'"
 
             blnAlbumNewPageAfter = rsReportFields.Fields("CheckBoxValue").Value
 
             '****** Get For "Album Image" Value From The Database
 
-            rsReportFields.Filter = "Report  = '" & strReportSelected & "' and ControlType = 'CheckBox' and ControlName = 'chkAlbumArt'"
+            rsReportFields.Filter = "Report  = '" & FormatApostrophe(strReportSelected) & "' and ControlType = 'CheckBox' and ControlName = 'chkAlbumArt'"
 
             blnAlbumCovers = rsReportFields.Fields("CheckBoxValue").Value
 
             '****** Get For "Artist Name" Radio Button Value From The Database
 
-            rsReportFields.Filter = "Report  = '" & strReportSelected & "' and ControlType = 'RadioButton' and ControlName = 'optArtistName'"
+            rsReportFields.Filter = "Report  = '" & FormatApostrophe(strReportSelected) & "' and ControlType = 'RadioButton' and ControlName = 'optArtistName'"
 
             ' Radio button state is stored in the same CheckBoxValue column as checkboxes.
             blnSortByArtist = rsReportFields.Fields("CheckBoxValue").Value
 
             '****** Get For "Sort Artist Name" Radio Button Value From The Database
 
-            rsReportFields.Filter = "Report  = '" & strReportSelected & "' and ControlType = 'RadioButton' and ControlName = 'optArtistSortName'"
+            rsReportFields.Filter = "Report  = '" & FormatApostrophe(strReportSelected) & "' and ControlType = 'RadioButton' and ControlName = 'optArtistSortName'"
 
             blnSortBySortArtist = rsReportFields.Fields("CheckBoxValue").Value
 
-            rsReportParameters.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsReportFields.Filter = ADODB.FilterGroupEnum.adFilterNone
 
             '****** Query for Album Data in list of Artists
             strSQL = FormatAlbumByArtistDetailedSQL(intArtistID, intMediaTypeID, intAlbumID)
@@ -347,7 +347,7 @@ Partial Module modReports
 
                     If blnSortBySortArtist Then
 
-                        rowReportData.Item("FullArtistAlbumName") = Trim(strArtist) & " - " & rowReportData.Item("AlbumName").ToString
+                        rowReportData.Item("FullArtistAlbumName") = Trim(strSortArtist) & " - " & rowReportData.Item("AlbumName").ToString
 
                     End If
 
