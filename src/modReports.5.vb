@@ -50,7 +50,9 @@ Partial Module modReports
                 Dim gp As Graphics = Drawing.Graphics.FromImage(newBitmap)
                 ' A white wash at the ReportOpacity alpha is laid over the whole picture before
                 ' the greying pass.
-                gp.FillRectangle(New SolidBrush(Drawing.Color.FromArgb(clsReferenceData.ReportOpacity, 255, 255, 255)), 0, 0, newBitmap.Width, newBitmap.Height)
+                Using brWash As New SolidBrush(Drawing.Color.FromArgb(clsReferenceData.ReportOpacity, 255, 255, 255))
+                    gp.FillRectangle(brWash, 0, 0, newBitmap.Width, newBitmap.Height)
+                End Using
 
                 Dim x, y As Integer
                 For x = 0 To newBitmap.Width - 1
@@ -65,8 +67,13 @@ Partial Module modReports
                     Next
                 Next
                 newBitmap.Save((My.Computer.FileSystem.SpecialDirectories.Temp & "\JBTemp3.jpg").Replace("\", IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
+                gp.Dispose()
+                newBitmap.Dispose()
+                picImage.Image.Dispose()
+                picImage.Dispose()
                 ' From here on the stream reads the saved grey copy, so LargeImage gets the faded
                 ' bytes, not the original file's.
+                fsLargePhoto.Close()
                 fsLargePhoto = New FileStream(My.Computer.FileSystem.SpecialDirectories.Temp & "\JBTemp3.jpg", FileMode.Open, FileAccess.Read, FileShare.Read)
                 newBitmap = Nothing
                 gp = Nothing
@@ -159,7 +166,7 @@ Partial Module modReports
             'Set the Artist Sort Name
             rsReportFields.Filter = "Report  = '" & Replace(strReportSelected, "'", "''") & "' and ControlType = 'RadioButton' and ControlName = 'optArtistSortName'"
             blnArtistSortNames = rsReportFields.Fields.Item("CheckBoxValue").Value
-            rsReportParameters.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsReportFields.Filter = ADODB.FilterGroupEnum.adFilterNone
 
             strSQL = FormatCatalogueValueSQL(intArtistID, intMediaTypeID)
             rsAlbums = FormatAlbumArtistsOnRecordset(SelectGenericSQL(strSQL))
