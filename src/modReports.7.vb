@@ -58,7 +58,7 @@ Partial Module modReports
                     rsTemp.MoveFirst()
                 End If
 
-                Do Until rsTemp.EOF
+                Do Until rsTemp.EOF OrElse intHeadersCounter > 8
 
                     txtField = crCurrentReport.MediaSummary.ReportObjects("txtMediaType" & intHeadersCounter)
                     txtField.Text = rsTemp.Fields!Name.Value
@@ -313,7 +313,7 @@ Partial Module modReports
                     ' A CurrentValue of -1 is cleared so it does not print. This happens only in
                     ' the version without album art.
                     If rowReportData.Item("CurrentValue") = -1 Then
-                        rowReportData.Item("CurrentValue") = Nothing
+                        rowReportData.Item("CurrentValue") = DBNull.Value
                     End If
 
                 Next
