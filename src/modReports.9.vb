@@ -143,6 +143,7 @@ Partial Module modReports
 
             'Page Settings
             rsReportPageSettings.Filter = "ReportName = '" & FormatApostrophe(strReportSelected) & "'"
+            If rsReportPageSettings.RecordCount = 0 Then rsReportPageSettings.Filter = "ReportName = 'Default'" 'Could happen if user changes name of report
 
             'Page Header
             If rsReportPageSettings.Fields("PageHeader").Value = False Then
