@@ -91,7 +91,7 @@ Partial Module modReports
                 blnPreferArtistSortName = .Fields("CheckBoxValue").Value
             End With
 
-            rsReportParameters.Filter = ADODB.FilterGroupEnum.adFilterNone
+            rsReportFields.Filter = ADODB.FilterGroupEnum.adFilterNone
 
             strSQL = FormatAlbumByArtistSQL(intArtistID, intMediaTypeID)
 
