@@ -87,7 +87,7 @@ Module modUpdate
                 End Try
 
                 Dim lblnThisVersion As Boolean = False
-                Dim lxmlReader As Xml.XmlTextReader = New Xml.XmlTextReader(strUpdateDirectory & "\Version.xml")
+                Using lxmlReader As Xml.XmlTextReader = New Xml.XmlTextReader(strUpdateDirectory & "\Version.xml")
                 Dim lblnFoundNewerVersion As Boolean = False
                 arrUpdateFiles = New ArrayList
 
@@ -105,7 +105,7 @@ Module modUpdate
                                             Return (False)
                                         End If
 
-                                        If lblnFoundNewerVersion = False Or displayMessage = False Then
+                                        If lblnFoundNewerVersion = False Then
                                             If My.Application.Info.Version.Major < CDbl(corNumbers(0)) _
                                                 Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor < CDbl(corNumbers(1)) _
                                                 Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build < CDbl(corNumbers(2)) _
@@ -152,6 +152,7 @@ Module modUpdate
                 End While
 
                 lxmlReader.Close()
+                End Using
                 strProgressMode = "Update"
                 OpenForm(frmProgress)
             End If
@@ -265,6 +266,7 @@ Module modUpdate
             End Try
             End
         Catch lException As Exception
+            Throw
         End Try
 
     End Sub
@@ -280,7 +282,7 @@ Module modUpdate
 
         Try
             If File.Exists(strUpdateDirectory & "\" & "UpdateDetails.txt") = True Then
-                Dim lstrrTextFileReader As New System.IO.StreamReader(strUpdateDirectory & "\" & "UpdateDetails.txt")
+                Using lstrrTextFileReader As New System.IO.StreamReader(strUpdateDirectory & "\" & "UpdateDetails.txt")
 
                 While lstrrTextFileReader.EndOfStream = False
                     Dim lstrLine As String = lstrrTextFileReader.ReadLine
@@ -288,6 +290,7 @@ Module modUpdate
                 End While
 
                 lstrrTextFileReader.Close()
+                End Using
             End If
 
             If Directory.Exists(strUpdateDirectory) = True Then
