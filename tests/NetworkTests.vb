@@ -40,6 +40,14 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
+    Public Sub LyricsThatStartWithTheSongsTitleAreFoundBelowThePageTitle()
+        Directory.CreateDirectory(LyricsFolder)
+        File.WriteAllText(Path.Combine(LyricsFolder, "Nina Lane - Salt Water.txt"), "Salt Water" & vbLf & "Runs down to the bay" & vbLf)
+        Assert.True(modNetwork.GetLyrics("Nina Lane", "Salt Water"))
+        Assert.Equal("Salt Water" & vbCrLf & "Runs down to the bay", clsSelectedSong.Lyrics)
+    End Sub
+
+    <Fact>
     Public Sub AnInstrumentalIsStoredAsInstrumental()
         Directory.CreateDirectory(LyricsFolder)
         File.WriteAllText(Path.Combine(LyricsFolder, "Nina Lane - Low Tide.txt"), "Instrumental")
