@@ -63,6 +63,29 @@ Public Class MaintainTests
     End Sub
 
     <Fact>
+    Public Sub RenamingAnArtistMovesOnlyItsOwnPicturePaths()
+        clsReferenceData.ImageDirectory = Path.Combine(Path.GetTempPath(), "QuataBexImages" & Guid.NewGuid.ToString("N")) & "/"
+        Directory.CreateDirectory(clsReferenceData.ImageDirectory & "Faces")
+        Dim ids As New List(Of Integer)
+        For Each n In {"Faces", "Faces Tribute"}
+            ids.Add(NewArtist(n))
+            strMaintainArtistMode = "Maintain"
+            PopulateArtistClass(clsSelectedArtist, ids.Last)
+            clsSelectedArtist.PictureDirectory = clsReferenceData.ImageDirectory & n & "\Artist\"
+            Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        Next
+        ' frmMaintainArtist's save of a new name, then the image folder follows it.
+        PopulateArtistClass(clsSelectedArtist, ids(0))
+        clsSelectedArtist.Name = "Small Faces" : clsSelectedArtist.Sortname = "Small Faces"
+        Assert.True(MaintainArtistRecord(clsSelectedArtist))
+        CreateImageDirectories(ids(0), "Faces")
+        strMaintainArtistMode = ""
+        Dim picture As Func(Of Integer, String) = Function(id) SelectGenericSQL("SELECT PictureDirectory FROM Artist WHERE ID = " & id).Fields(0).Value
+        Assert.Equal(clsReferenceData.ImageDirectory & "Small Faces\Artist\", picture(ids(0)))
+        Assert.Equal(clsReferenceData.ImageDirectory & "Faces Tribute\Artist\", picture(ids(1)))
+    End Sub
+
+    <Fact>
     Public Sub AlbumIsSavedWithItsArtistsInOrderAndDeletedWithItsDiscsAndTracks()
         Dim a = NewArtist("Album Artist A"), b = NewArtist("Album Artist B")
         Dim album = NewAlbum("Two Artists", {a, b})
