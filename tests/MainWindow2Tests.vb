@@ -183,6 +183,12 @@ Public Class MainWindow2Tests
         Assert.True(Main.mnuViewMusicFilterAll.Checked)
     End Sub
 
+    ' A track's credit in the album's track list is what it adds to the album's artists.
+    <Fact>
+    Public Sub ATrackCreditKeepsAnAddedArtistThatContainsTheAlbumArtist()
+        Assert.Equal("& Annie", getTrackArtistsToDisplay("Ann", "Ann & Annie"))
+    End Sub
+
     <Fact>
     Public Sub CollapseAllAndExpandAllFoldTheTree()
         Main.mnuViewTreeviewExpandAll.PerformClick()
