@@ -124,6 +124,21 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
+    Public Sub AlbumByArtistDetailedBySortNameHeadsTheAlbumWithTheSortName()
+        Choose("Album by Artist Detailed", "optArtistName", False) : Choose("Album by Artist Detailed", "optArtistSortName", True)
+        Choose("Album by Artist Detailed", "chkAlbumArt", False)
+        Dim rpt = Run("Album by Artist Detailed", Sub() ProduceAlbumByArtistDetailedReport({-1}, {-1}, C.Abbey))
+        Assert.Equal({"Beatles, The - Abbey Road", "Beatles, The - Abbey Road"}, Col(rpt, "FullArtistAlbumName"))
+    End Sub
+
+    <Fact>
+    Public Sub AlbumByArtistDetailedForOneAlbumOfOneMediaType()
+        Choose("Album by Artist Detailed", "chkAlbumArt", False)
+        Dim rpt = Run("Album by Artist Detailed", Sub() ProduceAlbumByArtistDetailedReport({-1}, {1}, C.Abbey))
+        Assert.Equal({"Come Together", "Something"}, Col(rpt, "TrackName"))
+    End Sub
+
+    <Fact>
     Public Sub AlbumByArtistThumbnailForOneMediaType()
         Dim rpt = Run("Album by Artist Thumbnail", Sub() ProduceAlbumByArtistThumbnailReport({-1}, {3}))
         Assert.Equal({"Kind of Blue", "Let It Be"}, Col(rpt, "Name"))
