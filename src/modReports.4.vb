@@ -79,7 +79,7 @@ Partial Module modReports
 			End With
 
 			' Create album SQL to run
-			rsReportParameters.Filter = FilterGroupEnum.adFilterNone
+			rsReportFields.Filter = FilterGroupEnum.adFilterNone
 			strSQL = FormatAlbumCoverSQL(intArtistID, intMediaTypeID, intAlbumID)
 
 			' Execute SQL and sort data into correct format

@@ -42,7 +42,7 @@ Partial Module modReports
                                   " and ControlName = 'optArtistSortName'"
             blnArtistSortName = CBool(rsReportFields.Fields("CheckBoxValue").Value)
 
-            rsReportParameters.Filter = 0
+            rsReportFields.Filter = 0
 
             strSQLReport = FormatAlbumByArtistThumbnailSQL(intArtistID, intMediaTypeID)
             rsAlbums = FormatAlbumArtistsOnRecordset(SelectGenericSQL(strSQLReport))
