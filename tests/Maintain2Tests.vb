@@ -216,4 +216,57 @@ Public Class Maintain2Tests
         Assert.Equal(1, Count(rsWishlist, "FK_DiscographyID = " & disc))
     End Sub
 
+    ' Remove the first of two artists on the album and discography forms, then Save: the artist left keeps its own role.
+    <Fact>
+    Public Sub RemovingTheFirstArtistOfAnAlbumKeepsTheRoleOfTheNext()
+        Dim featuring = Add(rsArtistRole, "Name", "Featuring", "AlternateName", "featuring")
+        Dim withRole = Add(rsArtistRole, "Name", "With", "AlternateName", "with")
+        Dim dylan = ArtistID("Dylan, Bob")
+        strMaintainAlbumMode = "Add"
+        ResetAlbumClass(clsSelectedAlbum)
+        clsSelectedAlbum.Name = "Two Roles" : clsSelectedAlbum.FK_MediaID = Field(rsMedia, "Name = 'CD'", "ID")
+        MaintainAlbumRecord(clsSelectedAlbum, 0, False, {featuring, withRole}, {ArtistID("Beatles, The"), dylan})
+        Dim album = clsSelectedAlbum.ID
+        Dim grid = ArtistGrid(ArtistID("Beatles, The"))
+        grid.Rows.Add(dylan, "")
+        strMaintainDiscographyAlbumMode = "Add"
+        ResetDiscographyClass(clsSelectedDiscography)
+        clsSelectedDiscography.Name = "Two Roles"
+        MaintainDiscographyRecord(clsSelectedDiscography, False, {featuring, withRole}, grid)
+        Dim disc = clsSelectedDiscography.ID
+        Dim failure As New List(Of Exception)
+        Dim removeFirst = Sub(dgv As DataGridView, remove As Button, save As Button)
+                              dgv.CurrentCell = dgv.Rows(0).Cells("Name")
+                              remove.PerformClick()
+                              save.PerformClick()
+                          End Sub
+        OnDialog(Of frmMaintainAlbum)(Sub(f) removeFirst(f.dgvArtists, f.btnArtistRemove, f.btnSave), failure)
+        MaintainAlbum(album)
+        OnDialog(Of frmMaintainDiscographyAlbum)(Sub(f) removeFirst(f.dgvArtists, f.btnArtistRemove, f.btnSave), failure)
+        MaintainDiscography(disc)
+        Assert.Empty(failure)
+        Assert.Equal(1, Count(rsAlbumArtist, "FK_AlbumID = " & album))
+        Assert.Equal(withRole, Field(rsAlbumArtist, "FK_AlbumID = " & album & " and FK_ArtistID = " & dylan, "FK_ArtistRoleID"))
+        Assert.Equal(1, Count(rsDiscographyArtist, "FK_DiscographyID = " & disc))
+        Assert.Equal(withRole, Field(rsDiscographyArtist, "FK_DiscographyID = " & disc & " and FK_ArtistID = " & dylan, "FK_ArtistRoleID"))
+    End Sub
+
+    ' Save + on the artist form, then a second artist without a website.
+    <Fact>
+    Public Sub SaveAndAddStartsTheNextArtistWithoutTheWebsiteOfTheLast()
+        If rsArtistType.RecordCount = 0 Then strSelectGenericMode = "Add" : MaintainArtistTypeRecord(0, "Band", True, 1)
+        Dim failure As New List(Of Exception)
+        OnDialog(Of frmMaintainArtist)(Sub(f)
+                                           f.txtName.Text = "Website Artist"
+                                           f.rtbWebsite.Text = "www.example.org"
+                                           f.btnSaveAdd.PerformClick()
+                                           f.txtName.Text = "No Website Artist"
+                                           f.btnSave.PerformClick()
+                                       End Sub, failure)
+        modLaunchForms.AddArtist()
+        Assert.Empty(failure)
+        Assert.Contains("www.example.org", CStr(Field(rsArtist, "Name = 'Website Artist'", "Website")))
+        Assert.Equal("", Field(rsArtist, "Name = 'No Website Artist'", "Website"))
+    End Sub
+
 End Class
