@@ -162,6 +162,23 @@ Public Class ImportExport2Tests
     End Sub
 
     <Fact>
+    Public Sub ANewArtistsPictureIsImportedBesideAnArtistReusedByName()
+        Dim intFirst As Integer = AddAlbum("Alpha", "First", "Morning")
+        Dim intSecond As Integer = AddAlbum("Beta", "Second", "Pebble")
+        Row(rsPicture, "SourceType", "Artist", "SourceID", SelectGenericSQL("SELECT ID FROM Artist WHERE Name = 'Beta'").Fields("ID").Value, "Sequence", 1, "PictureFileName", "beta.jpg")
+        clsReferenceData.ExportFileLocation = strDir & "albums.xml"
+        modImportExportCatalogue.ExportAlbums(Nothing, New ArrayList({intFirst, intSecond}), Progress())
+
+        OpenCatalogue("B.mdb")
+        AddAlbum("Alpha", "Known", "Tune")
+        Row(rsPicture, "SourceType", "Artist", "SourceID", SelectGenericSQL("SELECT ID FROM Artist WHERE Name = 'Alpha'").Fields("ID").Value, "Sequence", 1, "PictureFileName", "alpha.jpg")
+        modImportExportCatalogue.ImportAlbums(strDir & "albums.xml", Nothing, Progress())
+        Dim rs = SelectGenericSQL("SELECT Picture.PictureFileName FROM Picture INNER JOIN Artist ON Picture.SourceID = Artist.ID WHERE Picture.SourceType = 'Artist' AND Artist.Name = 'Beta'")
+        Assert.Equal(1, rs.RecordCount)
+        Assert.Equal("beta.jpg", rs.Fields("PictureFileName").Value)
+    End Sub
+
+    <Fact>
     Public Sub AnImportedArtistOfAKnownNameIsReusedAndASongsComposersFollowIt()
         Dim intAlbum As Integer = AddAlbum("Alpha", "First", "Morning")
         Dim intComposer As Integer = Row(rsComposer, "Name", "Writer")
