@@ -135,6 +135,22 @@ Public Class ImportExport2Tests
     End Sub
 
     <Fact>
+    Public Sub TheExportListShowsEachAlbumsOwnValueBesideAnAlbumWithAnEmptyField()
+        AddAlbum("Alpha", "First", "Morning")
+        AddAlbum("Beta", "Second", "Pebble")
+        rsAlbum.Filter = "Name = 'First'" : rsAlbum.Fields("CurrentValue").Value = 5 : rsAlbum.Update()
+        rsAlbum.Filter = "Name = 'Second'" : rsAlbum.Fields("CurrentValue").Value = DBNull.Value : rsAlbum.Update()
+        rsAlbum.Filter = 0
+        albumMajorUpdate()
+        Using frm As New frmExportAlbum
+            frm.Show()
+            Dim arrValues = frm.dgvExportAlbum.Rows.Cast(Of Windows.Forms.DataGridViewRow).Select(Function(r) "" & CStr(r.Cells("CurrentValue").Value)).ToArray()
+            Assert.StartsWith("£5", arrValues(0))
+            Assert.Equal("", arrValues(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportedAlbumsAreCataloguedIntoAnotherCatalogueWithArtistsSongsAndLookups()
         Dim intGenre As Integer = Row(rsGenre, "Name", "Rock")
         Dim intMedia As Integer = Row(rsMedia, "Name", "LP", "FK_MediaTypeID", 3)
