@@ -151,6 +151,18 @@ Public Class ImportExport2Tests
     End Sub
 
     <Fact>
+    Public Sub TheDownArrowInAFilterBoxMovesTheExportChoiceToTheNextAlbumAlone()
+        AddAlbum("Alpha", "First", "Morning")
+        AddAlbum("Beta", "Second", "Pebble")
+        albumMajorUpdate()
+        Using frm As New frmExportAlbum
+            frm.Show()
+            GetType(frmExportAlbum).GetMethod("txtFilterArtist_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {frm.txtFilterArtistName, New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Down)})
+            Assert.Equal({"Second"}, frm.dgvExportAlbum.SelectedRows.Cast(Of Windows.Forms.DataGridViewRow).Select(Function(r) CStr(r.Cells("Name").Value)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportedAlbumsAreCataloguedIntoAnotherCatalogueWithArtistsSongsAndLookups()
         Dim intGenre As Integer = Row(rsGenre, "Name", "Rock")
         Dim intMedia As Integer = Row(rsMedia, "Name", "LP", "FK_MediaTypeID", 3)
