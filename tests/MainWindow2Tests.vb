@@ -206,6 +206,20 @@ Public Class MainWindow2Tests
     End Sub
 
     <Fact>
+    Public Sub AlbumsWithTheSelectedSongShowAsThumbnailsInReleaseOrder()
+        ' All three albums are from 1969, so the stored release-year sort orders them by name.
+        View("mnuTreeviewArtistArtistAlbum").PerformClick()
+        SelectAlbum("1 - Abbey Road Song")
+        Try
+            Main.mnuViewMediumThumbnails.PerformClick()
+            Dim captions = Enumerable.Range(1, 3).Select(Function(i) Main.pnlTrackThumbnail.Controls("lblCaption" & i).Text).ToArray()
+            Assert.Equal({"Abbey Road", "Highway 61", "The White Album"}, captions)
+        Finally
+            Main.mnuViewDetails.PerformClick()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FormattingTheWindowKeepsTheWindowsOfItsPanels()
         ' Under Mono a changed BorderStyle remakes the panel's window and leaves the old windows
         ' of its controls on screen, unpainted.
