@@ -220,6 +220,27 @@ Public Class MainWindow2Tests
     End Sub
 
     <Fact>
+    Public Sub AnArtistsOnlyAlbumWithAnUnreadableCoverShowsNoCover()
+        ' A cover file that is not an image fails for the first record as well.
+        File.WriteAllText(cat.Folder & "cover.jpg", "not an image")
+        rsAlbum.Filter = "Name = 'Highway 61'"
+        rsAlbum.Fields("PictureThumbnailDirectory").Value = cat.Folder : rsAlbum.Fields("PictureThumbnailFileName").Value = "cover.jpg"
+        rsAlbum.Update()
+        Try
+            Main.mnuViewDetails.PerformClick()
+            Main.tvwMain.SelectedNode = Main.tvwMain.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Dylan, Bob")
+            Main.PopulateTreeview(False, False, False)
+            Assert.Null(Main.dgvAlbumDetails.Rows(0).Cells("PictureThumbnail").Value)
+            Assert.Equal("Highway 61", Main.dgvAlbumDetails.Rows(0).Cells("Name").Value)
+        Finally
+            rsAlbum.Filter = "Name = 'Highway 61'"
+            rsAlbum.Fields("PictureThumbnailDirectory").Value = "" : rsAlbum.Fields("PictureThumbnailFileName").Value = ""
+            rsAlbum.Update()
+            rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FormattingTheWindowKeepsTheWindowsOfItsPanels()
         ' Under Mono a changed BorderStyle remakes the panel's window and leaves the old windows
         ' of its controls on screen, unpainted.
