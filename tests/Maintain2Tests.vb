@@ -269,4 +269,25 @@ Public Class Maintain2Tests
         Assert.Equal("", Field(rsArtist, "Name = 'No Website Artist'", "Website"))
     End Sub
 
+    <Fact>
+    Public Sub CancellingAnAlbumAddedFromTheWishlistKeepsTheWishlistEntry()
+        strMaintainWishlistAlbumMode = "Add"
+        ResetWishlistClass(clsSelectedWishlist)
+        clsSelectedWishlist.AlbumName = "Help!" : clsSelectedWishlist.ReleaseYear = "1965"
+        MaintainWishlistRecord(clsSelectedWishlist, False, {0}, ArtistGrid(ArtistID("Beatles, The")))
+        Dim id = clsSelectedWishlist.ID
+        Main.mnuMiscellaneousWishlistViewWishlist.PerformClick()
+        Application.DoEvents()
+        ' Right-clicks the entry's row and picks Add Album; the album form is closed unsaved.
+        Dim row = Main.dgvWishlist.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("AlbumName").Value) = "Help!")
+        Dim cell = Main.dgvWishlist.GetCellDisplayRectangle(row.Cells("AlbumName").ColumnIndex, row.Index, False)
+        GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.dgvWishlist, {New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0)})
+        Dim failure As New List(Of Exception)
+        OnDialog(Of frmMaintainAlbum)(Sub(f) Assert.Equal("Help!", f.txtName.Text), failure)
+        GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.cmsControlCell, {New ToolStripItemClickedEventArgs(Main.cmsControlCell.Items("AlbumAdd"))})
+        Assert.Empty(failure)
+        Assert.Equal(1, Count(rsWishlist, "ID = " & id))
+        DeleteData(id, "Help!", "Wishlist")
+    End Sub
+
 End Class
