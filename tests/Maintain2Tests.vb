@@ -290,4 +290,41 @@ Public Class Maintain2Tests
         DeleteData(id, "Help!", "Wishlist")
     End Sub
 
+    <Fact>
+    Public Sub RemovingTheFirstArtistOfAWishlistAlbumKeepsTheOtherArtistsRole()
+        strSelectGenericType = "Artist_Role" : strSelectGenericMode = "Add"
+        Assert.True(MaintainSingleFieldData("Artist_Role", 0, "duet with"))
+        Dim role As Integer = Field(rsArtistRole, "Name = 'duet with'", "ID")
+        Dim grid = ArtistGrid(ArtistID("Beatles, The"))
+        grid.Rows.Add(ArtistID("Dylan, Bob"), "")
+        strMaintainWishlistAlbumMode = "Add"
+        ResetWishlistClass(clsSelectedWishlist)
+        clsSelectedWishlist.AlbumName = "Together"
+        MaintainWishlistRecord(clsSelectedWishlist, False, {0, role}, grid)
+        Dim id = clsSelectedWishlist.ID
+        ' The wishlist form in Maintain mode: the first artist is removed and the album saved.
+        strMaintainWishlistAlbumMode = "Maintain"
+        Dim f As New frmMaintainWishlistAlbum
+        f.Show()
+        f.dgvArtists.CurrentCell = f.dgvArtists.Rows(0).Cells(1)
+        f.btnArtistRemove.PerformClick()
+        f.btnSave.PerformClick()
+        Assert.Equal(ArtistID("Dylan, Bob"), CInt(Field(rsWishlistArtist, "FK_WishlistID = " & id, "FK_ArtistID")))
+        Assert.Equal(role, CInt(Field(rsWishlistArtist, "FK_WishlistID = " & id, "FK_ArtistRoleID")))
+    End Sub
+
+    <Fact>
+    Public Sub APictureWiderThanTheScreenIsViewedInAWindowThatFitsIt()
+        Dim album = AlbumID("Dylan, Bob Album"), seq = CalulateNextAvaliablePictureSequence(album, "Album")
+        Using b As New Drawing.Bitmap(2600, 1000)
+            b.Save(cat.Folder & "panorama.jpg", Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        MaintainPictureRecord(0, album, "Album", cat.Folder, "panorama.jpg", "", "", seq, False)
+        Dim failure As New List(Of Exception), width = 0
+        OnDialog(Of frmViewPicture)(Sub(f) width = f.Width, failure)
+        DisplayPictureWithDetails(album, "Album", seq)
+        Assert.Empty(failure)
+        Assert.InRange(width, 1, SystemInformation.WorkingArea.Width)
+    End Sub
+
 End Class

@@ -202,4 +202,29 @@ Public Class Maintain3Tests
         ResetTrackVariables()
     End Sub
 
+    <Fact>
+    Public Sub RemovingTheFirstArtistOfATrackKeepsTheOtherArtistsRole()
+        strSelectGenericType = "Artist_Role" : strSelectGenericMode = "Add"
+        Assert.True(MaintainSingleFieldData("Artist_Role", 0, "with"))
+        Dim role As Integer = Value("SELECT ID FROM ArtistRole WHERE Name = 'with'")
+        Dim guest = NewArtist("Roy Orbison", 2)
+        Dim album = NewAlbum("Volume One", {NewArtist("The Traveling Wilburys", 1), guest}, {0, role})
+        MaintainDiscRecord(New clsDisc With {.Name = "Disc 1", .FK_AlbumID = album, .Sequence = 0, .PictureDirectory = "", .PictureFileName = ""})
+        PopulateAlbumClass(clsSelectedAlbum, album)
+        ' modLaunchForms.AddTrack for a track without a song: the first artist is removed and the track saved.
+        ResetTrackVariables()
+        strMaintainTrackMode = "Add"
+        Dim f As New frmMaintainTrack With {.blnTrackMainSong = False}
+        f.Show()
+        f.dgvArtists.CurrentCell = f.dgvArtists.Rows(0).Cells(1)
+        f.btnArtistRemove.PerformClick()
+        f.txtName.Text = "Handle With Care"
+        f.btnSave.PerformClick()
+        Dim rs = SelectGenericSQL("SELECT FK_ArtistID, FK_ArtistRoleID FROM TrackArtist WHERE FK_TrackID = " & SelectedTrack.ID)
+        Assert.Equal(1, rs.RecordCount)
+        Assert.Equal(guest, CInt(rs.Fields("FK_ArtistID").Value))
+        Assert.Equal(role, CInt(rs.Fields("FK_ArtistRoleID").Value))
+        ResetTrackVariables()
+    End Sub
+
 End Class
