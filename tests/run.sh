@@ -10,6 +10,8 @@ rm -rf bin/results && mkdir -p bin/results
 for class in $(sed -n 's/^Public Class \([A-Za-z0-9]*Tests\)\s*$/\1/p' *.vb); do
     MONO_IOMAP=all timeout 600 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" bin/Debug/net48/QuataBex.Tests.dll \
         -noshadow -parallel none -class "QuataBex.Tests.$class" -xml "bin/results/$class.xml" || true
+    # A class whose process ended early (the program's fatal error handler ends it) leaves no result file.
+    [ -s "bin/results/$class.xml" ] || echo "no result" > "bin/results/$class.xml"
 done
 python3 - <<'PY'
 import glob, sys, xml.etree.ElementTree as ET
