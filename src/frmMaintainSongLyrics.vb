@@ -599,10 +599,10 @@ Public Class frmMaintainSongLyrics
 
         Try
 
-            Dim objToolstripOrromStrip As Object = e.ClickedItem
+            Dim objToolstripItem As Object = e.ClickedItem
 
             'Do nothing if the clicked item is a menu i.e. if it has subitems
-            If objToolstripOrromStrip.GetType().Name = "ToolStripMenuItem" Then
+            If objToolstripItem.GetType().Name = "ToolStripMenuItem" Then
 
             Else
 

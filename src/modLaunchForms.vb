@@ -664,14 +664,14 @@ Module modLaunchForms
             Dim objForm As Object
             Dim frm As Form
 
-            Dim cAclassName As String = Assembly.GetExecutingAssembly().GetName().Name
+            Dim strAssemblyName As String = Assembly.GetExecutingAssembly().GetName().Name
 
             ' Entity goes inside a quoted filter value, so it is passed through FormatApostrophe
             ' first.
             rsMenu.Filter = "Tag = '" & FormatApostrophe(Entity) & "'"
             ' If no class has that name, Type.GetType returns Nothing and CreateInstance throws.
             ' The error goes to ErrorProcess and no form opens.
-            FormName = cAclassName + "." + (rsMenu.Fields("Detail").Value)
+            FormName = strAssemblyName + "." + (rsMenu.Fields("Detail").Value)
             rsMenu.Filter = ADODB.FilterGroupEnum.adFilterNone
 
             'Create an Instance of the form
@@ -706,10 +706,10 @@ Module modLaunchForms
             Dim objForm As Object
             Dim frm As Form
 
-            Dim cAclassName As String = Assembly.GetExecutingAssembly().GetName().Name
+            Dim strAssemblyName As String = Assembly.GetExecutingAssembly().GetName().Name
 
             rsMenu.Filter = "Tag = '" & FormatApostrophe(Entity) & "'"
-            FormName = cAclassName + "." + (rsMenu.Fields("Detail").Value)
+            FormName = strAssemblyName + "." + (rsMenu.Fields("Detail").Value)
             rsMenu.Filter = ADODB.FilterGroupEnum.adFilterNone
 
             'Create an Instance of the form

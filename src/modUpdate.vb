@@ -98,18 +98,18 @@ Module modUpdate
                             If lxmlReader.HasAttributes Then
                                 While lxmlReader.MoveToNextAttribute
                                     If lxmlReader.Name = "version" Then
-                                        Dim corNumbers() As String = lxmlReader.Value.Split(".")
-                                        If corNumbers(0) > 2 Then
+                                        Dim strVersionNumbers() As String = lxmlReader.Value.Split(".")
+                                        If strVersionNumbers(0) > 2 Then
                                             DisplayMessagebox("Update " & My.Application.Info.Title, "TORVIRIA Music Catalogue Version 3 is avaliable." & vbNewLine & "Please download version 3 from www.updates.example", MsgBoxStyle.OkOnly)
                                             lxmlReader.Close()
                                             Return (False)
                                         End If
 
                                         If lblnFoundNewerVersion = False Then
-                                            If My.Application.Info.Version.Major < CDbl(corNumbers(0)) _
-                                                Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor < CDbl(corNumbers(1)) _
-                                                Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build < CDbl(corNumbers(2)) _
-                                                Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build = CDbl(corNumbers(2)) And My.Application.Info.Version.Revision < CDbl(corNumbers(3)) Then
+                                            If My.Application.Info.Version.Major < CDbl(strVersionNumbers(0)) _
+                                                Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor < CDbl(strVersionNumbers(1)) _
+                                                Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build < CDbl(strVersionNumbers(2)) _
+                                                Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build = CDbl(strVersionNumbers(2)) And My.Application.Info.Version.Revision < CDbl(strVersionNumbers(3)) Then
                                                 lblnFoundNewerVersion = True
                                                 Dim lintUpdate As String = 6
                                                 If askIfUpdate = True Then lintUpdate = DisplayMessagebox("Update " & My.Application.Info.Title, "A new update was found." & vbNewLine & "Update " & My.Application.Info.Title & "?", MsgBoxStyle.YesNo)
@@ -128,10 +128,10 @@ Module modUpdate
 
                                         End If
 
-                                        If My.Application.Info.Version.Major < CDbl(corNumbers(0)) _
-                                            Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor < CDbl(corNumbers(1)) _
-                                            Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build < CDbl(corNumbers(2)) _
-                                            Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build = CDbl(corNumbers(2)) And My.Application.Info.Version.Revision < CDbl(corNumbers(3)) Then
+                                        If My.Application.Info.Version.Major < CDbl(strVersionNumbers(0)) _
+                                            Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor < CDbl(strVersionNumbers(1)) _
+                                            Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build < CDbl(strVersionNumbers(2)) _
+                                            Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build = CDbl(strVersionNumbers(2)) And My.Application.Info.Version.Revision < CDbl(strVersionNumbers(3)) Then
                                             lblnThisVersion = True
                                         Else
                                             lblnThisVersion = False
@@ -397,17 +397,17 @@ Module modUpdate
                         If lxmlReader.HasAttributes Then
                             While lxmlReader.MoveToNextAttribute
                                 If lxmlReader.Name = "version" Then
-                                    Dim corNumbers() As String = lxmlReader.Value.Split(".")
-                                    If corNumbers(0) > 2 Then
+                                    Dim strVersionNumbers() As String = lxmlReader.Value.Split(".")
+                                    If strVersionNumbers(0) > 2 Then
                                         DisplayMessagebox("Update " & My.Application.Info.Title, "TORVIRIA Music Catalogue Version 3 is avaliable." & vbNewLine & "Please download version 3 from www.updates.example", MsgBoxStyle.OkOnly)
                                         lxmlReader.Close()
                                         blnProgressCancelled = True
                                     Else
                                         If lblnFoundNewerVersion = False Then
-                                            If My.Application.Info.Version.Major < CDbl(corNumbers(0)) _
-                                                Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor < CDbl(corNumbers(1)) _
-                                                Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build < CDbl(corNumbers(2)) _
-                                                Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build = CDbl(corNumbers(2)) And My.Application.Info.Version.Revision < CDbl(corNumbers(3)) Then
+                                            If My.Application.Info.Version.Major < CDbl(strVersionNumbers(0)) _
+                                                Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor < CDbl(strVersionNumbers(1)) _
+                                                Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build < CDbl(strVersionNumbers(2)) _
+                                                Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build = CDbl(strVersionNumbers(2)) And My.Application.Info.Version.Revision < CDbl(strVersionNumbers(3)) Then
                                                 lblnFoundNewerVersion = True
                                             Else
                                                 DisplayMessagebox("Update " & My.Application.Info.Title, "You have the latest version.", MsgBoxStyle.OkOnly)
@@ -416,10 +416,10 @@ Module modUpdate
 
                                         End If
 
-                                        If My.Application.Info.Version.Major < CDbl(corNumbers(0)) _
-                                            Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor < CDbl(corNumbers(1)) _
-                                            Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build < CDbl(corNumbers(2)) _
-                                            Or My.Application.Info.Version.Major = CDbl(corNumbers(0)) And My.Application.Info.Version.Minor = CDbl(corNumbers(1)) And My.Application.Info.Version.Build = CDbl(corNumbers(2)) And My.Application.Info.Version.Revision < CDbl(corNumbers(3)) Then
+                                        If My.Application.Info.Version.Major < CDbl(strVersionNumbers(0)) _
+                                            Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor < CDbl(strVersionNumbers(1)) _
+                                            Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build < CDbl(strVersionNumbers(2)) _
+                                            Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build = CDbl(strVersionNumbers(2)) And My.Application.Info.Version.Revision < CDbl(strVersionNumbers(3)) Then
                                             lblnThisVersion = True
                                         Else
                                             lblnThisVersion = False
