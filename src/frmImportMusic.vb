@@ -625,9 +625,8 @@ Public Class frmImportMusic
             rsMediaImageKey1 = New ADODB.Recordset
             intCT = 0
 
-            ' ADO type 200 is adVarChar with a size of 100, and 3 is adInteger.
-            rsMediaImageKey.Fields.Append("Name", 200, 100)
-            rsMediaImageKey.Fields.Append("ID", 3, 0)
+            rsMediaImageKey.Fields.Append("Name", ADODB.DataTypeEnum.adVarChar, 100)
+            rsMediaImageKey.Fields.Append("ID", ADODB.DataTypeEnum.adInteger, 0)
             rsMediaImageKey.Open()
 
             For intCT = 0 To frmMain.imgMediaTypes.Images.Count - 1

@@ -179,11 +179,11 @@ Partial Public Class frmMain
         Dim imgNoPicture As Image
         Try
             ' Nothing is supplied while the grid is being cleared, while the recordset is closed
-            ' (state 0) or while it is empty.
+            ' or while it is empty.
             If blnDataGridClear Then
                 Exit Sub
             End If
-            If rsAlbumsWithSameSong.State = 0 Then
+            If rsAlbumsWithSameSong.State = ADODB.ObjectStateEnum.adStateClosed Then
                 Exit Sub
             End If
             If rsAlbumsWithSameSong.RecordCount = 0 Then

@@ -61,7 +61,7 @@ Partial Public Class frmMain
                             ' Setting Filter to 0 removes the ADO filter. rsWishlistArtist is
                             ' shared, so leaving the filter on would make later readers see only
                             ' this one wishlist's rows.
-                            rsWishlistArtist.Filter = 0
+                            rsWishlistArtist.Filter = adFilterNone
                             AddAlbum(intArtistAlbumID, 0, -1, -1, clsSelectedWishlist.ReleaseYear, clsSelectedWishlist.Live, clsSelectedWishlist.Compilation, clsSelectedWishlist.AlbumName)
                             ' The wishlist entry is deleted after AddAlbum only when an album was
                             ' saved. The clsSelectedAlbum.ID test below decides whether the
@@ -259,7 +259,7 @@ Partial Public Class frmMain
                                 If rsTrack.Fields("FK_SongID").Value > 0 Then
                                     MaintainSong(rsTrack.Fields("Fk_SongID").Value, True)
                                 End If
-                                rsTrack.Filter = 0
+                                rsTrack.Filter = adFilterNone
                             End If
 
                         Case dgvMultiTrack.Name
@@ -267,7 +267,7 @@ Partial Public Class frmMain
                             If rsTrack.Fields("FK_SongID").Value > 0 Then
                                 MaintainSong(rsTrack.Fields("Fk_SongID").Value, True)
                             End If
-                            rsTrack.Filter = 0
+                            rsTrack.Filter = adFilterNone
                         Case dgvAlbumsWithSameSong.Name
                             MaintainSong(dgvAlbumsWithSameSong.SelectedRows(0).Cells("SongID").Value, True)
                         Case "dgvAlbumDiscTracks" & tabAlbumDiscs.SelectedTab.Name
@@ -276,7 +276,7 @@ Partial Public Class frmMain
                             If rsTrack.Fields("FK_SongID").Value > 0 Then
                                 MaintainSong(rsTrack.Fields("Fk_SongID").Value, True)
                             End If
-                            rsTrack.Filter = 0
+                            rsTrack.Filter = adFilterNone
 
                     End Select
 
@@ -293,7 +293,7 @@ Partial Public Class frmMain
                                 If rsTrack.Fields("FK_SongID").Value > 0 Then
                                     MaintainSongLyrics(rsTrack.Fields("Fk_SongID").Value)
                                 End If
-                                rsTrack.Filter = 0
+                                rsTrack.Filter = adFilterNone
                             End If
 
                         Case dgvMultiTrack.Name
@@ -301,7 +301,7 @@ Partial Public Class frmMain
                             If rsTrack.Fields("FK_SongID").Value > 0 Then
                                 MaintainSongLyrics(rsTrack.Fields("Fk_SongID").Value)
                             End If
-                            rsTrack.Filter = 0
+                            rsTrack.Filter = adFilterNone
                         Case dgvAlbumsWithSameSong.Name
                             MaintainSongLyrics(dgvAlbumsWithSameSong.SelectedRows(0).Cells("SongID").Value)
                         Case "dgvAlbumDiscTracks" & tabAlbumDiscs.SelectedTab.Name
@@ -310,7 +310,7 @@ Partial Public Class frmMain
                             If rsTrack.Fields("FK_SongID").Value > 0 Then
                                 MaintainSongLyrics(rsTrack.Fields("Fk_SongID").Value)
                             End If
-                            rsTrack.Filter = 0
+                            rsTrack.Filter = adFilterNone
 
                     End Select
                     PopulateTreeview(False, False, False)
@@ -332,7 +332,7 @@ Partial Public Class frmMain
                                 If rsTrack.Fields("FK_SongID").Value > 0 Then
                                     GetLyricsArtistUnknown(rsTrack.Fields("Fk_SongID").Value, True, False, True)
                                 End If
-                                rsTrack.Filter = 0
+                                rsTrack.Filter = adFilterNone
                             End If
 
                         Case dgvMultiTrack.Name
@@ -340,7 +340,7 @@ Partial Public Class frmMain
                             If rsTrack.Fields("FK_SongID").Value > 0 Then
                                 GetLyricsArtistUnknown(rsTrack.Fields("Fk_SongID").Value, True, False, True)
                             End If
-                            rsTrack.Filter = 0
+                            rsTrack.Filter = adFilterNone
                         Case dgvAlbumsWithSameSong.Name
                             GetLyricsArtistUnknown(dgvAlbumsWithSameSong.SelectedRows(0).Cells("SongID").Value, True, False, True)
                         Case "dgvAlbumDiscTracks" & tabAlbumDiscs.SelectedTab.Name
@@ -349,7 +349,7 @@ Partial Public Class frmMain
                             If rsTrack.Fields("FK_SongID").Value > 0 Then
                                 GetLyricsArtistUnknown(rsTrack.Fields("Fk_SongID").Value, True, False, True)
                             End If
-                            rsTrack.Filter = 0
+                            rsTrack.Filter = adFilterNone
 
                     End Select
                     PopulateTreeview(False, False, False)
@@ -469,13 +469,13 @@ Partial Public Class frmMain
                     ' The current name for the edit dialog is read from the lookup recordset,
                     ' filtered to the node's id. The filter is removed afterwards.
                     MaintainLookupData("Artist_Type", SelectedNode.ArtistTypeID, rsArtistType.Fields("Name").Value)
-                    rsArtistType.Filter = 0
+                    rsArtistType.Filter = adFilterNone
 
                 Case "ComposerMaintain"
                     rsComposer.Filter = "ID = " & SelectedNode.ComposerID
                     ' Composers are shown by SortName, not by Name.
                     MaintainLookupData("Composer", SelectedNode.ComposerID, rsComposer.Fields("SortName").Value)
-                    rsComposer.Filter = 0
+                    rsComposer.Filter = adFilterNone
 
                 Case "CountryMaintain"
                     ' Placeholder nodes are recognised by their display text and have no lookup
@@ -484,7 +484,7 @@ Partial Public Class frmMain
                     Else
                         rsCountry.Filter = "ID = " & SelectedNode.CountryID
                         MaintainLookupData("Country", SelectedNode.CountryID, rsCountry.Fields("Name").Value)
-                        rsCountry.Filter = 0
+                        rsCountry.Filter = adFilterNone
                     End If
 
                 Case "GenreMaintain"
@@ -492,35 +492,35 @@ Partial Public Class frmMain
                     Else
                         rsGenre.Filter = "ID = " & SelectedNode.GenreID
                         MaintainLookupData("Genre", SelectedNode.GenreID, rsGenre.Fields("Name").Value)
-                        rsGenre.Filter = 0
+                        rsGenre.Filter = adFilterNone
                     End If
 
 
                 Case "MediaMaintain"
                     rsMedia.Filter = "ID = " & SelectedNode.MediaID
                     MaintainLookupData("Media", SelectedNode.MediaID, rsMedia.Fields("Name").Value)
-                    rsMedia.Filter = 0
+                    rsMedia.Filter = adFilterNone
 
                 Case "MerchantMaintain"
                     If (tvwMain.SelectedNode.Text = "No Merchant") Then
                     Else
                         rsMerchant.Filter = "ID = " & SelectedNode.MerchantID
                         MaintainLookupData("Merchant", SelectedNode.MerchantID, rsMerchant.Fields("Name").Value)
-                        rsMerchant.Filter = 0
+                        rsMerchant.Filter = adFilterNone
                     End If
                 Case "PackagingMaintain"
                     If (tvwMain.SelectedNode.Text = "No Packaging") Then
                     Else
                         rsPackaging.Filter = "ID = " & SelectedNode.PackagingID
                         MaintainLookupData("Packaging", SelectedNode.PackagingID, rsPackaging.Fields("Name").Value)
-                        rsPackaging.Filter = 0
+                        rsPackaging.Filter = adFilterNone
                     End If
                 Case "RecordLabelMaintain"
                     If (tvwMain.SelectedNode.Text = "No Record Label") Then
                     Else
                         rsRecordLabel.Filter = "ID = " & SelectedNode.RecordLabelID
                         MaintainLookupData("Record_Label", SelectedNode.RecordLabelID, rsRecordLabel.Fields("Name").Value)
-                        rsRecordLabel.Filter = 0
+                        rsRecordLabel.Filter = adFilterNone
                     End If
 
                 Case "Album by Artist"

@@ -96,7 +96,7 @@ Partial Public Class frmMain
                     rtbSongLyrics.Text = Convert.ToString(rsSong("Lyrics").Value)  'Assign the text but no rtf formatting
                 End Try
                 ' The filter is cleared so other users of rsSong see every record.
-                rsSong.Filter = 0
+                rsSong.Filter = adFilterNone
             Else
                 rtbSongLyrics.Text = ""
             End If
@@ -332,7 +332,7 @@ Partial Public Class frmMain
             End If
             'Apply the recordset filter
             If SelectedNode.WishlistArtistSortName = "-1" Then
-                rsWishlistDetails.Filter = 0
+                rsWishlistDetails.Filter = adFilterNone
             Else
                 ' Apostrophes in the name are handled by FormatApostrophe so that the filter
                 ' string stays valid.
@@ -343,7 +343,7 @@ Partial Public Class frmMain
             rsDataGridProperties.Filter = "DataGridName = '" & dgvWishlist.Name & "' and ColumnName = 'ArtistSortName'"
             ' This restores the stored default sort, which a column header sort may have changed.
             rsWishlistDetails.Sort = CStr(rsDataGridProperties.Fields("SortField").Value)
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             'Remove any sorting glyphs
             dgvTemp = dgvWishlist
@@ -376,7 +376,7 @@ Partial Public Class frmMain
             For Each dgvrTemp In dgvWishlist.Rows
                 dgvrTemp.Cells("Notes").Style.WrapMode = DataGridViewTriState.True
             Next
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             'Autosize the displayed rows (in case the max row height has been exceeded or if any row heights are too small)
             For Each dgvrTemp In dgvWishlist.Rows

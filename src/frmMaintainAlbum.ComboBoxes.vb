@@ -40,7 +40,7 @@ Partial Public Class frmMaintainAlbum
             End If
             ' Setting the filter to 0 removes it, so the full list is visible again for later
             ' lookups and repopulation.
-            rsGenre.Filter = 0
+            rsGenre.Filter = adFilterNone
 
             'Record label
             rsRecordLabel.Filter = "Id = " & rsAlbum.Fields("FK_RecordLabelID").Value
@@ -49,7 +49,7 @@ Partial Public Class frmMaintainAlbum
             Else
                 cmbRecordLabel.SelectedIndex = 0
             End If
-            rsRecordLabel.Filter = 0
+            rsRecordLabel.Filter = adFilterNone
 
             'Packaging
             rsPackaging.Filter = "Id = " & rsAlbum.Fields("FK_PackagingID").Value
@@ -58,7 +58,7 @@ Partial Public Class frmMaintainAlbum
             Else
                 cmbPackaging.SelectedIndex = 0
             End If
-            rsPackaging.Filter = 0
+            rsPackaging.Filter = adFilterNone
 
             'Country of manufacture
             rsCountry.Filter = "Id = " & rsAlbum.Fields("FK_CountryID").Value
@@ -67,7 +67,7 @@ Partial Public Class frmMaintainAlbum
             Else
                 cmbCountryManufacture.SelectedIndex = 0
             End If
-            rsCountry.Filter = 0
+            rsCountry.Filter = adFilterNone
 
             ' An empty year selects the leading blank item. A stored year is selected by its text,
             ' the same form the year list holds.
@@ -107,7 +107,7 @@ Partial Public Class frmMaintainAlbum
             Else
                 cmbMerchant.SelectedIndex = 0
             End If
-            rsMerchant.Filter = 0
+            rsMerchant.Filter = adFilterNone
 
             ' -1 marks a price that was never entered, so it shows blank. Otherwise two decimals
             ' are shown, e.g. 12.5 -> "12.50".
@@ -166,7 +166,7 @@ Partial Public Class frmMaintainAlbum
                 rtbNotes.Text = rsAlbum.Fields("Notes").Value
             End Try
 
-            rsAlbum.Filter = 0
+            rsAlbum.Filter = adFilterNone
 
         Catch ex As Exception
             ErrorProcess(ex)
@@ -222,7 +222,7 @@ Partial Public Class frmMaintainAlbum
 
         Try
 
-            rsMedia.Filter = 0
+            rsMedia.Filter = adFilterNone
             ' Sorting by name makes the list alphabetical. In the other lists the blank item is
             ' added ahead of the sorted names.
             rsMedia.Sort = "Name"
@@ -245,7 +245,7 @@ Partial Public Class frmMaintainAlbum
             cmbMedia.SelectedIndex = 0
 
             ' Remove the per-row filter so rsMediaType is whole again for other users.
-            rsMediaType.Filter = 0
+            rsMediaType.Filter = adFilterNone
 
         Catch ex As Exception
             ErrorProcess(ex)
@@ -259,7 +259,7 @@ Partial Public Class frmMaintainAlbum
 
         Try
 
-            rsGenre.Filter = 0
+            rsGenre.Filter = adFilterNone
             rsGenre.Sort = "Name"
 
             blnComboClear = True
@@ -288,7 +288,7 @@ Partial Public Class frmMaintainAlbum
 
         Try
 
-            rsRecordLabel.Filter = 0
+            rsRecordLabel.Filter = adFilterNone
             rsRecordLabel.Sort = "Name"
 
             blnComboClear = True
@@ -317,7 +317,7 @@ Partial Public Class frmMaintainAlbum
 
         Try
 
-            rsCountry.Filter = 0
+            rsCountry.Filter = adFilterNone
             rsCountry.Sort = "Name"
 
             blnComboClear = True
@@ -346,7 +346,7 @@ Partial Public Class frmMaintainAlbum
 
         Try
 
-            rsPackaging.Filter = 0
+            rsPackaging.Filter = adFilterNone
             rsPackaging.Sort = "Name"
 
             blnComboClear = True
@@ -375,7 +375,7 @@ Partial Public Class frmMaintainAlbum
 
         Try
 
-            rsMerchant.Filter = 0
+            rsMerchant.Filter = adFilterNone
             rsMerchant.Sort = "Name"
 
             blnComboClear = True

@@ -111,7 +111,7 @@ Public Class frmMaintainArtist
                 End If
                 ' The lookup recordsets are shared, so each temporary filter is cleared straight
                 ' after use.
-                rsArtistType.Filter = 0
+                rsArtistType.Filter = adFilterNone
 
                 rsCountry.Filter = "Id = " & rsArtist.Fields("FK_CountryID").Value
                 If rsCountry.RecordCount > 0 Then
@@ -119,7 +119,7 @@ Public Class frmMaintainArtist
                 Else
                     cmbCountry.SelectedIndex = 0
                 End If
-                rsCountry.Filter = 0
+                rsCountry.Filter = adFilterNone
 
                 'populate Websites field with data - attempt to set.rtf
                 'if error then just use .text
@@ -150,7 +150,7 @@ Public Class frmMaintainArtist
                 'load picture
                 LoadPicture(rsArtist.Fields("PictureDirectory").Value, rsArtist.Fields("PictureFileName").Value, pctArtist, "Artist", False, True, True, True)
 
-                rsArtist.Filter = 0
+                rsArtist.Filter = adFilterNone
 
             Else
 
@@ -514,7 +514,7 @@ Public Class frmMaintainArtist
 
             txtSortName.Text = EvaluateArtistNameText(txtName.Text, rsArtistType.Fields("ID").Value)
 
-            rsArtistType.Filter = 0
+            rsArtistType.Filter = adFilterNone
 
             EnableSaveButtons()
 
@@ -548,7 +548,7 @@ Public Class frmMaintainArtist
 
             ' Clearing the filter moves to the first record, so the loop reads every country from
             ' the start.
-            rsCountry.Filter = 0
+            rsCountry.Filter = adFilterNone
             rsCountry.Sort = "Name"
 
             ' The DrawItem handler skips drawing while this flag is set and the list is being
@@ -581,7 +581,7 @@ Public Class frmMaintainArtist
     Private Sub PopulateArtistTypeComboBox()
 
         Try
-            rsArtistType.Filter = 0
+            rsArtistType.Filter = adFilterNone
             ' Default desc puts the default type first, so SelectedIndex 0 selects it.
             rsArtistType.Sort = "Default desc, Name"
 
@@ -649,7 +649,7 @@ Public Class frmMaintainArtist
 
                 strCurrentCountry = rsCountry.Fields("Name").Value
 
-                rsCountry.Filter = 0
+                rsCountry.Filter = adFilterNone
                 intSelectedItemID = 0
 
             End If
@@ -702,7 +702,7 @@ Done:
 
                 rsArtistType.Filter = "ID = " & intSelectedItemID
                 strCurrentArtistType = rsArtistType.Fields("Name").Value
-                rsArtistType.Filter = 0
+                rsArtistType.Filter = adFilterNone
                 intSelectedItemID = 0
 
             End If
@@ -813,7 +813,7 @@ Done:
                         ' then the image directory.
                         rsArtist.Filter = "Id = " & clsSelectedArtist.ID
                         strSortname = ReplaceIllegalFileCharacters(rsArtist.Fields("Sortname").Value)
-                        rsArtist.Filter = 0
+                        rsArtist.Filter = adFilterNone
 
                         If Directory.Exists(clsReferenceData.ImageDirectory & strSortname & clsReferenceData.ArtistSubDirectory) = True Then
 
@@ -887,7 +887,7 @@ Done:
 
                     LoadPicture(rsArtist.Fields("PictureDirectory").Value, rsArtist.Fields("PictureFileName").Value, pctArtist, "Artist", False, True, True, True)
 
-                    rsArtist.Filter = 0
+                    rsArtist.Filter = adFilterNone
 
                 End If
 
@@ -970,7 +970,7 @@ Done:
 
                     'sort out the new default picture and update artist record
 
-                    rsPicture.Filter = 0
+                    rsPicture.Filter = adFilterNone
                     ' Whatever now holds sequence 0 becomes the default, so deleting the default
                     ' promotes the next picture. With none left, the artist's picture fields are
                     ' emptied and More Pictures is disabled.
@@ -1027,7 +1027,7 @@ Done:
                 'when the image directories are created
                 rsArtist.Filter = "Id = " & clsSelectedArtist.ID
                 strOldSortName = rsArtist.Fields("SortName").Value
-                rsArtist.Filter = 0
+                rsArtist.Filter = adFilterNone
 
             End If
 
@@ -1044,7 +1044,7 @@ Done:
                 clsSelectedArtist.FK_CountryID = 0
             End If
 
-            rsCountry.Filter = 0
+            rsCountry.Filter = adFilterNone
 
             rsArtistType.Filter = "Name = '" & FormatApostrophe(cmbArtistType.SelectedItem.ToString) & "'"
 
@@ -1054,7 +1054,7 @@ Done:
                 clsSelectedArtist.FK_TypeID = 0
             End If
 
-            rsArtistType.Filter = 0
+            rsArtistType.Filter = adFilterNone
 
             ' Formatting is kept only when the box has visible text. A blank box is stored as an
             ' empty string.
@@ -1104,7 +1104,7 @@ Done:
 
                     End If
 
-                    rsPicture.Filter = 0
+                    rsPicture.Filter = adFilterNone
 
                 End If
 

@@ -492,7 +492,7 @@ Public Class frmReportParameters
             chkDateTime.Checked = rsReportPageSettings.Fields("PageFooterDateTime").Value
             chkReportTitle.Checked = rsReportPageSettings.Fields("PageFooterTitle").Value
             chkPageNumber.Checked = rsReportPageSettings.Fields("PageFooterPageNo").Value
-            rsReportPageSettings.Filter = 0
+            rsReportPageSettings.Filter = adFilterNone
         Catch ex As Exception
             'ErrorProcess Procedure - handles errors
             ErrorProcess(ex)
@@ -522,7 +522,7 @@ Public Class frmReportParameters
                 rsReportPageSettings.Fields("PageFooterTitle").Value = chkReportTitle.Checked
                 rsReportPageSettings.Fields("PageFooterPageNo").Value = chkPageNumber.Checked
                 rsReportPageSettings.Update()
-                rsReportPageSettings.Filter = 0
+                rsReportPageSettings.Filter = adFilterNone
             End If
 
         Catch ex As Exception
@@ -619,7 +619,7 @@ Public Class frmReportParameters
     End Sub
     Private Sub AddArtistSortNameToComboBox(ByVal cmb As ComboBox)
         Try
-            rsArtist.Filter = 0
+            rsArtist.Filter = adFilterNone
             rsArtist.Sort = "Sortname asc"
 
             While rsArtist.EOF = False
@@ -635,7 +635,7 @@ Public Class frmReportParameters
     End Sub
     Private Sub AddArtistTypesToComboBox(ByVal cmb As ComboBox)
         Try
-            rsArtistType.Filter = 0
+            rsArtistType.Filter = adFilterNone
             rsArtistType.Sort = "Name asc"
 
             While rsArtistType.EOF = False
@@ -650,7 +650,7 @@ Public Class frmReportParameters
     End Sub
     Private Sub AddComposerSortNameToComboBox(ByVal cmb As ComboBox)
         Try
-            rsComposer.Filter = 0
+            rsComposer.Filter = adFilterNone
             rsComposer.Sort = "Sortname asc"
 
             While rsComposer.EOF = False
@@ -693,7 +693,7 @@ Public Class frmReportParameters
     End Sub
     Private Sub AddMerchantsToComboBox(ByVal cmb As ComboBox)
         Try
-            rsMerchant.Filter = 0
+            rsMerchant.Filter = adFilterNone
             rsMerchant.Sort = "Name asc"
 
             While rsMerchant.EOF = False
@@ -986,7 +986,7 @@ Public Class frmReportParameters
 
             ' Clears the filter set in the case, so later lookups on rsDataGridProperties see
             ' every row.
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
         Catch ex As Exception
             ErrorProcess(ex)
         End Try
@@ -1292,7 +1292,7 @@ Public Class frmReportParameters
                 Else
                     RetrieveArtistID = 0
                 End If
-                rsArtist.Filter = 0
+                rsArtist.Filter = adFilterNone
             End If
         Catch ex As Exception
             'Set ArtistId to zero (run report returning all records)
@@ -1319,7 +1319,7 @@ Public Class frmReportParameters
                 Else
                     RetrieveMerchantID = 0
                 End If
-                rsMerchant.Filter = 0
+                rsMerchant.Filter = adFilterNone
             End If
         Catch ex As Exception
             'Set MerchantId to zero (run report returning all records)
@@ -1346,7 +1346,7 @@ Public Class frmReportParameters
                 Else
                     RetrieveArtistTypeID = 0
                 End If
-                rsArtistType.Filter = 0
+                rsArtistType.Filter = adFilterNone
             End If
         Catch ex As Exception
             'Set ArtistTypeId to zero (run report returning all records)
@@ -1373,7 +1373,7 @@ Public Class frmReportParameters
                 Else
                     RetrieveComposerID = 0
                 End If
-                rsComposer.Filter = 0
+                rsComposer.Filter = adFilterNone
             End If
         Catch ex As Exception
             'Set ComposerID to zero (run report returning all records)

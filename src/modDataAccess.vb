@@ -288,9 +288,9 @@ Module modDataAccess
             ' rsAll is ByRef, so the caller's recordset variable is replaced by the newly opened
             ' one.
             rsAll = OpenRs()
-            ' State 1 is the open state. A failed OpenRs returns an unopened recordset, and this
+            ' A failed OpenRs returns an unopened recordset, and this
             ' raise sends that case to the Catch below so it is reported like other failures.
-            If rsAll.State <> 1 Then
+            If rsAll.State <> ADODB.ObjectStateEnum.adStateOpen Then
                 Err.Raise(-1, , "Failed to Populate " & Trim$(dbTableName) & " RS")
             End If
         Catch ex As Exception
@@ -335,9 +335,9 @@ Module modDataAccess
     Public Sub CloseAllRecordSet()
         Try
             If Not mCN Is Nothing Then
-                ' Recordsets are closed only while the connection is open (State 1). With no
+                ' Recordsets are closed only while the connection is open. With no
                 ' connection, or a closed one, nothing is done.
-                If mCN.State = 1 Then
+                If mCN.State = ADODB.ObjectStateEnum.adStateOpen Then
                     'Close Recordsets
                     CloseRecordSet(rsAlbum)
                     CloseRecordSet(rsAlbumDetails)
@@ -455,7 +455,7 @@ Module modDataAccess
         If Not mCN Is Nothing Then
             ' The connection is closed only if open, then released so the next OpenDatabase starts
             ' from a new object.
-            If mCN.State = 1 Then
+            If mCN.State = ADODB.ObjectStateEnum.adStateOpen Then
                 mCN.Close()
             End If
             mCN = Nothing

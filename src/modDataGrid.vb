@@ -296,7 +296,7 @@ Module modDataGrid
             blnDataGridFormatting = False
             'Remove the filter on the data grid properties recordset.
 
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             If ContextMenu Is Nothing Then
                 'Do nothing
@@ -760,12 +760,12 @@ Module modDataGrid
             If Len(Trim(aryFilter)) > 0 Then
                 rsDataGrid.Filter = aryFilter
             Else
-                rsDataGrid.Filter = 0
+                rsDataGrid.Filter = adFilterNone
             End If
 
 
         Else
-            rsDataGrid.Filter = 0
+            rsDataGrid.Filter = adFilterNone
         End If
 
         ' Only the row count is set here. This sub writes no cell values.
@@ -802,7 +802,7 @@ Module modDataGrid
                     End If
                     rsDataGridProperties.MoveNext()
                 Loop
-                rsDataGridProperties.Filter = 0
+                rsDataGridProperties.Filter = adFilterNone
 
 
             Case Else
@@ -873,7 +873,7 @@ Module modDataGrid
             ' The filter leaves the matching property row as the current record. With no match it
             ' is at EOF, and setting the field raises an error.
             rsDataGridProperties.Fields("ColumnWidth").Value = DataGrid.Columns(ColumnName).Width
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
             rsDataGridProperties.Update()
         Catch ex As Exception
             ErrorProcess(ex)
@@ -901,7 +901,7 @@ Module modDataGrid
                 End If
                 rsDataGridProperties.MoveNext()
             Loop
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
             rsDataGridProperties.Update()
             blnSuccess = True
 
@@ -967,7 +967,7 @@ Module modDataGrid
             QuickSort.Enabled = True
             ContextMenu.Items.Add(QuickSort)
 
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
         Catch ex As Exception
             ErrorProcess(ex)
@@ -1032,7 +1032,7 @@ Module modDataGrid
 
             End If
 
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
 
         Catch ex As Exception
@@ -1075,7 +1075,7 @@ Module modDataGrid
                 rsDataGridProperties.MoveNext()
             Loop
 
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             blnDataGridReset = False
 
@@ -1165,7 +1165,7 @@ Module modDataGrid
                 End If
             End If
 
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             Return SortOrderTemp
 
@@ -1418,7 +1418,7 @@ Module modDataGrid
                 rsDataGridProperties.MoveNext()
             Loop
 
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             Return intTotalWidth
         Catch ex As Exception

@@ -1224,9 +1224,9 @@ exit_loop:
                 EntityID = rsExport.Fields("ID").Value
                 writer.WriteStartElement(EntityXMlName)
                 For Each rsField As Field In rsExport.Fields
-                    ' Type 203 is ADO adLongVarWChar (memo). Its text is read by a separate query
+                    ' A memo field's text is read by a separate query
                     ' instead of from the field.
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(EntityTableName, rsField.Name, EntityID))
                     Else
                         ' Nulls are written as empty strings here.
@@ -1283,7 +1283,7 @@ exit_loop:
                 My.Application.DoEvents()
                 writer.WriteStartElement(IMPORT_EXPORT_SONG)
                 For Each rsField As Field In rsExport.Fields
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_SONG, rsField.Name, SongID))
                     Else
                         If IsDBNull(rsField.Value) Then
@@ -1339,7 +1339,7 @@ exit_loop:
                 writer.WriteStartElement(IMPORT_EXPORT_ALBUM)
                 'Export all fields in the Album recordset
                 For Each rsField As Field In rsAlbum.Fields
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_ALBUM, rsField.Name, AlbumID))
                     Else
                         writer.WriteAttributeString(rsField.Name, rsField.Value)
@@ -1393,7 +1393,7 @@ exit_loop:
                 writer.WriteStartElement(IMPORT_EXPORT_ARTIST)
                 'Export all fields in the Artist recordset
                 For Each rsField As Field In rsExport.Fields
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_ARTIST, rsField.Name, ArtistID))
                     Else
                         writer.WriteAttributeString(rsField.Name, rsField.Value)
@@ -1430,7 +1430,7 @@ exit_loop:
                 writer.WriteStartElement(IMPORT_EXPORT_PICTURE)
                 'Export all fields in the Picture recordset
                 For Each rsField As Field In rsPicture.Fields
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_PICTURE, rsField.Name, PictureID))
                     Else
                         writer.WriteAttributeString(rsField.Name, rsField.Value)
@@ -1462,7 +1462,7 @@ exit_loop:
                 writer.WriteStartElement(IMPORT_EXPORT_DISC)
                 'Export all fields in the Disc recordset
                 For Each rsField As Field In rsDisc.Fields
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_DISC, rsField.Name, DiscID))
                     Else
                         writer.WriteAttributeString(rsField.Name, rsField.Value)
@@ -1495,7 +1495,7 @@ exit_loop:
                 writer.WriteStartElement(IMPORT_EXPORT_TRACK)
                 'Export all fields in the track recordset
                 For Each rsField As Field In rsTrack.Fields
-                    If rsField.Type = 203 Then
+                    If rsField.Type = DataTypeEnum.adLongVarWChar Then
                         writer.WriteAttributeString(rsField.Name, GetMemoFieldData(IMPORT_EXPORT_TRACK, rsField.Name, TrackId))
                     Else
                         writer.WriteAttributeString(rsField.Name, rsField.Value)

@@ -21,13 +21,13 @@ Partial Module modMaintainData
                 Loop
                 ' Filter 0 removes the filter. The recordsets are shared module state, so each one
                 ' is cleared to let later code see every row.
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
             With rsDisc
                 .Filter = "id = " & DiscID
                 .Delete()
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
             ' tidy up
@@ -70,7 +70,7 @@ Partial Module modMaintainData
                     .Update()
                     .MoveNext()
                 Loop
-                .Filter = 0
+                .Filter = adFilterNone
 
             End With
 
@@ -78,11 +78,11 @@ Partial Module modMaintainData
                 .Filter = "ID  = " & DiscographyID
                 .Delete()
                 .Update()
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
             ' clear discographyArtist Filter
-            rsDiscographyArtist.Filter = 0
+            rsDiscographyArtist.Filter = adFilterNone
 
             ' tidy up
             discographyArtistRoleUpdate()
@@ -127,7 +127,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear discography filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete discography group
@@ -135,12 +135,12 @@ Partial Module modMaintainData
                         With rsDiscographyGroup
                             .Filter = "id = " & groupID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
 
                         DeleteDiscographyGroup = True
                 End Select
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception
@@ -173,7 +173,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear discography filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete format
@@ -181,12 +181,12 @@ Partial Module modMaintainData
                         With rsFormat
                             .Filter = "id = " & FormatID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
 
                         DeleteFormat = True
                 End Select
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception
@@ -217,7 +217,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear album filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete genre
@@ -225,11 +225,11 @@ Partial Module modMaintainData
                         With rsGenre
                             .Filter = "id = " & GenreID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
                         DeleteGenre = True
                 End Select
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception
@@ -270,8 +270,8 @@ Partial Module modMaintainData
                     rsItunesAlbum.Delete()
 
                     'clear filters
-                    .Filter = 0
-                    rsItunesAlbum.Filter = 0
+                    .Filter = adFilterNone
+                    rsItunesAlbum.Filter = adFilterNone
 
                 End With
             End With
@@ -311,8 +311,8 @@ Partial Module modMaintainData
                     rsMP3Album.Delete()
 
                     'clear filters
-                    .Filter = 0
-                    rsMP3Album.Filter = 0
+                    .Filter = adFilterNone
+                    rsMP3Album.Filter = adFilterNone
 
                 End With
             End With
@@ -338,7 +338,7 @@ Partial Module modMaintainData
             DeleteMedia = False
 
             With rsAlbum
-                .Filter = 0
+                .Filter = adFilterNone
                 ' Any earlier filter on rsAlbum is cleared before the media filter is applied.
                 .Filter = "FK_Mediaid = " & MediaID
                 Select Case .RecordCount
@@ -350,7 +350,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear album filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete media
@@ -358,7 +358,7 @@ Partial Module modMaintainData
                         With rsMedia
                             .Filter = "id = " & MediaID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
 
                         DeleteMedia = True
@@ -370,7 +370,7 @@ Partial Module modMaintainData
             End With
             ' The album filter is cleared again here, so rsAlbum is left unfiltered whichever
             ' branch ran.
-            rsAlbum.Filter = 0
+            rsAlbum.Filter = adFilterNone
 
         Catch ex As Exception
             ErrorProcess(ex)
@@ -403,7 +403,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear media filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete media type
@@ -421,7 +421,7 @@ Partial Module modMaintainData
 
                             ' Both media type refreshes run on the deleted path and on the
                             ' protected path alike.
-                            .Filter = 0
+                            .Filter = adFilterNone
 
                             ' discography format major update - predicate availability
                             mediaTypeMajorUpdate()
@@ -434,7 +434,7 @@ Partial Module modMaintainData
                 End Select
 
                 'clear media filter
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception
@@ -465,7 +465,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear album filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete merchant
@@ -473,12 +473,12 @@ Partial Module modMaintainData
                         With rsMerchant
                             .Filter = "id = " & MerchantID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
 
                         DeleteMerchant = True
                 End Select
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception
@@ -510,7 +510,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear album filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete packaging
@@ -518,11 +518,11 @@ Partial Module modMaintainData
                         With rsPackaging
                             .Filter = "id = " & PackagingID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
                         DeletePackaging = True
                 End Select
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception
@@ -549,7 +549,7 @@ Partial Module modMaintainData
                 Loop
 
                 ' clear filter
-                .Filter = 0
+                .Filter = adFilterNone
 
             End With
 
@@ -582,7 +582,7 @@ Partial Module modMaintainData
                         End If
 
                         ' clear album filter
-                        .Filter = 0
+                        .Filter = adFilterNone
 
                     Case Else
                         ' delete record label
@@ -590,12 +590,12 @@ Partial Module modMaintainData
                         With rsRecordLabel
                             .Filter = "id = " & RecordLabelID
                             .Delete()
-                            .Filter = 0
+                            .Filter = adFilterNone
                         End With
 
                         DeleteRecordLabel = True
                 End Select
-                .Filter = 0
+                .Filter = adFilterNone
             End With
 
         Catch ex As Exception

@@ -125,7 +125,7 @@ Partial Module modMaintainData
             clsSelectedDisc.ID = rsDisc.Fields("ID").Value
 
             ' Clearing the filter lets later code that uses rsDisc see every row again.
-            rsDisc.Filter = 0
+            rsDisc.Filter = adFilterNone
 
         Catch ex As Exception
 
@@ -292,7 +292,7 @@ Partial Module modMaintainData
 
             End If
 
-            rsWishlist.Filter = 0
+            rsWishlist.Filter = adFilterNone
 
             'update rating on album record if rating higher than album
 
@@ -320,7 +320,7 @@ Partial Module modMaintainData
 
             clsSaveDiscography.ID = rsDiscography.Fields("ID").Value
 
-            rsDiscography.Filter = 0
+            rsDiscography.Filter = adFilterNone
 
             ' The artist and role handling below uses dgvArtists and intArtistRole. Callers
             ' passing True can leave both as Nothing.
@@ -396,7 +396,7 @@ Partial Module modMaintainData
 
                     Loop
 
-                    rsDiscographyArtist.Filter = 0
+                    rsDiscographyArtist.Filter = adFilterNone
 
                 End If
 
@@ -407,11 +407,11 @@ Partial Module modMaintainData
 
                 Next
 
-                rsArtistRole.Filter = 0
+                rsArtistRole.Filter = adFilterNone
 
             End If
 
-            rsDiscographyArtist.Filter = 0
+            rsDiscographyArtist.Filter = adFilterNone
             rsDiscographyArtist.Sort = ""
 
         Catch ex As Exception

@@ -42,7 +42,7 @@ Partial Module modReports
                                   " and ControlName = 'optArtistSortName'"
             blnArtistSortName = CBool(rsReportFields.Fields("CheckBoxValue").Value)
 
-            rsReportFields.Filter = 0
+            rsReportFields.Filter = adFilterNone
 
             strSQLReport = FormatAlbumByArtistThumbnailSQL(intArtistID, intMediaTypeID)
             rsAlbums = FormatAlbumArtistsOnRecordset(SelectGenericSQL(strSQLReport))
@@ -180,7 +180,7 @@ Partial Module modReports
             rptReport.GroupArtistFooter.SectionFormat.EnableNewPageAfter = blnPageArtist
 
             ' Clears the filter so later readers of the shared recordset see all rows again.
-            rsReportPageSettings.Filter = 0
+            rsReportPageSettings.Filter = adFilterNone
             frmProgressActual.moveToNextWorkListItem(0)
 
             dtAlbums = Nothing
@@ -259,7 +259,7 @@ Partial Module modReports
             rptReport.PageFooter.ReportObjects("lblReportTitle").ObjectFormat.EnableSuppress = Not rsReportPageSettings.Fields("PageFooterTitle").Value
             rptReport.PageFooter.SectionFormat.EnableSuppress = Not rsReportPageSettings.Fields("PageFooter").Value
 
-            rsReportPageSettings.Filter = 0
+            rsReportPageSettings.Filter = adFilterNone
             frmProgressActual.moveToNextWorkListItem(0)
 
             dtArtists = Nothing
@@ -416,7 +416,7 @@ Partial Module modReports
             rptReport.PageFooter.ReportObjects("lblReportTitle").ObjectFormat.EnableSuppress = Not rsReportPageSettings.Fields("PageFooterTitle").Value
             rptReport.PageFooter.SectionFormat.EnableSuppress = Not rsReportPageSettings.Fields("PageFooter").Value
 
-            rsReportPageSettings.Filter = 0
+            rsReportPageSettings.Filter = adFilterNone
             frmProgressActual.moveToNextWorkListItem(0)
 
             dtArtists = Nothing
