@@ -111,10 +111,10 @@ Module modUpdate
                                                 Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build < CDbl(strVersionNumbers(2)) _
                                                 Or My.Application.Info.Version.Major = CDbl(strVersionNumbers(0)) And My.Application.Info.Version.Minor = CDbl(strVersionNumbers(1)) And My.Application.Info.Version.Build = CDbl(strVersionNumbers(2)) And My.Application.Info.Version.Revision < CDbl(strVersionNumbers(3)) Then
                                                 lblnFoundNewerVersion = True
-                                                Dim lintUpdate As String = 6
+                                                Dim lintUpdate As String = vbYes
                                                 If askIfUpdate = True Then lintUpdate = DisplayMessagebox("Update " & My.Application.Info.Title, "A new update was found." & vbNewLine & "Update " & My.Application.Info.Title & "?", MsgBoxStyle.YesNo)
 
-                                                If lintUpdate <> 6 Then
+                                                If lintUpdate <> vbYes Then
                                                     lxmlReader.Close()
                                                     Return (False)
                                                 End If
