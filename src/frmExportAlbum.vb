@@ -507,7 +507,7 @@ Public Class frmExportAlbum
             'Code to edit or create new record when the user presses the enter key
             If dgvExportAlbum.RowCount = 0 Then Exit Sub
 
-            If e.KeyChar = ChrW(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 ' Enter in a filter box starts the export of the selected rows, the same as the
                 ' Export button.
                 ExportSelectedAlbums()
@@ -574,7 +574,7 @@ Public Class frmExportAlbum
             'Code to edit or create new record when the user presses the enter key
             If dgvExportAlbum.RowCount = 0 Then Exit Sub
 
-            If e.KeyChar = ChrW(13) Then
+            If e.KeyChar = ControlChars.Cr Then
                 ExportSelectedAlbums()
 
                 'Chrw(13) = carriage return so this stops a beep when music is playing to

@@ -404,7 +404,7 @@ Public Class frmMaintainArtist
         Try
 
             ' Enter saves only when there is a name. The form stays open if the save is rejected.
-            If e.KeyCode = 13 Then
+            If e.KeyCode = Keys.Enter Then
                 'suppress the ding that occurs when the user hits the enter key
                 e.SuppressKeyPress = True
 
@@ -450,7 +450,7 @@ Public Class frmMaintainArtist
 
         Try
 
-            If e.KeyCode = 13 Then
+            If e.KeyCode = Keys.Enter Then
                 'suppress the ding that occurs when the user hits the enter key
                 e.SuppressKeyPress = True
 

@@ -365,9 +365,9 @@ Public Class frmSelectArtist
     Private Sub dgvSelectArtist_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvSelectArtist.KeyDown
         Try
             If dgvSelectArtist.RowCount > 0 Then
-                ' 13 is the Enter key code. Suppressing the key press stops the grid from moving
+                ' Suppressing the key press stops the grid from moving
                 ' to the next row after the action.
-                If e.KeyCode = 13 Then
+                If e.KeyCode = Keys.Enter Then
                     If blnSelectArtistOkButton Then Call SelectArtist() Else Call MaintainSelectedArtist()
 
                     e.SuppressKeyPress = True
@@ -402,15 +402,15 @@ Public Class frmSelectArtist
             If dgvSelectArtist.RowCount = 0 Then
                 Exit Sub
             End If
-            ' 38 and 40 are the Up and Down key codes. They move the grid selection one row while
+            ' The Up and Down keys move the grid selection one row while
             ' the focus stays in the filter box, and they stop at the first and last rows. This
             ' needs a selected row whenever rows exist.
-            If e.KeyCode = 38 And dgvSelectArtist.SelectedRows(0).Index > 0 Then
+            If e.KeyCode = Keys.Up And dgvSelectArtist.SelectedRows(0).Index > 0 Then
                 dgvSelectArtist.Rows(dgvSelectArtist.SelectedRows(0).Index - 1).Selected = True
                 ' The selection has already moved, so SelectedRows(0) now refers to the new row.
                 dgvSelectArtist.Rows(dgvSelectArtist.SelectedRows(0).Index).Cells("SortName").Selected = True
             End If
-            If e.KeyCode = 40 And dgvSelectArtist.SelectedRows(0).Index < dgvSelectArtist.RowCount - 1 Then
+            If e.KeyCode = Keys.Down And dgvSelectArtist.SelectedRows(0).Index < dgvSelectArtist.RowCount - 1 Then
                 dgvSelectArtist.Rows(dgvSelectArtist.SelectedRows(0).Index + 1).Selected = True
                 dgvSelectArtist.Rows(dgvSelectArtist.SelectedRows(0).Index).Cells("SortName").Selected = True
             End If

@@ -124,7 +124,7 @@ Public Class frmSelectSong
             rsSelectSong.Sort = CStr(rsDataGridProperties("SortField").Value)
 
             '*** Reset datagrid filter
-            rsDataGridProperties.Filter = 0
+            rsDataGridProperties.Filter = adFilterNone
 
             '*** JIT populate datagrid
             dgvSelectSong.VirtualMode = True
@@ -612,7 +612,7 @@ Public Class frmSelectSong
             End If
 
             '*** enter - bring up maintain detail
-            If e.KeyChar = Chr(13) Then
+            If e.KeyChar = ControlChars.Cr Then
 
 
                 '*** Do action depending upon which mode was invoked

@@ -1648,7 +1648,7 @@ Module modMain
             FileName = Replace(FileName, ":", "_")
             FileName = Replace(FileName, "*", "_")
             FileName = Replace(FileName, "?", "_")
-            FileName = Replace(FileName, Chr(34), "_")    ' quotation marks
+            FileName = Replace(FileName, ControlChars.Quote, "_")
             FileName = Replace(FileName, "<", "_")
             FileName = Replace(FileName, ">", "_")
             FileName = Replace(FileName, "|", "_")

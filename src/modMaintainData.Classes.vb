@@ -260,9 +260,9 @@ Partial Module modMaintainData
                 If KeyChar = " " Then Exit Function
             End If
 
-            ' Chr(8) is backspace; letting it through keeps editing keys working in a filtered
+            ' Letting backspace through keeps editing keys working in a filtered
             ' text box.
-            If KeyChar = Chr(8) Then Exit Function
+            If KeyChar = ControlChars.Back Then Exit Function
 
             'Disallow all non-numeric characters
             If KeyChar < "0" Or KeyChar > "9" Then
@@ -293,8 +293,8 @@ Partial Module modMaintainData
                 If KeyChar = " " Then Exit Function
             End If
 
-            ' Chr(8) is backspace; it is accepted whatever SpaceAllowed is.
-            If KeyChar = Chr(8) Then Exit Function
+            ' Backspace is accepted whatever SpaceAllowed is.
+            If KeyChar = ControlChars.Back Then Exit Function
 
             'Disallow all non-alphabetic characters
             If KeyChar < "A" Or KeyChar > "Z" Then

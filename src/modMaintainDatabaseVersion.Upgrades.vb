@@ -51,7 +51,7 @@ Partial Module modMaintainDatabaseVersion
 
         End Try
 
-        DisplayMessagebox("Unable To Create Catalogue", "Unable to create catalogue" & Chr(13) & Chr(10) & "Please check that you have sufficient privalages and disk space" & Chr(13) & Chr(10) & My.Application.Info.Title & " will now close", MsgBoxStyle.Critical)
+        DisplayMessagebox("Unable To Create Catalogue", "Unable to create catalogue" & vbCrLf & "Please check that you have sufficient privalages and disk space" & vbCrLf & My.Application.Info.Title & " will now close", MsgBoxStyle.Critical)
         End
     End Sub
 
@@ -414,11 +414,11 @@ Partial Module modMaintainDatabaseVersion
         If Len(Trim(strDatabaseBackupLocation)) > 0 Then File.Copy(strDatabaseBackupLocation, strDataSource, True)
         ' blnDatabaseCreate only picks the wording: a failed creation or a failed upgrade.
         If blnDatabaseCreate Then
-            DisplayMessagebox("Catalogue Error", "Unable to create the catalogue" & Chr(13) & Chr(10) & "Please check that you have sufficient privalages and disk space" & Chr(13) & Chr(10) & My.Application.Info.Title & " will now close", MsgBoxStyle.Critical)
+            DisplayMessagebox("Catalogue Error", "Unable to create the catalogue" & vbCrLf & "Please check that you have sufficient privalages and disk space" & vbCrLf & My.Application.Info.Title & " will now close", MsgBoxStyle.Critical)
 
         Else
 
-            DisplayMessagebox("Catalogue Error", "Unable to upgrade the catalogue" & Chr(13) & Chr(10) & "Please check that you have sufficient privalages and disk space" & Chr(13) & Chr(10) & My.Application.Info.Title & " will now close", MsgBoxStyle.Critical)
+            DisplayMessagebox("Catalogue Error", "Unable to upgrade the catalogue" & vbCrLf & "Please check that you have sufficient privalages and disk space" & vbCrLf & My.Application.Info.Title & " will now close", MsgBoxStyle.Critical)
         End If
 
         End
