@@ -731,7 +731,7 @@ Public Class frmExportAlbum
             If IO.Directory.Exists(System.IO.Directory.GetDirectoryRoot(strFilePath)) Then
                 dlgSaveFile.InitialDirectory = GetExistingDirectory(strFilePath)
             Else
-                dlgSaveFile.InitialDirectory = CStr(0)
+                dlgSaveFile.InitialDirectory = "0"
             End If
 
             ' Cancelling the dialog returns False and leaves the stored location unchanged.

@@ -24,7 +24,7 @@ Partial Public Class frmMaintainTrack
             ' Zero is the first combo, because the combos are named from "cmbArtistRole0"
             ' upward.
             If ArtistRoleNumber = 0 Then
-                cmbTextBox = pnlArtists.Controls("cmbArtistRole" & CStr(0))
+                cmbTextBox = pnlArtists.Controls("cmbArtistRole0")
                 pnlArtists.Controls.Remove(cmbTextBox)
                 cmbTextBox = Nothing
             Else

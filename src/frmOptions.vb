@@ -521,10 +521,10 @@ Public Class frmOptions
                         Call GetExistingDirectory(Directory.Text)
                         dlgFileBrowser.SelectedPath = strExistingDirectory
                     Else
-                        dlgFileBrowser.SelectedPath = CStr(0)
+                        dlgFileBrowser.SelectedPath = "0"
                     End If
                 Else
-                    dlgFileBrowser.SelectedPath = CStr(0)
+                    dlgFileBrowser.SelectedPath = "0"
                 End If
 
                 ' The chosen path is stored with a trailing backslash.

@@ -170,7 +170,7 @@ Public Class frmViewPicture
                 While rsViewPicture.EOF = False
                     ' Each picture is loaded into the picture box only to read its size. The
                     ' current picture is loaded again after the loop.
-                    modPicture.LoadPicture(rsViewPicture.Fields("PictureDirectory").Value, rsViewPicture.Fields("PictureFileName").Value, Me.pctViewPicture, rsViewPicture.Fields("SourceType").Value, CStr(False), True, True, False)
+                    modPicture.LoadPicture(rsViewPicture.Fields("PictureDirectory").Value, rsViewPicture.Fields("PictureFileName").Value, Me.pctViewPicture, rsViewPicture.Fields("SourceType").Value, "False", True, True, False)
 
                     ' Width and height maxima are kept separately, so they may come from different
                     ' pictures.
@@ -278,7 +278,7 @@ Public Class frmViewPicture
             End If
 
             ' Load current picture
-            modPicture.LoadPicture(rsViewPicture.Fields("PictureDirectory").Value, rsViewPicture.Fields("PictureFileName").Value, Me.pctViewPicture, rsViewPicture.Fields("SourceType").Value, CStr(False), True, True, False)
+            modPicture.LoadPicture(rsViewPicture.Fields("PictureDirectory").Value, rsViewPicture.Fields("PictureFileName").Value, Me.pctViewPicture, rsViewPicture.Fields("SourceType").Value, "False", True, True, False)
             ' Under Mono a 24-bit picture (a JPEG) that fills the box is not painted; a 32-bit copy of it is.
             If pctViewPicture.Image IsNot Nothing Then pctViewPicture.Image = New Bitmap(pctViewPicture.Image)
 

@@ -1482,7 +1482,7 @@ Module modMain
                         ' the AlternateName of composer role ID 1. As the first name, it stands
                         ' alone.
                         If Len(Trim(strName)) > 0 Then
-                            rsComposerRole.Filter = "Id = " & CStr(1)
+                            rsComposerRole.Filter = "Id = 1"
                             strName = strName & rsComposerRole.Fields("AlternateName").Value & " " & rsComposer.Fields(OutputField).Value
                         Else
                             strName = Trim(rsComposer.Fields(OutputField).Value)
@@ -1842,7 +1842,7 @@ Module modMain
         Try
             Dim blnResult As Boolean = False
 
-            rsArtist.Filter = "PictureDirectoriesCreated = " & CStr(False)
+            rsArtist.Filter = "PictureDirectoriesCreated = False"
             If rsArtist.RecordCount > 0 And Directory.Exists(clsReferenceData.ImageDirectory) Then
                 frmSplash.UpdateProgressLabel("Creating Artist directories ...")
             End If

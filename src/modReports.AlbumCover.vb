@@ -446,7 +446,7 @@ Partial Module modReports
 			End If
 
 			' Set option to start a new page after each album if the relevant checkbox is selected
-			rdoReport.GroupAlbumDetailsFooter.SectionFormat.EnableNewPageAfter = CBool(blnSuppressAlbum)
+			rdoReport.GroupAlbumDetailsFooter.SectionFormat.EnableNewPageAfter = blnSuppressAlbum
 
 			' Return the special page settings to all records
 			rsReportPageSettings.Filter = FilterGroupEnum.adFilterNone
@@ -541,7 +541,7 @@ Partial Module modReports
 		End If
 
 		If blnImportDefault Then
-			strFileStreamPath = CStr(strPath)
+			strFileStreamPath = strPath
 			fstream = New System.IO.FileStream(strFileStreamPath, System.IO.FileMode.Open, System.IO.FileAccess.Read, IO.FileShare.Read)
 		End If
 
