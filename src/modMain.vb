@@ -1953,16 +1953,10 @@ Module modMain
         Try
 
             Dim strColorElements(2) As String
-            Dim index1 As Integer
-            Dim index2 As Integer
-            Dim index3 As Integer
-            index1 = 0
-            index2 = 1
-            index3 = 2
 
             strColorElements = Split(ColorString, ",", , CompareMethod.Binary)
-            tempColor = Color.FromArgb(strColorElements(index1), strColorElements(index2), _
-            strColorElements(index3))
+            tempColor = Color.FromArgb(strColorElements(0), strColorElements(1), _
+            strColorElements(2))
 
         Catch ex As Exception
             ErrorProcess(ex)
