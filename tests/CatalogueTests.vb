@@ -1,4 +1,4 @@
-' Issue 4: the catalogue jobs (new, open, compact, backup) through the routines below their dialogs, and
+' The catalogue jobs (new, open, compact, backup) through the routines below their dialogs, and
 ' the recordset rules and Jet SQL forms they rest on, on catalogues the program's create path makes.
 Public Class CatalogueTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 9 (music folders, images, album export and import): frmImportStatus's imports and the
+''' Music folders, images, album export and import: frmImportStatus's imports and the
 ''' album XML round trip, on catalogues made in a temp folder.
 ''' </summary>
 Public Class ImportExport2Tests

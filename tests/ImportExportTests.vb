@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 9: iTunes library and MP3 folder loading, tag reading, on a catalogue made in a temp folder.
+''' iTunes library and MP3 folder loading, tag reading, on a catalogue made in a temp folder.
 ''' </summary>
 Public Class ImportExportTests
 

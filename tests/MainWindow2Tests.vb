@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-' Main window jobs, part 2 (issue 5): colour scheme, album summary, right-click menus, toolbars,
+' Main window jobs: colour scheme, album summary, right-click menus, toolbars,
 ' media and music filters, collapse and expand, on a catalogue made in a temp folder.
 Public Class MainWindow2Catalogue
     Implements IDisposable

@@ -8,7 +8,7 @@ Friend Module MainWindowForm
     End Property
 End Module
 
-' Main window jobs (issue 5), run on a catalogue made in a temp folder and shown in Main.
+' Main window jobs, run on a catalogue made in a temp folder and shown in Main.
 Public Class MainWindowCatalogue
     Implements IDisposable
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "mainwin" & Guid.NewGuid.ToString("N")) & "/"

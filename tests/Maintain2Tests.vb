@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 
-' Issue 6 jobs 7 and 8 (and the artist pictures of job 1): pictures, the wishlist and the discography,
+' Pictures (artist pictures among them), the wishlist and the discography,
 ' on the main window's test catalogue, read back in the main window.
 Public Class Maintain2Tests
     Implements IClassFixture(Of MainWindowCatalogue)

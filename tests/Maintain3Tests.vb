@@ -1,4 +1,4 @@
-' Issue 6, second part: colour schemes, options, merge, artist/album/song/track maintenance through the
+' Colour schemes, options, merge, artist/album/song/track maintenance through the
 ' routines the forms call, on a catalogue the program's create path makes in a temp folder.
 Public Class Maintain3Tests
 

@@ -1,4 +1,4 @@
-' Issue 6: the save and delete rules of modMaintainData that the maintenance forms call, grouped by entity,
+' The save and delete rules of modMaintainData that the maintenance forms call, grouped by entity,
 ' on a catalogue the program's create path makes in a temp folder.
 Public Class MaintainTests
 

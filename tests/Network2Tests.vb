@@ -1,4 +1,4 @@
-' Issue 10, part 2: the lyrics imports (File > Import > Lyrics, the right-click imports) save what GetLyrics found into
+' The lyrics imports (File > Import > Lyrics, the right-click imports) save what GetLyrics found into
 ' the song in the catalogue, and the last update check reads back in the day/month culture the README starts with.
 Imports System.Globalization
 

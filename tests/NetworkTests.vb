@@ -1,4 +1,4 @@
-' Issue 10: the network and licence jobs against the stand-in servers on this machine (stubs/servers.sh, started by
+' The network and licence jobs against the stand-in servers on this machine (stubs/servers.sh, started by
 ' .ci/run): the e-mail in the mail store, lyrics from the lyrics folder, the update file, a web link, the product key.
 Imports System.IO.Compression
 Imports Microsoft.Win32

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-' Painting of the main window (issue paint1): under Mono a changed BorderStyle remakes a control's
+' Painting of the main window: under Mono a changed BorderStyle remakes a control's
 ' window, and the old windows stay on screen unpainted, so formatting must change none.
 Public Class Paint1Tests
 

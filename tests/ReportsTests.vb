@@ -61,7 +61,7 @@ Public Class ReportsCatalogue
 
 End Class
 
-''' <summary>Issue 7: each report as the Reports menu runs it below frmReportParameters: ProduceXxx opens frmProgress,
+''' <summary>Each report as the Reports menu runs it below frmReportParameters: ProduceXxx opens frmProgress,
 ''' whose worker thread runs CreateXxx; the report is read from the viewer window it opens.</summary>
 Public Class ReportsTests
     Implements IClassFixture(Of ReportsCatalogue)
