@@ -1,6 +1,6 @@
 Partial Module modMaintainDatabaseVersion
 
-#Region "3.33.16-3.52.20"
+#Region "AddCountryTable"
 
   Private Sub AddCountryTable(ByVal catQuataBexDatabase As ADOX.Catalog)
     Try
