@@ -2,9 +2,9 @@
 ''' Music folders, images, album export and import: frmImportStatus's imports and the
 ''' album XML round trip, on catalogues made in a temp folder.
 ''' </summary>
-Public Class ImportExport2Tests
+Public Class FolderImportAndAlbumExportTests
 
-    Private ReadOnly strDir As String = Path.Combine(Path.GetTempPath(), "ie2-tests-" & Guid.NewGuid().ToString("N")) & "/"
+    Private ReadOnly strDir As String = Path.Combine(Path.GetTempPath(), "folder-import-tests-" & Guid.NewGuid().ToString("N")) & "/"
 
     Private intMedia As Integer
 

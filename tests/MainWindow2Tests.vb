@@ -2,9 +2,9 @@ Imports System.Windows.Forms
 
 ' Main window jobs: colour scheme, album summary, right-click menus, toolbars,
 ' media and music filters, collapse and expand, on a catalogue made in a temp folder.
-Public Class MainWindow2Catalogue
+Public Class MainWindowMenusAndFiltersCatalogue
     Implements IDisposable
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "mainwin2" & Guid.NewGuid.ToString("N")) & "/"
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "mainwinmenus" & Guid.NewGuid.ToString("N")) & "/"
     Public SplitPanelHandlesMade As Integer
     Private songId As Integer
 
@@ -46,11 +46,11 @@ Public Class MainWindow2Catalogue
     End Sub
 End Class
 
-Public Class MainWindow2Tests
-    Implements IClassFixture(Of MainWindow2Catalogue)
-    Private ReadOnly cat As MainWindow2Catalogue
+Public Class MainWindowMenusAndFiltersTests
+    Implements IClassFixture(Of MainWindowMenusAndFiltersCatalogue)
+    Private ReadOnly cat As MainWindowMenusAndFiltersCatalogue
 
-    Public Sub New(c As MainWindow2Catalogue)
+    Public Sub New(c As MainWindowMenusAndFiltersCatalogue)
         cat = c
         View("mnuTreeviewArtistArtistMediaAlbum").PerformClick()
     End Sub

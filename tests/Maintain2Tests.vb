@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 
 ' Pictures (artist pictures among them), the wishlist and the discography,
 ' on the main window's test catalogue, read back in the main window.
-Public Class Maintain2Tests
+Public Class PicturesWishlistDiscographyTests
     Implements IClassFixture(Of MainWindowCatalogue)
     Private ReadOnly cat As MainWindowCatalogue
 

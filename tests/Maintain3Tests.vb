@@ -1,11 +1,11 @@
 ' Colour schemes, options, merge, artist/album/song/track maintenance through the
 ' routines the forms call, on a catalogue the program's create path makes in a temp folder.
-Public Class Maintain3Tests
+Public Class MaintainFormsTests
 
     Private Shared ReadOnly Made As Boolean = Create()
 
     Private Shared Function Create() As Boolean
-        Create = NewCatalogue("QuataBexMaintain3")
+        Create = NewCatalogue("QuataBexMaintainForms")
         strSelectGenericMode = "Add"
         MaintainArtistTypeRecord(0, "Band", True, 1)
         MaintainArtistTypeRecord(0, "Person", False, 2)

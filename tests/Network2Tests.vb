@@ -2,9 +2,9 @@
 ' the song in the catalogue, and the last update check reads back in the day/month culture the README starts with.
 Imports System.Globalization
 
-Public Class Network2Tests
+Public Class LyricsImportTests
 
-    Private Shared ReadOnly Made As Boolean = NewCatalogue("QuataBexNetwork2")
+    Private Shared ReadOnly Made As Boolean = NewCatalogue("QuataBexLyricsImport")
     Private Shared ReadOnly LyricsFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Lyrics")
 
 

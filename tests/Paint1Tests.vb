@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 ' Painting of the main window: under Mono a changed BorderStyle remakes a control's
 ' window, and the old windows stay on screen unpainted, so formatting must change none.
-Public Class Paint1Tests
+Public Class PaintingTests
 
     Private Function Borders(ctl As Control) As IEnumerable(Of String)
         Dim p = ctl.GetType.GetProperty("BorderStyle", GetType(BorderStyle))
