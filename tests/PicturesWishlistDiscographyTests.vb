@@ -249,6 +249,8 @@ Public Class PicturesWishlistDiscographyTests
         Assert.Equal(withRole, Field(rsAlbumArtist, "FK_AlbumID = " & album & " and FK_ArtistID = " & dylan, "FK_ArtistRoleID"))
         Assert.Equal(1, Count(rsDiscographyArtist, "FK_DiscographyID = " & disc))
         Assert.Equal(withRole, Field(rsDiscographyArtist, "FK_DiscographyID = " & disc & " and FK_ArtistID = " & dylan, "FK_ArtistRoleID"))
+        DeleteData(disc, "Two Roles", "Discography")
+        DeleteData(album, "Two Roles", "Album")
     End Sub
 
     ' Save + on the artist form, then a second artist without a website.
@@ -288,6 +290,7 @@ Public Class PicturesWishlistDiscographyTests
         Assert.Empty(failure)
         Assert.Equal(1, Count(rsWishlist, "ID = " & id))
         DeleteData(id, "Help!", "Wishlist")
+        CType(Main.mnuTreeview.DropDownItems("mnuTreeviewArtist"), ToolStripMenuItem).DropDownItems("mnuTreeviewArtistArtistAlbum").PerformClick()
     End Sub
 
     <Fact>
