@@ -312,7 +312,7 @@ Partial Module modReports
 
                     ' A CurrentValue of -1 is cleared so it does not print. This happens only in
                     ' the version without album art.
-                    If rowReportData.Item("CurrentValue") = -1 Then
+                    If Val(rowReportData.Item("CurrentValue") & "") = -1 Then
                         rowReportData.Item("CurrentValue") = DBNull.Value
                     End If
 

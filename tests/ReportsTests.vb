@@ -210,6 +210,22 @@ Public Class ReportsTests
         Assert.Equal({"Abbey Road"}, Col(rpt, "Name"))
     End Sub
 
+    ' An album whose current value was never entered (-1) still lists, with no value.
+    <Fact>
+    Public Sub PurchasesByMerchantWithoutCoversListsAnAlbumWithNoCurrentValue()
+        rsAlbum.Filter = "Name = 'Abbey Road'"
+        Dim value = rsAlbum.Fields("CurrentValue").Value
+        rsAlbum.Fields("CurrentValue").Value = -1 : rsAlbum.Update()
+        Try
+            Choose("Purchases by Merchant", "chkAlbumArt", False)
+            Dim rpt = Run("Purchases by Merchant", Sub() ProducePurchasesByMerchantReport({C.Amazon}, {"-1"}))
+            Assert.IsType(Of crPurchasesByMerchant)(rpt)
+            Assert.Equal({"Abbey Road"}, Col(rpt, "Name"))
+        Finally
+            rsAlbum.Filter = "Name = 'Abbey Road'" : rsAlbum.Fields("CurrentValue").Value = value : rsAlbum.Update() : rsAlbum.Filter = 0
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PurchasesByYearForOneYear()
         Dim start = Now
