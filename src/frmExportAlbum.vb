@@ -201,20 +201,12 @@ Public Class frmExportAlbum
             End If
 
             rsSelectAlbum.MoveFirst()
-            ' While the retry flag is set the recordset is still moved to the cell's own row, so a
-            ' retried cell shows its own row's value.
-            If blnDatagridError Then
-                'This is to stop an error loop
-                'Keeps the place in the current sort for the retried cell
-                rsSelectAlbum.Move(e.RowIndex, 0)
-            Else
-                ' In virtual mode the grid holds no data, so each cell request repositions the
-                ' shared recordset: MoveFirst, then Move by the row index. Grid row 3 therefore
-                ' reads the fourth record in the recordset's current sort and filter. Any change
-                ' to the recordset's sort or filter must be followed by a grid refresh, or rows
-                ' show the wrong albums.
-                rsSelectAlbum.Move(e.RowIndex, 0)
-            End If
+            ' In virtual mode the grid holds no data, so each cell request repositions the
+            ' shared recordset: MoveFirst, then Move by the row index, also on a retry. Grid row 3
+            ' therefore reads the fourth record in the recordset's current sort and filter. Any
+            ' change to the recordset's sort or filter must be followed by a grid refresh, or rows
+            ' show the wrong albums.
+            rsSelectAlbum.Move(e.RowIndex, 0)
 
             Select Case dgvExportAlbum.Columns(e.ColumnIndex).CellType.Name
                 Case "DataGridViewImageCell"

@@ -219,13 +219,8 @@ Public Class frmSelectArtist
             'Move to the first record in the recordset
             'This is OK as the default recordset is a static client side recordset
             rsArtist.MoveFirst()
-            If blnDataGridError Then
-                'Retry the move to the correct record
-                rsArtist.Move(e.RowIndex, 0)
-            Else
-                'Move to the correct record using the row id passed by the datagrid
-                rsArtist.Move(e.RowIndex, 0)
-            End If
+            'Move to the correct record using the row id passed by the datagrid, also on a retry
+            rsArtist.Move(e.RowIndex, 0)
 
             'Put the data in the cell
             e.Value = rsArtist.Fields(dgvSelectArtist.Columns(e.ColumnIndex).Name).Value
