@@ -62,13 +62,7 @@ Partial Public Class frmMaintainAlbum
                                 rsPicture.Update()
                                 clsSelectedAlbum.PictureDirectory = rsPicture.Fields("PictureDirectory").Value
                                 clsSelectedAlbum.PictureFileName = rsPicture.Fields("PictureFileName").Value
-                                ' The last "." in the file name gets the thumbnail suffix in front of
-                                ' it. For example, "cover.jpg" with suffix "_t" gives
-                                ' "cover_t.jpg".
-                                strThumbnailFileName = clsSelectedAlbum.PictureFileName
-                                If InStrRev(strThumbnailFileName, ".") > 0 Then
-                                    strThumbnailFileName = Mid(strThumbnailFileName, 1, InStrRev(strThumbnailFileName, ".") - 1) & clsReferenceData.PictureThumbnailFileNameSuffix & Mid(strThumbnailFileName, InStrRev(strThumbnailFileName, "."))
-                                End If
+                                strThumbnailFileName = ThumbnailFileName(clsSelectedAlbum.PictureFileName)
                                 ' The thumbnail is recorded only if its file exists on disk.
                                 ' Otherwise both thumbnail fields are blanked, so the thumbnail
                                 ' box is loaded with empty values.

@@ -170,13 +170,8 @@ Partial Public Class frmMaintainAlbum
                 LoadPicture(Mid(dlgOpenPicture.FileName, 1, Len(dlgOpenPicture.FileName) - Len(strFilename)),
                             strFilename, pctAlbum, "Album", False, True, True, True)
 
-                ' Inserts the thumbnail suffix before the last "." of the file name. With suffix S,
-                ' "Cover.jpg" becomes "CoverS.jpg" and "A.B.jpg" becomes "A.BS.jpg". The
-                ' thumbnail is loaded only if that file exists.
-                strThumbnail = clsSelectedAlbum.PictureFileName
-                If InStrRev(strThumbnail, ".") > 0 Then
-                    strThumbnail = Mid(strThumbnail, 1, InStrRev(strThumbnail, ".") - 1) & clsReferenceData.PictureThumbnailFileNameSuffix & Mid(strThumbnail, InStrRev(strThumbnail, "."))
-                End If
+                ' The thumbnail is loaded only if that file exists.
+                strThumbnail = ThumbnailFileName(clsSelectedAlbum.PictureFileName)
 
                 If System.io.File.Exists(Trim(clsSelectedAlbum.PictureDirectory) & Trim(strThumbnail)) Then
 

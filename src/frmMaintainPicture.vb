@@ -1126,12 +1126,7 @@ Public Class frmMaintainPicture
                         clsSelectedAlbum.PictureDirectory = rsPicture.Fields("PictureDirectory").Value
                         clsSelectedAlbum.PictureFileName = rsPicture.Fields("PictureFileName").Value
                         Dim strThumbNailFileName As String
-                        ' The suffix is inserted before the last ".", so with suffix "_thumb" the
-                        ' name "cover.jpg" becomes "cover_thumb.jpg".
-                        strThumbNailFileName = clsSelectedAlbum.PictureFileName
-                        If InStrRev(strThumbNailFileName, ".") > 0 Then
-                            strThumbNailFileName = Mid(strThumbNailFileName, 1, InStrRev(strThumbNailFileName, ".") - 1) & clsReferenceData.PictureThumbnailFileNameSuffix & Mid(strThumbNailFileName, InStrRev(strThumbNailFileName, "."))
-                        End If
+                        strThumbNailFileName = ThumbnailFileName(clsSelectedAlbum.PictureFileName)
                         ' A thumbnail is recorded only if that file exists on disk; otherwise the
                         ' thumbnail fields are cleared.
                         If File.Exists(Trim(clsSelectedAlbum.PictureDirectory) & Trim(strThumbNailFileName)) = True Then

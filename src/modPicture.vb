@@ -195,6 +195,18 @@ Module modPicture
     End Sub
 
     ''' <summary>
+    ''' The thumbnail file name of a picture: the thumbnail suffix goes before the last ".", so with
+    ''' suffix "_t" "cover.jpg" becomes "cover_t.jpg" and "A.B.jpg" becomes "A.B_t.jpg". A name
+    ''' without "." is returned as it is.
+    ''' </summary>
+    Public Function ThumbnailFileName(ByVal PictureFileName As String) As String
+        If InStrRev(PictureFileName, ".") > 0 Then
+            Return Mid(PictureFileName, 1, InStrRev(PictureFileName, ".") - 1) & clsReferenceData.PictureThumbnailFileNameSuffix & Mid(PictureFileName, InStrRev(PictureFileName, "."))
+        End If
+        Return PictureFileName
+    End Function
+
+    ''' <summary>
     ''' Applies the same Zoom-or-centre rule as LoadPicture to the current image, for use after the
     ''' box changes size.
     ''' </summary>
