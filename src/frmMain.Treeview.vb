@@ -31,7 +31,7 @@ Partial Public Class frmMain
             If updateDetails.AlbumMerchantUpdate And contents.ContainsAlbum And contents.ContainsMerchant Then Return True
             If updateDetails.AlbumPackagingUpdate And contents.ContainsAlbum And contents.ContainsPackaging Then Return True
             If updateDetails.AlbumPurchaseDateUpdate And contents.ContainsAlbum And contents.ContainsPurchaseYear Then Return True
-            If updateDetails.AlbumRatingUpdate And contents.ContainsAlbum And contents.ContainsPackaging Then Return True
+            If updateDetails.AlbumRatingUpdate And contents.ContainsAlbum And contents.ContainsRating Then Return True
             If updateDetails.AlbumRecordLabelUpdate And contents.ContainsAlbum And contents.ContainsRecordLabel Then Return True
             If updateDetails.AlbumReleaseYearUpdate And contents.ContainsAlbum And contents.ContainsReleaseYear Then Return True
             If updateDetails.ArtistArtistTypeUpdate And contents.ContainsArtist And contents.ContainsArtistType Then Return True

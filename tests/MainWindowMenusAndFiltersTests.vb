@@ -220,6 +220,27 @@ Public Class MainWindowMenusAndFiltersTests
     End Sub
 
     <Fact>
+    Public Sub ARatingChangeRegroupsTheRatingView()
+        View("mnuTreeviewAlbumRatingAlbum").PerformClick()
+        Main.tvwMain.SelectedNode = Main.tvwMain.Nodes(0)
+        Main.PopulateTreeview(False, False, False)
+        rsAlbum.Filter = "Name = 'Highway 61'"
+        Try
+            rsAlbum.Fields("Rating").Value = 30
+            modDataUpdate.albumRatingUpdate()
+            rsAlbum.Update()
+            Main.PopulateTreeview(False, False, False)
+            ' The rating nodes have no text; their key is K and the rating.
+            Assert.Equal({"K30", "K-1"}, Main.tvwMain.Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray())
+        Finally
+            rsAlbum.Filter = "Name = 'Highway 61'"
+            rsAlbum.Fields("Rating").Value = -1
+            rsAlbum.Update()
+            rsAlbum.Filter = ADODB.FilterGroupEnum.adFilterNone
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnArtistsOnlyAlbumWithAnUnreadableCoverShowsNoCover()
         ' A cover file that is not an image fails for the first record as well.
         File.WriteAllText(cat.Folder & "cover.jpg", "not an image")
