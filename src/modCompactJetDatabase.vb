@@ -4,6 +4,8 @@ Imports DAO
 
 Module modCompactJetDatabase
     Private Const MAZ_NO_ZIP_TRIES As Integer = 5
+    ' Polls, half a second apart, for the first entry of the backup archive.
+    Private Const MAX_ZIP_POLLS As Integer = 120
     ''' <summary>
     ''' This counter is shared by every call in the session and nothing resets it, so no more than
     ''' five retries happen in total.
@@ -118,8 +120,8 @@ Module modCompactJetDatabase
                     ' dialog.
                     objShell.NameSpace(strBackupFile).CopyHere(Location & MDBName, 4)
                     Thread.Sleep(2000)
-                    ' Blocks until the archive lists an entry, so the caller does not go on while
-                    ' the Shell is still reading the database.
+                    ' Blocks until the archive lists an entry (a minute at most), so the caller
+                    ' does not go on while the Shell is still reading the database.
                     CheckIfFileIsZipped(objShell, strBackupFile)
                 Else
                     File.Copy(Location & MDBName, strBackupFile, True)
@@ -141,12 +143,16 @@ Module modCompactJetDatabase
 
     Private Sub CheckIfFileIsZipped(ByVal Shell As Shell32.Shell, ByVal strBackupFile As String)
         Try
+            Dim intPolls As Integer = 0
             Do While Shell.NameSpace(strBackupFile).Items().Count = 0
+                ' A copy that failed or was refused leaves the archive empty for good.
+                intPolls = intPolls + 1
+                If intPolls > MAX_ZIP_POLLS Then Throw New TimeoutException("The backup archive is still empty: " & strBackupFile)
                 Thread.Sleep(500)
             Loop
-        Catch ex As Exception
+        Catch ex As Exception When Not TypeOf ex Is TimeoutException
             ' An exception while the archive is still being written is retried after a short
-            ' pause, within the session limit.
+            ' pause, within the session limit. The wait running out is not retried.
             If intNumberZipTries < MAZ_NO_ZIP_TRIES Then
                 intNumberZipTries = intNumberZipTries + 1
                 Thread.Sleep(200)
