@@ -168,6 +168,8 @@ Module modMusic
                         End If
 
                         Prompted = True
+                    Else
+                        blnReplaceTimes = (strResponse = vbYes)
                     End If
                 Else
                     blnReplaceTimes = True
@@ -989,8 +991,8 @@ Module modMusic
                                     strFileName = arrayLocation(UBound(arrayLocation))
                                     strDirectory = Mid(strLocation, 1, Len(strLocation) - Len(strFileName))
                                     strDirectory = Replace(strDirectory, "file://localhost/", "")
-                                    strDirectory = Replace(strDirectory, "%20", " ")
-                                    strFileName = Replace(strFileName, "%20", " ")
+                                    strDirectory = Uri.UnescapeDataString(strDirectory)
+                                    strFileName = Uri.UnescapeDataString(strFileName)
                                 End If
                             End If
 
@@ -1137,7 +1139,7 @@ Module modMusic
 
     Private Sub ProcessMP3Directory(ByVal DirectoryName As String)
 
-        rsMP3Directories.Filter = "Directory = '" & FormatApostrophe(Trim(DirectoryName)) & "'"
+        rsMP3Directories.Filter = "Directory = '" & FormatApostrophe(Trim(DirectoryName) & If(Mid(DirectoryName, Len(DirectoryName), 1) = "\", "", "\")) & "'"
         If rsMP3Directories.RecordCount = 0 Then
             'add directory
 
@@ -1427,7 +1429,8 @@ Module modMusic
                 ' Skips the revision and flags bytes to reach the 4-byte tag size.
                 BRead.BaseStream.Position = BRead.BaseStream.Position + 2
                 lgthLenght = BRead.ReadInt32
-                intTagBlockSize = getSize(lgthLenght)
+                ' The tag size is syncsafe: 7 bits in each of its 4 bytes.
+                intTagBlockSize = getSyncsafeSize(getSize(lgthLenght))
                 ' The whole tag block must fit inside the file, or no frames are read.
                 If BRead.BaseStream.Length > (intTagBlockSize + intTagStart) Then
 
@@ -1450,6 +1453,8 @@ Module modMusic
                             lgthFrameSize = BRead.ReadInt32
 
                             intFrameSize = getSize(lgthFrameSize)
+                            ' Version 4 frame sizes are syncsafe too.
+                            If intMajVersion = 4 Then intFrameSize = getSyncsafeSize(intFrameSize)
 
                             BRead.BaseStream.Position = BRead.BaseStream.Position + 2
 
@@ -1461,7 +1466,8 @@ Module modMusic
                                 BRead.Close()
                                 Exit Function
                             End If
-                            If BRead.BaseStream.Position + intFrameSize > intTagBlockSize Then
+                            ' The tag ends after its 10-byte header and intTagBlockSize bytes.
+                            If BRead.BaseStream.Position + intFrameSize > intTagStart + 10 + intTagBlockSize Then
                                 ReadMP3ID3V2 = False
                                 BRead.Close()
                                 Exit Function
@@ -1540,6 +1546,11 @@ Module modMusic
             getSize = getSize Or &H80000000
         End If
 
+    End Function
+
+    '''<summary>A syncsafe size, as getSize gives it: the low 7 bits of each of its 4 bytes.</summary>
+    Private Function getSyncsafeSize(ByVal lSize As Long) As Long
+        Return (lSize And &H7F&) Or (lSize And &H7F00&) \ 2 Or (lSize And &H7F0000) \ 4 Or (lSize And &H7F000000) \ 8
     End Function
 
     Private Sub AddID3V2_3DataToMP3Class(ByVal TagName As String, ByVal TagValue As String)

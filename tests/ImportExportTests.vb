@@ -13,18 +13,21 @@ Public Class ImportExportTests
     End Sub
 
     ''' <summary>An MP3 file of silence with an ID3v2.3 tag (padded) and/or an ID3v1.1 tag.</summary>
-    Private Function WriteMP3(ByVal strFile As String, ByVal arrFrames As String(,), ByVal strV1 As String) As String
+    '''<remarks>Version 4 frame sizes and every tag size are syncsafe (7 bits a byte); version 3 frame sizes use 8.</remarks>
+    Private Function WriteMP3(ByVal strFile As String, ByVal arrFrames As String(,), ByVal strV1 As String, Optional ByVal bytVersion As Byte = 3, Optional ByVal intPadding As Integer = 100) As String
         Dim ms As New MemoryStream
         If arrFrames IsNot Nothing Then
             Dim body As New MemoryStream
             For i As Integer = 0 To arrFrames.GetUpperBound(0)
                 Dim data() As Byte = Text.Encoding.ASCII.GetBytes(ChrW(0) & arrFrames(i, 1))
                 body.Write(Text.Encoding.ASCII.GetBytes(arrFrames(i, 0)), 0, 4)
-                body.Write({0, 0, 0, CByte(data.Length), 0, 0}, 0, 6)
+                body.Write(SizeBytes(data.Length, If(bytVersion = 4, 7, 8)), 0, 4)
+                body.Write({0, 0}, 0, 2)
                 body.Write(data, 0, data.Length)
             Next
-            body.Write(New Byte(99) {}, 0, 100)
-            ms.Write({73, 68, 51, 3, 0, 0, 0, 0, 0, CByte(body.Length)}, 0, 10)
+            body.Write(New Byte(intPadding) {}, 0, intPadding)
+            ms.Write({73, 68, 51, bytVersion, 0, 0}, 0, 6)
+            ms.Write(SizeBytes(CInt(body.Length), 7), 0, 4)
             body.WriteTo(ms)
         End If
         ms.Write(New Byte(999) {}, 0, 1000)
@@ -33,6 +36,11 @@ Public Class ImportExportTests
         Directory.CreateDirectory(Path.GetDirectoryName(strPath))
         File.WriteAllBytes(strPath, ms.ToArray())
         Return strPath
+    End Function
+
+    Private Shared Function SizeBytes(ByVal intSize As Integer, ByVal intBits As Integer) As Byte()
+        Dim intMask As Integer = (1 << intBits) - 1
+        Return {CByte(intSize >> 3 * intBits And intMask), CByte(intSize >> 2 * intBits And intMask), CByte(intSize >> intBits And intMask), CByte(intSize And intMask)}
     End Function
 
     Private Shared Function V1(ByVal strTitle As String, ByVal strArtist As String, ByVal strAlbum As String, ByVal strYear As String, ByVal bytTrack As Byte, ByVal bytGenre As Byte) As String
@@ -59,12 +67,16 @@ Public Class ImportExportTests
         Assert.Equal(strDir & "Alpha/First/", rs.Fields("MediaDirectory").Value)
         Assert.Equal("01.mp3", rs.Fields("MediaFileName").Value)
         Assert.Equal("2", rs.Fields("NoTracks").Value)
+        ' The root and the four folders below it, each once.
+        Assert.Equal(5, SelectGenericSQL("SELECT * FROM MP3Directories").RecordCount)
 
         WriteMP3("Gamma/New/01.mp3", {{"TIT2", "Fresh"}, {"TPE1", "Gamma"}, {"TALB", "New"}}, Nothing)
         modMusic.LoadMP3Folder(New frmProgress)
         Assert.Equal(3, rsMP3Album.RecordCount)
         rsMP3Album.MoveLast()
         Assert.Equal("New", rsMP3Album.Fields("Name").Value)
+        ' A second scan finds the folders it stored and adds only the two new ones.
+        Assert.Equal(7, SelectGenericSQL("SELECT * FROM MP3Directories").RecordCount)
     End Sub
 
     <Fact>
@@ -72,7 +84,7 @@ Public Class ImportExportTests
         Dim sb As New Text.StringBuilder("<?xml version=""1.0""?><!DOCTYPE plist PUBLIC ""-//Apple Computer//DTD PLIST 1.0//EN"" ""http://www.apple.com/DTDs/PropertyList-1.0.dtd""><plist><dict><key>Tracks</key><dict>")
         Dim arrTracks = {({"11", "Road", "Lake", "Songs", "2"}), ({"12", "Hill", "Lake", "Songs", "2"}), ({"13", "Train", "Wheels", "Rails", "1"})}
         For Each t In arrTracks
-            sb.Append($"<key>{t(0)}</key><dict><key>Track ID</key><integer>{t(0)}</integer><key>Name</key><string>{t(1)}</string><key>Artist</key><string>{t(2)}</string><key>Album</key><string>{t(3)}</string><key>Total Time</key><integer>61000</integer><key>Track Count</key><integer>{t(4)}</integer><key>Year</key><integer>2005</integer><key>Location</key><string>file://localhost/C:/My%20Music/{t(1)}.mp3</string></dict>")
+            sb.Append($"<key>{t(0)}</key><dict><key>Track ID</key><integer>{t(0)}</integer><key>Name</key><string>{t(1)}</string><key>Artist</key><string>{t(2)}</string><key>Album</key><string>{t(3)}</string><key>Total Time</key><integer>61000</integer><key>Track Count</key><integer>{t(4)}</integer><key>Year</key><integer>2005</integer><key>Location</key><string>file://localhost/C:/My%20Music/Caf%C3%A9%20%26%20Bar/{t(1)}%20%231.mp3</string></dict>")
         Next
         File.WriteAllText(strDir & "iTunes Music Library.xml", sb.Append("</dict></dict></plist>").ToString())
         clsReferenceData.ItunesMusicLibraryXMlLocation = strDir & "iTunes Music Library.xml"
@@ -83,9 +95,28 @@ Public Class ImportExportTests
         Assert.Equal("Songs", rsItunesAlbum.Fields("Name").Value)
         Assert.Equal(12, CInt(rsItunesAlbum.Fields("EndTrackNo").Value))
         Dim rs = SelectGenericSQL("SELECT * FROM ItunesTrack WHERE TrackID = 12")
-        Assert.Equal("C:/My Music/", rs.Fields("MediaDirectory").Value)
-        Assert.Equal("Hill.mp3", rs.Fields("MediaFileName").Value)
+        Assert.Equal("C:/My Music/Café & Bar/", rs.Fields("MediaDirectory").Value)
+        Assert.Equal("Hill #1.mp3", rs.Fields("MediaFileName").Value)
         Assert.Equal(13, clsReferenceData.ItunesMusicLibraryXMlLastTrackIDLoaded)
+    End Sub
+
+    <Fact>
+    Public Sub ID3v2SizesAreReadAsSyncsafeToTheTagsEnd()
+        ' Read with 8 bits a byte, the first tag's size passes the end of the file.
+        WriteMP3("big/long.mp3", {{"TIT2", "Long"}, {"TPE1", "One"}, {"TXXX", New String("x"c, 20000)}}, Nothing)
+        WriteMP3("big/v4.mp3", {{"TIT2", New String("y"c, 200)}, {"TPE1", "Four"}}, Nothing, 4)
+        ' Without padding the last frame ends where the tag ends.
+        WriteMP3("big/bare.mp3", {{"TIT2", "Bare"}, {"TPE1", "Solo"}}, Nothing, 3, 0)
+        clsReferenceData.MP3MusicFolder = strDir & "\"
+        clsReferenceData.MP3MusicFolderAppendOnly = False
+        modMusic.LoadMP3Folder(New frmProgress)
+        Dim rs = SelectGenericSQL("SELECT * FROM MP3Track ORDER BY MediaFileName")
+        Dim arrRead As New List(Of String)
+        Do While Not rs.EOF
+            arrRead.Add(rs.Fields("MediaFileName").Value & " " & rs.Fields("Name").Value & " " & rs.Fields("Artist").Value)
+            rs.MoveNext()
+        Loop
+        Assert.Equal({"bare.mp3 Bare Solo", "long.mp3 Long One", "v4.mp3 " & New String("y"c, 200) & " Four"}, arrRead.ToArray())
     End Sub
 
     <Fact>
