@@ -1139,18 +1139,15 @@ Module modMusic
 
     Private Sub ProcessMP3Directory(ByVal DirectoryName As String)
 
-        rsMP3Directories.Filter = "Directory = '" & FormatApostrophe(Trim(DirectoryName) & If(Mid(DirectoryName, Len(DirectoryName), 1) = "\", "", "\")) & "'"
+        ' Directories are stored, and looked up here and in ProcessMP3File, with a single
+        ' trailing backslash.
+        Dim strStoredDirectory As String = Trim(DirectoryName) & If(Mid(DirectoryName, Len(DirectoryName), 1) = "\", "", "\")
+        rsMP3Directories.Filter = "Directory = '" & FormatApostrophe(strStoredDirectory) & "'"
         If rsMP3Directories.RecordCount = 0 Then
             'add directory
 
             rsMP3Directories.AddNew()
-            ' Directories are stored with a single trailing backslash. ProcessMP3File looks them
-            ' up in that form.
-            If Mid(DirectoryName, Len(DirectoryName), 1) = "\" Then
-                rsMP3Directories!Directory = Trim(DirectoryName)
-            Else
-                rsMP3Directories!Directory = Trim(DirectoryName) & "\"
-            End If
+            rsMP3Directories!Directory = strStoredDirectory
 
             ' GMT time is stored because ProcessMP3File compares it with the file's UTC creation
             ' time.
